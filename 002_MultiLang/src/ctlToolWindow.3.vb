@@ -1,0 +1,4 @@
+Partial Public Class ctlToolWindow
+    Inherits System.Windows.Forms.UserControl
+
+End Class
