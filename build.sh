@@ -1,0 +1,28 @@
+#!/bin/bash
+# Builds the tree grid, the add-in, the stand-ins and the tests, then runs every test under Mono with Xvfb.
+# Prints a closing line "N passed, N failed"; exits non-zero when a build or a test fails.
+set -e
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+tests=()
+for proj in 001_TreeGridViewVirtual/tests/TreeGridViewVirtual.Tests.csproj 002_MultiLang/tests/MultiLang.Tests.vbproj; do
+    [ -f "$proj" ] || continue
+    dotnet build "$proj" -nologo -v q -clp:ErrorsOnly
+    name=$(basename "$proj"); name=${name%.*}
+    tests+=("$(dirname "$proj")/bin/Debug/net48/$name.dll")
+done
+for proj in stubs/VisualStudioHost/VisualStudioHost.vbproj stubs/TranslatorServer/TranslatorServer.vbproj; do
+    [ -f "$proj" ] && dotnet build "$proj" -nologo -v q -clp:ErrorsOnly
+done
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+set +e
+xvfb-run -a mono "$runner" "${tests[@]}" -parallel none | tee /tmp/xunit.out
+rc=${PIPESTATUS[0]}
+python3 - <<'PY'
+import re
+t=f=s=0
+for m in re.finditer(r"Total: (\d+), Errors: (\d+), Failed: (\d+), Skipped: (\d+)", open('/tmp/xunit.out').read()):
+    t+=int(m[1]); f+=int(m[2])+int(m[3]); s+=int(m[4])
+print(f"{t-f-s} passed, {f} failed, {s} skipped")
+PY
+exit $rc
