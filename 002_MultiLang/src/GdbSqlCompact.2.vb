@@ -327,7 +327,7 @@ Partial Public Class GdbSqlCompact
     ''' <summary>
     ''' Called by MlDataRow when deleting a string
     ''' </summary>
-    Private Function IGlobalDatabase_RemoveString(ByVal StringID As Integer) As Windows.Forms.DialogResult Implements IGlobalDatabase.RemoveString
+    Private Function IGlobalDatabase_RemoveString(ByVal StringID As Integer) As System.Windows.Forms.DialogResult Implements IGlobalDatabase.RemoveString
         Return RemoveString(StringID)
     End Function
 
@@ -647,11 +647,11 @@ Partial Public Class GdbSqlCompact
     ''' <summary>
     ''' Called by MlDataRow when deleting a string
     ''' </summary>
-    Public Function RemoveString(ByVal StringID As Integer) As Windows.Forms.DialogResult
+    Public Function RemoveString(ByVal StringID As Integer) As System.Windows.Forms.DialogResult
         Dim Cmd As SqlServerCe.SqlCeCommand
         ' OK is returned without deleting anything when StringID is -1 or no GeneralIds row
         ' exists. When no texts exist, no question is asked and the delete goes ahead.
-        Dim Ans As DialogResult = Windows.Forms.DialogResult.OK
+        Dim Ans As DialogResult = System.Windows.Forms.DialogResult.OK
         If StringID <> -1 Then
             mAdapterGeneralIds.FillByStringID(GeneralIds, StringID)
             If GeneralIds.Count > 0 Then
@@ -693,7 +693,7 @@ Partial Public Class GdbSqlCompact
 
                 ' WordMap must be emptied first because its delete finds TextIDs through
                 ' GeneralTexts. GeneralIds goes last.
-                If Ans = Windows.Forms.DialogResult.OK Then
+                If Ans = System.Windows.Forms.DialogResult.OK Then
 
                     ' 20120921: remove associated wordmap (not deleted otherwise)
                     Cmd = New SqlServerCe.SqlCeCommand("DELETE FROM WordMap      WHERE TextID IN ( SELECT TextID FROM GeneralTexts WHERE StringID = @StringID )", mConnection)

@@ -545,7 +545,7 @@ Partial Public Class GdbSqlCompact
             End Get
         End Property
 
-        Public ReadOnly Property MissingDefaultIndexer(index As Integer) As IGdbLanguagesRow Implements IGdbLanguages.Item
+        Private ReadOnly Property MissingDefaultIndexer(index As Integer) As IGdbLanguagesRow Implements IGdbLanguages.Item
             Get
                 Return Me(index)
             End Get
@@ -569,30 +569,26 @@ Partial Public Class GdbSqlCompact
             RestoreSelected()
         End Sub
 
-        Public Sub SaveSelectedMissing() Implements IGdbLanguages.SaveSelected
-            SaveSelected()
-        End Sub
-
         ''' <summary>
         ''' Passes its arguments through in the same order. The column order of the typed overload
         ''' therefore applies.
         ''' </summary>
-        Public Function AddLanguagesRowMissing(LanguageID As Integer, LanguageName As String, NeutralID As Integer, ColumnNumber As Integer, PreferredFont As String, PreferredSize As Integer, IetfLanguageTag As String) As IGdbLanguagesRow Implements IGdbLanguages.AddLanguagesRow
+        Private Function AddLanguagesRowMissing(LanguageID As Integer, LanguageName As String, NeutralID As Integer, ColumnNumber As Integer, PreferredFont As String, PreferredSize As Integer, IetfLanguageTag As String) As IGdbLanguagesRow Implements IGdbLanguages.AddLanguagesRow
             Return AddLanguagesRow(LanguageID, LanguageName, NeutralID, ColumnNumber, PreferredFont, PreferredSize, IetfLanguageTag)
         End Function
 
         ''' <summary>
         ''' Returns Nothing when no row has that LanguageID.
         ''' </summary>
-        Public Function FindByLanguageIDMissing(LanguageID As Integer) As IGdbLanguagesRow Implements IGdbLanguages.FindByLanguageID
+        Private Function FindByLanguageIDMissing(LanguageID As Integer) As IGdbLanguagesRow Implements IGdbLanguages.FindByLanguageID
             Return FindByLanguageID(LanguageID)
         End Function
 
-        Public Function FindByIetfTagMissing(IetfTag As String) As IGdbLanguagesRow Implements IGdbLanguages.FindByIetfTag
+        Private Function FindByIetfTagMissing(IetfTag As String) As IGdbLanguagesRow Implements IGdbLanguages.FindByIetfTag
             Return FindByIetfTag(IetfTag)
         End Function
 
-        Public Function SelectMissing(filterExpression As String) As IGdbLanguagesRow() Implements IGdbLanguages.Select
+        Private Function SelectMissing(filterExpression As String) As IGdbLanguagesRow() Implements IGdbLanguages.Select
             Return CType(Me.Select(filterExpression), IGdbLanguagesRow())
         End Function
 

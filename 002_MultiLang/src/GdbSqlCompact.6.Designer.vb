@@ -53,14 +53,6 @@ Partial Public Class GdbSqlCompact
         End Function
 
         ' Interface implementations
-        Private Property IGdbWordsRow_WordID() As Integer Implements IGdbWordsRow.WordID
-            Get
-                Return Me.WordID
-            End Get
-            Set(value As Integer)
-                Me.WordID = value
-            End Set
-        End Property
         Private Property IGdbWordsRow_NeutralLanguageID() As Integer Implements IGdbWordsRow.NeutralLanguageID
             Get
                 Return Me.NeutralLanguageID

@@ -78,7 +78,7 @@ Interface IGlobalDatabase
     ''' Returns a Windows Forms DialogResult rather than a Boolean, so callers read the result
     ''' to learn the outcome.
     ''' </summary>
-    Function RemoveString(ByVal StringID As Integer) As Windows.Forms.DialogResult
+    Function RemoveString(ByVal StringID As Integer) As System.Windows.Forms.DialogResult
     ''' <summary>
     ''' StringID and TextID are ByRef; values assigned inside reach the caller only when
     ''' variables are passed, since an expression argument is copied to a temporary.

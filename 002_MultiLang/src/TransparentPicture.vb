@@ -24,7 +24,6 @@ Friend Class TransparentPicture
         Friend Padding As Integer
 
         Friend Sub New(ByVal hBmp As IntPtr)
-            Me = Nothing
             ' The size is taken from the marshalled layout, so it follows any change to the
             ' fields.
             SizeOfStruct = Runtime.InteropServices.Marshal.SizeOf(Me.GetType)
@@ -100,7 +99,12 @@ Friend Class TransparentPicture
             ' Nothing.
             sFileName = System.IO.Path.GetTempFileName
             objImage.Save(sFileName, ImageFormat.Bmp)
-            TransparentPicDisp = GetTransparentIPictureDispFromFile(sFileName)
+            Try
+                TransparentPicDisp = GetTransparentIPictureDispFromFile(sFileName)
+            Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+                ' Without Windows' oleaut32 (e.g. under Mono) the picture is made in managed code.
+                TransparentPicDisp = OLECvt.Convert(objImage)
+            End Try
             File.Delete(sFileName)
         End If
 

@@ -853,6 +853,26 @@ Class clsAddInSettings
     End Set
   End Property
 
+  <Browsable(False)> _
+  Property ProxyAddress() As String
+    Get
+      Return mProxyAddress
+    End Get
+    Set(ByVal value As String)
+      mProxyAddress = value
+    End Set
+  End Property
+
+  <Browsable(False)> _
+  Property UseProxyAddress() As Boolean
+    Get
+      Return mUseProxyAddress
+    End Get
+    Set(ByVal value As Boolean)
+      mUseProxyAddress = value
+    End Set
+  End Property
+
 
   <ml_Category(1266, "Online translation"), ml_DisplayName(1829, "Enable Microsoft translator"), ml_Description(1830, "Enable Microsoft translator for online translation."), [DefaultValue](True)> _
   Property UseMicrosoftTranslator() As Boolean
@@ -1464,8 +1484,7 @@ Class clsAddInSettings
   Private mGlobalDBStoreAll As Boolean
 
   ''' <summary>
-  ''' The proxy fields are loaded and saved only to keep their registry values. No property exposes
-  ''' them.
+  ''' The proxy fields are edited in frmProxy, not in the property grid.
   ''' </summary>
   Private mProxyAddress As String
   Private mUseProxyAddress As Boolean

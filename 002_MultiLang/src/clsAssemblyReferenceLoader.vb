@@ -150,7 +150,7 @@ Public Class clsAssemblyReferenceLoader
 
     Public Sub CopyFromXmlClrMapToPrefixClrMap(ByVal Prefix As String, ByVal XmlNamespace As String, ByVal IsWindowsStoreApp As Boolean)
         RaiseEvent Log(String.Format("XAML: Prefix: {0} XMLNamespace: {1}",
-                     IIf(Of String)(Prefix.Length > 0, Prefix, "<empty>"), XmlNamespace))
+                     If(Prefix.Length > 0, Prefix, "<empty>"), XmlNamespace))
 
         ' An XML namespace never seen yields an empty collection, which reaches the Else branch.
         Dim mCount As Integer = XmlClrMap(XmlNamespace).Count

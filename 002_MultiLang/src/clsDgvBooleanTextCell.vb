@@ -89,12 +89,12 @@ Public Class clsDgvBooleanTextCell
                 If Not lclsTristateAndText Is Nothing Then
                     lstrText = lclsTristateAndText.Text
                     Select Case lclsTristateAndText.TristateValue
-                        Case enumTristate.cSpecified
+                        Case enumTristate.IsTrue
                             lImageToUse = lclsDgvBooleanTextColumn.ImageTrue
-                        Case enumTristate.cNot_Specified
+                        Case enumTristate.IsFalse
                             lImageToUse = lclsDgvBooleanTextColumn.ImageFalse
                         ' Indeterminate draws no icon and leaves the space blank.
-                        Case enumTristate.cIndeterminate
+                        Case enumTristate.IsIndeterminate
                             lImageToUse = Nothing
                     End Select
                 Else

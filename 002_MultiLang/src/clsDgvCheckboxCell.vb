@@ -45,7 +45,7 @@ Friend Class clsDgvCheckboxCell
             dgvCol = CType(OwningColumn, clsDgvCheckboxColumn)
 
             ' Is mouse within image ?
-            If e.Button = Windows.Forms.MouseButtons.Left AndAlso e.X >= dgvCol.ImageLeft AndAlso e.X < dgvCol.ImageRight Then
+            If e.Button = System.Windows.Forms.MouseButtons.Left AndAlso e.X >= dgvCol.ImageLeft AndAlso e.X < dgvCol.ImageRight Then
                 ' The new state is the inverse of the clicked row. Every affected row gets this
                 ' same state, not its own inverse.
                 checked = CBool(Not GetValue(e.RowIndex))

@@ -62,8 +62,8 @@ Public Class clsDgvCommentCell
                     End If
                 Else
                     ' Non-empty comments use the shared plain colours so they read as real text.
-                    cellStyle.ForeColor = PlainTextForeground
-                    cellStyle.SelectionForeColor = SelectedTextForeground
+                    cellStyle.ForeColor = AddInSettings.PlainTextForeground
+                    cellStyle.SelectionForeColor = AddInSettings.SelectedTextForeground
                 End If
             End If
         End If

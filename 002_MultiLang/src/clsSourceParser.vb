@@ -84,7 +84,7 @@ Friend Class clsSourceParser
             mParserLanguage = Value
         End Set
     End Property
-    Default Public ReadOnly Property SubString(ByVal Index As Integer) As SubStringInfo
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As SubStringInfo
         Get
             Return mSubStrings(Index)
         End Get
@@ -150,7 +150,7 @@ Friend Class clsSourceParser
             mUsingList = mFile.UsingList
         End If
         Select Case mParserLanguage
-            Case enumProgrammingLanguage.VB, enumProgrammingLanguage.Cs
+            Case enumProgrammingLanguage.clVisualBasic, enumProgrammingLanguage.clCSharp
                 ' Only VB and C# take project-level imports; mMLProject must be set for them. The
                 ' imports let unqualified tokens resolve in CheckForNamedResource.
                 mProjectImports = mMLProject.ProjectImports
@@ -166,19 +166,19 @@ Friend Class clsSourceParser
             mNamespaceResMap = New Dictionary(Of String, Dictionary(Of String, clsResourceString))
         End If
         Select Case mParserLanguage
-            Case enumProgrammingLanguage.VB
+            Case enumProgrammingLanguage.clVisualBasic
 
                 Return ParseVB(CodeBuf)
 
-            Case enumProgrammingLanguage.Cs
+            Case enumProgrammingLanguage.clCSharp
 
                 Return ParseCs(CodeBuf)
 
-            Case enumProgrammingLanguage.Cpp
+            Case enumProgrammingLanguage.clCpp
 
                 Return ParseCpp(CodeBuf)
 
-            Case enumProgrammingLanguage.Javascript
+            Case enumProgrammingLanguage.clJavascript
 
                 Return ParseJavascript(CodeBuf)
 
@@ -228,9 +228,9 @@ Friend Class clsSourceParser
                 End While
                 'Add the MlHide string:
                 Select Case mParserLanguage
-                    Case enumProgrammingLanguage.VB
+                    Case enumProgrammingLanguage.clVisualBasic
                         ViewWrapper.Insert(epEOL, mMlHideStringVB)
-                    Case enumProgrammingLanguage.Cs, enumProgrammingLanguage.Cpp, enumProgrammingLanguage.Javascript
+                    Case enumProgrammingLanguage.clCSharp, enumProgrammingLanguage.clCpp, enumProgrammingLanguage.clJavascript
                         ViewWrapper.Insert(epEOL, mMlHideStringC)
                 End Select
             Else
@@ -241,10 +241,10 @@ Friend Class clsSourceParser
                 Dim epStart As EditPoint = TextDoc.CreateEditPoint()
                 epStart.MoveToLineAndOffset(mCommentStartLine, mCommentStartChar)
                 Select Case mParserLanguage
-                    Case enumProgrammingLanguage.VB
+                    Case enumProgrammingLanguage.clVisualBasic
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideStringVB, "", 0)
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideString, "", 0)
-                    Case enumProgrammingLanguage.Cs, enumProgrammingLanguage.Cpp, enumProgrammingLanguage.Javascript
+                    Case enumProgrammingLanguage.clCSharp, enumProgrammingLanguage.clCpp, enumProgrammingLanguage.clJavascript
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideStringC, "", 0)
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideString, "", 0)
                 End Select
@@ -295,19 +295,19 @@ Friend Class clsSourceParser
                 End While
                 'Add the MlHide string:
                 Select Case ScriptLanguage
-                    Case enumProgrammingLanguage.VB
+                    Case enumProgrammingLanguage.clVisualBasic
                         ViewWrapper.Insert(epEOL, mMlHideStringVB)
-                    Case enumProgrammingLanguage.Cs, enumProgrammingLanguage.Cpp, enumProgrammingLanguage.Javascript
+                    Case enumProgrammingLanguage.clCSharp, enumProgrammingLanguage.clCpp, enumProgrammingLanguage.clJavascript
                         ViewWrapper.Insert(epEOL, mMlHideStringC)
                 End Select
             Else
                 Dim epStart As EditPoint = TextDoc.CreateEditPoint()
                 epStart.MoveToLineAndOffset(mCommentStartLine, mCommentStartChar)
                 Select Case mParserLanguage
-                    Case enumProgrammingLanguage.VB
+                    Case enumProgrammingLanguage.clVisualBasic
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideStringVB, "", 0)
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideString, "", 0)
-                    Case enumProgrammingLanguage.Cs, enumProgrammingLanguage.Cpp, enumProgrammingLanguage.Javascript
+                    Case enumProgrammingLanguage.clCSharp, enumProgrammingLanguage.clCpp, enumProgrammingLanguage.clJavascript
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideStringC, "", 0)
                         ViewWrapper.ReplacePattern(epStart, epEOL, mMlHideString, "", 0)
                 End Select

@@ -1334,7 +1334,7 @@ Friend Class clsStandardExcel
 
                                 ' If no translation is found in the given language,
                                 ' and fallback is allowed, try the fallback language
-                                TranslationText = Language.FallbackLanguage(MLProject)
+                                TranslationText = Language.FallbackIetfTagInProject(MLProject)
 
                                 ' If a fallback language is defined, look for translation in
                                 ' fallback language. Otherwise, just use undefined text
@@ -1526,7 +1526,7 @@ Friend Class clsStandardExcel
 
                                 ' If no translation is found in the given language,
                                 ' and fallback is allowed, try the fallback language
-                                TranslationString = Language.FallbackLanguage(MLProject)
+                                TranslationString = Language.FallbackIetfTagInProject(MLProject)
 
                                 ' If a fallback language is defined, look for translation in
                                 ' fallback language. Otherwise, just use undefined text
@@ -1692,7 +1692,7 @@ Friend Class clsStandardExcel
 
                                 ' If no translation is found in the given language,
                                 ' and fallback is allowed, try the fallback language
-                                TranslationString = Language.FallbackLanguage(MLProject)
+                                TranslationString = Language.FallbackIetfTagInProject(MLProject)
 
                                 ' If a fallback language is defined, look for translation in
                                 ' fallback language. Otherwise, just use undefined text

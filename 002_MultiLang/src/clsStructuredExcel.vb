@@ -191,7 +191,7 @@ Friend Class clsStructuredExcel
 
         Try
 
-            res = Windows.Forms.DialogResult.OK
+            res = System.Windows.Forms.DialogResult.OK
 
             Log("Excel 3 worksheet export started")
 
@@ -201,7 +201,7 @@ Friend Class clsStructuredExcel
             UsedIDs = ListOfUsedIDs(MLProject)
 
             ' Get template file
-            If res = Windows.Forms.DialogResult.OK Then
+            If res = System.Windows.Forms.DialogResult.OK Then
                 Dim sExcelTemplate As String
                 sExcelTemplate = AddInSettings.ExcelTemplate
                 ' With no template, Book stays Nothing, so Finally neither saves nor closes a
@@ -618,7 +618,7 @@ Friend Class clsStructuredExcel
                 langSel = New typeSelectedLanguage
                 langSel.ExcelColumn = DestColumn
                 langSel.IetfTag = Language.IetfTag
-                langSel.FallbackIetfTag = Language.Fallback(MLProject)
+                langSel.FallbackIetfTag = Language.FallbackIetfTagInProject(MLProject)
                 lstSelect.Add(langSel)
 
                 MyCell = ControlsSheet.Cells(1, DestColumn)
@@ -884,7 +884,7 @@ Friend Class clsStructuredExcel
                 langSel = New typeSelectedLanguage
                 langSel.ExcelColumn = DestColumn
                 langSel.IetfTag = Language.IetfTag
-                langSel.FallbackIetfTag = Language.Fallback(MLProject)
+                langSel.FallbackIetfTag = Language.FallbackIetfTagInProject(MLProject)
                 lstSelect.Add(langSel)
 
                 MyCell = SourceSheet.Cells(1, DestColumn)

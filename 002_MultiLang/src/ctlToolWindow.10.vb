@@ -87,7 +87,7 @@ Partial Public Class ctlToolWindow
 			dlg = New frmSearch
 			Try
 				Result = dlg.ShowSearchDialog
-				If Result = Windows.Forms.DialogResult.OK Then
+				If Result = System.Windows.Forms.DialogResult.OK Then
 					' Next and Previous stay enabled or disabled as set here until the dialog is
 					' closed with OK again.
 					tsbSearchNext.Enabled = SearchInfo.Valid
@@ -208,7 +208,7 @@ Partial Public Class ctlToolWindow
 			frm = New frmCopy()
 			Try
 				res = frm.ShowCopyDialog(MLProject, Nothing, selectedText, stringID, fi)
-				If res = Windows.Forms.DialogResult.OK Then
+				If res = System.Windows.Forms.DialogResult.OK Then
 					DoCopyOperation()
 					' Resources are written back only after a copy the user confirmed.
 					StoreDirtyResources(MLProject, True)
@@ -490,7 +490,7 @@ Partial Public Class ctlToolWindow
 				If dlg IsNot Nothing Then dlg.Dispose()
 			End Try
 
-			If Result = Windows.Forms.DialogResult.OK Then
+			If Result = System.Windows.Forms.DialogResult.OK Then
 				' The dialog is already disposed here. Only the values it returned into the locals
 				' are used.
 				FilterInSourceCode(Text, Action, M, UseRegEx, SearchIn)
@@ -541,7 +541,7 @@ Partial Public Class ctlToolWindow
             dlg = New frmRemoveSupportAllProjects
             Try
                 res = dlg.RemoveSupport(Nothing)
-                If res = Windows.Forms.DialogResult.OK Then
+                If res = System.Windows.Forms.DialogResult.OK Then
                     ' Once support has been removed, all projects are closed and the project list
                     ' is reset to NoProject.
                     CloseAllProjects()
@@ -667,7 +667,7 @@ Partial Public Class ctlToolWindow
                 Result = dlg.GetOnlineTranslationLanguages(srlz, enumOnlineTranslator.otMicrosoft)
             End Using
 
-            If Result = Windows.Forms.DialogResult.OK Then
+            If Result = System.Windows.Forms.DialogResult.OK Then
 
                 For Each p As clsProject In ActiveProjects
                     Try
@@ -728,7 +728,7 @@ Partial Public Class ctlToolWindow
                 Result = dlg.GetOnlineTranslationLanguages(srlz, enumOnlineTranslator.otGoogle)
             End Using
 
-            If Result = Windows.Forms.DialogResult.OK Then
+            If Result = System.Windows.Forms.DialogResult.OK Then
 
                 For Each p As clsProject In ActiveProjects
                     Try

@@ -30,12 +30,6 @@ Partial Public Class ctlToolWindow
 
 #Region "Properties"
 
-    ''' <summary>
-    '''   Gets or sets the <see cref="ActionList"/> field.
-    ''' </summary>
-    ''' <value>Any value.</value>
-    ''' <returns>The value of the <see cref="ActionList"/> field.</returns>
-    Private Property ActionList() As clsActionList
 
 #End Region
 
@@ -46,7 +40,7 @@ Partial Public Class ctlToolWindow
             Using frm As New frmRemoveSupportAllProjects()
                 Dim Res As DialogResult
                 Res = frm.RemoveSupport(MenuCommandProject)
-                If Res = Windows.Forms.DialogResult.OK Then
+                If Res = System.Windows.Forms.DialogResult.OK Then
                     ' Only the one project, so need to update MlProjects and ActiveProjects, 
                     ' AddInInstance and the UI
                     ProjectClose(MenuCommandProject)
@@ -120,7 +114,7 @@ Partial Public Class ctlToolWindow
             Using frm As New frmMicrosoftTranslator()
                 Res = frm.GetOnlineTranslationLanguages(MenuCommandProject.Languages, enumOnlineTranslator.otMicrosoft)
             End Using
-            If Res = Windows.Forms.DialogResult.OK Then
+            If Res = System.Windows.Forms.DialogResult.OK Then
                 Try
                     ' Bulk mode stays on for the whole batch. Finally turns it off even if
                     ' translation or storing throws.
@@ -148,7 +142,7 @@ Partial Public Class ctlToolWindow
             Using frm As New frmMicrosoftTranslator()
                 Res = frm.GetOnlineTranslationLanguages(MenuCommandProject.Languages, enumOnlineTranslator.otGoogle)
             End Using
-            If Res = Windows.Forms.DialogResult.OK Then
+            If Res = System.Windows.Forms.DialogResult.OK Then
                 Try
                     ' Bulk mode stays on for the whole batch. Finally turns it off even if
                     ' translation or storing throws.
@@ -198,7 +192,7 @@ Partial Public Class ctlToolWindow
             " so there should be no need to use this function.",
             MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             ' Regeneration runs only if the user confirms with OK.
-            If Res = Windows.Forms.DialogResult.OK Then
+            If Res = System.Windows.Forms.DialogResult.OK Then
                 MenuCommandProject.GenerateSupportedCulturesList()
             End If
 

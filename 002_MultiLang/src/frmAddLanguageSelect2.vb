@@ -53,7 +53,7 @@ Friend Class frmAddLanguageSelect2
 
     Dim Ret As Boolean
 
-    Response = Windows.Forms.DialogResult.Cancel
+    Response = System.Windows.Forms.DialogResult.Cancel
     mMLProject = MLProject
     mXamlParser = XamlParser
     Ret = False
@@ -869,7 +869,7 @@ Friend Class frmAddLanguageSelect2
 
   Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
 
-    Response = Windows.Forms.DialogResult.Cancel
+    Response = System.Windows.Forms.DialogResult.Cancel
     Me.Close()
 
   End Sub
@@ -1640,9 +1640,9 @@ Friend Class frmAddLanguageSelect2
                                           MessageBoxButtons.YesNoCancel,
                                           MessageBoxIcon.Question,
                                           MessageBoxDefaultButton.Button1)
-        If Response = Windows.Forms.DialogResult.Yes Then
+        If Response = System.Windows.Forms.DialogResult.Yes Then
           Pit = Pits.AddFromFile(FullPath)
-        ElseIf Response = Windows.Forms.DialogResult.No Then
+        ElseIf Response = System.Windows.Forms.DialogResult.No Then
           System.IO.File.Delete(FullPath)
           Pit = Pits.AddFromTemplate(TemplName, LSCompName)
         End If

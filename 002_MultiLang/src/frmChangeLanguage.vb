@@ -23,7 +23,7 @@ Friend Class frmChangeLanguage
         Me.LangList.SelectedIetfTag = mci.CultureInfo.Name
 
         Dim Res As System.Windows.Forms.DialogResult = Me.ShowDialog
-        If Res = Windows.Forms.DialogResult.OK Then
+        If Res = System.Windows.Forms.DialogResult.OK Then
             ciNew = Me.LangList.SelectedMyCulture
             Dim ietfTagNew As String = ciNew.CultureInfo.Name
             Dim ietfTagOld As String = mci.CultureInfo.Name
@@ -61,7 +61,7 @@ Friend Class frmChangeLanguage
                                                             MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
                         ' Cancelling here only empties the list, so no project changes, yet the
                         ' method still returns OK and ciNew stays set.
-                        If ResMsg <> Windows.Forms.DialogResult.OK Then
+                        If ResMsg <> System.Windows.Forms.DialogResult.OK Then
                             projOldLang.Clear()
                         End If
                     End If
@@ -99,7 +99,7 @@ Friend Class frmChangeLanguage
     End Function
 
     Private Sub LangList_DoubleClick(sender As ctlLanguageList2, e As System.EventArgs) Handles LangList.DoubleClick
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 

@@ -56,7 +56,7 @@ Public Class frmCleanup
       ' has that InternalName. The list is rebuilt each time this step is entered, so renames and
       ' removals made earlier in the wizard are reflected.
       MissingComponents = New BindingList(Of clsProjectAndComponent)
-      For Each Project As clsProject In ActiveProjects()
+      For Each Project As clsProject In ActiveProjects
         Dim ProjectInfo As IProjectInfo = Project.ProjectInfo
 
         Dim ExistingComponents As ICollection(Of String) = ProjectInfo.Components()
@@ -78,7 +78,7 @@ Public Class frmCleanup
       mSelectedProject = Nothing
     ElseIf WizPageCurrent Is stepControls Then
       MissingControls = New BindingList(Of clsProjectAndComponent)
-      For Each Project As clsProject In ActiveProjects()
+      For Each Project As clsProject In ActiveProjects
         Dim ProjectInfo As IProjectInfo = Project.ProjectInfo
 
         Dim ExistingComponents As New List(Of String)

@@ -25,7 +25,7 @@ Friend Class frmConcurrentUsers
         lblLicensedUser.Text = ml_string(297, "Licensed to ") & mLicensedOwner
         ' Only a count of exactly 1 takes the singular, so 1 gives "1 license" and 0 or 3 give "0
         ' licenses" or "3 licenses".
-        lblLicenseCount.Text = CStr(mLicenseCount) & IIf(Of String)(mLicenseCount = 1, ml_string(298, " license"), ml_string(881, " licenses"))
+        lblLicenseCount.Text = CStr(mLicenseCount) & If(mLicenseCount = 1, ml_string(298, " license"), ml_string(881, " licenses"))
 
         ' Grid columns bind by name to HostName, IpAddress, LogOnDate and LogOnTime.
         dgvUsers.DataSource = LoggedOnUsers

@@ -145,7 +145,7 @@ Friend Class frmCopy
 
         ' On Cancel, CopyInfo keeps its previous values.
         Res = ShowDialog()
-        If Res = Windows.Forms.DialogResult.OK Then
+        If Res = System.Windows.Forms.DialogResult.OK Then
             If rbFromCurrent.Checked = True Then
                 CopyInfo.SourceSelect = enumCopySelect.ctCurrentText
             Else

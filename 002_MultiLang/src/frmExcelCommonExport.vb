@@ -222,7 +222,7 @@ Friend Class frmExcelCommonExport
         If Success Then
             ' Only a successful export closes the dialog. After a failure the user can adjust the
             ' options and try again.
-            DialogResult = Windows.Forms.DialogResult.OK
+            DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Hide()
         End If
 

@@ -117,7 +117,7 @@ Friend Class frmExportToResXAllProjects
             ByRef ScanResourceNames As Boolean, _
             ByRef CleanUpResourceStrings As Boolean _
             ) _
-            As Windows.Forms.DialogResult
+            As System.Windows.Forms.DialogResult
 
         Dim ThisProject As clsProject
         Dim ThisComponent As clsFormOrControl

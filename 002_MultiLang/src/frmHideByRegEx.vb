@@ -30,7 +30,7 @@ Friend Class frmHideByRegEx
 
         Dim Key As RegistryKey
 
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
         ' CreateSubKey opens or creates the key, so on first use every GetValue returns its
         ' default.
         Key = Registry.CurrentUser.CreateSubKey(AddInSettings.RegKeySettings)
@@ -61,7 +61,7 @@ Friend Class frmHideByRegEx
         ' whether the most recent expression has anchors.
         LoadStrings()
         ShowFilterDialog = ShowDialog()
-        If ShowFilterDialog = Windows.Forms.DialogResult.OK Then
+        If ShowFilterDialog = System.Windows.Forms.DialogResult.OK Then
             ' Get settings
             If chkFullString.Checked Then
                 RegExString = FullStringRegEx(cboRegEx.Text)

@@ -25,7 +25,7 @@ Friend Class frmImportLocalization
 
         mMLProject = MLProject
         ' Stays Cancel unless the import finishes. Only btImport_Click sets OK.
-        Response = Windows.Forms.DialogResult.Cancel
+        Response = System.Windows.Forms.DialogResult.Cancel
 
         Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey(AddInSettings.RegKeySettings)
         chkCaseSensitive.Checked = CBool(rk.GetValue("ImportCaseSensitive", False))
@@ -411,7 +411,7 @@ Friend Class frmImportLocalization
             ImportCultureResxFiles(mMLProject.Project.ProjectItems, rxResxCultures, Cancelled)
 
             'Show success
-            Response = Windows.Forms.DialogResult.OK
+            Response = System.Windows.Forms.DialogResult.OK
             Close()
         Catch ex As Exception
 

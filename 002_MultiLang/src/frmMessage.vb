@@ -31,7 +31,7 @@ Friend Class frmMessage
             Case MessageBoxButtons.OK
                 Me.Button1.Visible = True
                 Me.Button1.Text = ml_string(40, "OK") 'OK
-                Me.Button1.DialogResult = Windows.Forms.DialogResult.OK
+                Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Button2.Visible = False
                 Me.Button3.Visible = False
                 Me.AcceptButton = Me.Button1
@@ -40,55 +40,55 @@ Friend Class frmMessage
             Case MessageBoxButtons.OKCancel
                 Me.Button1.Visible = True
                 Me.Button1.Text = ml_string(40, "OK")
-                Me.Button1.DialogResult = Windows.Forms.DialogResult.OK
+                Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Button2.Visible = True
                 Me.Button2.Text = ml_string(43, "Cancel") 'Cancel
-                Me.Button2.DialogResult = Windows.Forms.DialogResult.Cancel
+                Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 Me.Button3.Visible = False
                 Me.AcceptButton = Me.Button1
                 Me.CancelButton = Me.Button2
             Case MessageBoxButtons.RetryCancel
                 Me.Button1.Visible = True
                 Me.Button1.Text = ml_string(344, "Retry") 'Retry
-                Me.Button1.DialogResult = Windows.Forms.DialogResult.Retry
+                Me.Button1.DialogResult = System.Windows.Forms.DialogResult.Retry
                 Me.Button2.Visible = True
                 Me.Button2.Text = ml_string(43, "Cancel")
-                Me.Button2.DialogResult = Windows.Forms.DialogResult.Cancel
+                Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 Me.Button3.Visible = False
                 Me.AcceptButton = Me.Button1
                 Me.CancelButton = Me.Button2
             Case MessageBoxButtons.YesNo
                 Me.Button1.Visible = True
                 Me.Button1.Text = ml_string(145, "Yes") 'Yes
-                Me.Button1.DialogResult = Windows.Forms.DialogResult.Yes
+                Me.Button1.DialogResult = System.Windows.Forms.DialogResult.Yes
                 Me.Button2.Visible = True
                 Me.Button2.Text = ml_string(146, "No") 'No
-                Me.Button2.DialogResult = Windows.Forms.DialogResult.No
+                Me.Button2.DialogResult = System.Windows.Forms.DialogResult.No
                 Me.Button3.Visible = False
                 Me.AcceptButton = Me.Button1
                 Me.CancelButton = Me.Button2
             Case MessageBoxButtons.YesNoCancel
                 Me.Button1.Visible = True
                 Me.Button1.Text = ml_string(145, "Yes")
-                Me.Button1.DialogResult = Windows.Forms.DialogResult.Yes
+                Me.Button1.DialogResult = System.Windows.Forms.DialogResult.Yes
                 Me.Button2.Visible = True
                 Me.Button2.Text = ml_string(146, "No")
-                Me.Button2.DialogResult = Windows.Forms.DialogResult.No
+                Me.Button2.DialogResult = System.Windows.Forms.DialogResult.No
                 Me.Button3.Visible = True
                 Me.Button3.Text = ml_string(43, "Cancel")
-                Me.Button3.DialogResult = Windows.Forms.DialogResult.Cancel
+                Me.Button3.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 Me.AcceptButton = Me.Button1
                 Me.CancelButton = Me.Button3
             Case MessageBoxButtons.AbortRetryIgnore
                 Me.Button1.Visible = True
                 Me.Button1.Text = ml_string(345, "Abort")
-                Me.Button1.DialogResult = Windows.Forms.DialogResult.Abort
+                Me.Button1.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Me.Button2.Visible = True
                 Me.Button2.Text = ml_string(344, "Retry")
-                Me.Button2.DialogResult = Windows.Forms.DialogResult.Retry
+                Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Retry
                 Me.Button3.Visible = True
                 Me.Button3.Text = ml_string(346, "Ignore")
-                Me.Button3.DialogResult = Windows.Forms.DialogResult.Ignore
+                Me.Button3.DialogResult = System.Windows.Forms.DialogResult.Ignore
                 Me.AcceptButton = Me.Button2
                 ' Esc returns Abort; the Retry default set here is overwritten by the
                 ' DefaultButton step below.

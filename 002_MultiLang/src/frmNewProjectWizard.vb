@@ -6,7 +6,7 @@ Friend Class frmNewProjectWizard
     ''' on Finish.
     ''' </summary>
     Public Function ShowLangDialog(ByVal MLProject As MultiLang.clsProject, ByRef ciSelected As System.Globalization.CultureInfo) As System.Windows.Forms.DialogResult
-        Response = Windows.Forms.DialogResult.Cancel
+        Response = System.Windows.Forms.DialogResult.Cancel
         ' The add-in's default original language replaces the designer's preset tag.
         LangList.SelectedIetfTag = AddInSettings.DefaultOriginalLanguage.IetfLanguageTag
 
@@ -19,9 +19,9 @@ Friend Class frmNewProjectWizard
             MLProject.UseNamedResources = True
         Else
             Select Case MLProject.ProgrammingLanguage
-                Case MultiLang.enumProgrammingLanguage.VbNet
+                Case MultiLang.enumProgrammingLanguage.clVisualBasic
                     tcCodeExamples.SelectedTab = tpVB
-                Case MultiLang.enumProgrammingLanguage.CSharp
+                Case MultiLang.enumProgrammingLanguage.clCSharp
                     tcCodeExamples.SelectedTab = tpCSharp
                 Case Else
                     ' Languages other than VB and C# get no step and no named resources, also set
@@ -66,7 +66,7 @@ Friend Class frmNewProjectWizard
         ' A Finish without a selected culture counts as Cancel, so nothing below is written to the
         ' project.
         If Response = System.Windows.Forms.DialogResult.OK AndAlso LangList.SelectedMyCulture Is Nothing Then
-            Response = Windows.Forms.DialogResult.Cancel
+            Response = System.Windows.Forms.DialogResult.Cancel
         End If
 
         If Response = System.Windows.Forms.DialogResult.OK Then
@@ -75,7 +75,7 @@ Friend Class frmNewProjectWizard
 
             If Not MLProject.WindowsStoreApp Then
                 Select Case MLProject.ProgrammingLanguage
-                    Case MultiLang.enumProgrammingLanguage.VbNet, MultiLang.enumProgrammingLanguage.CSharp
+                    Case MultiLang.enumProgrammingLanguage.clVisualBasic, MultiLang.enumProgrammingLanguage.clCSharp
                         ' The C# and VB buttons mirror each other, so the C# button holds the
                         ' choice for both languages.
                         MLProject.UseNamedResources = optUseNamedResources_CS.Checked
@@ -133,7 +133,7 @@ Friend Class frmNewProjectWizard
     End Sub
 
     Private Sub Wiz_CancelButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Wiz.CancelButtonClick
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
     End Sub
 
@@ -141,7 +141,7 @@ Friend Class frmNewProjectWizard
     ''' The DialogResult set here is what ShowDialog returns to ShowLangDialog.
     ''' </summary>
     Private Sub Wiz_FinishButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Wiz.FinishButtonClick
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
 #End Region

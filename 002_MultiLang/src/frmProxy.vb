@@ -12,8 +12,8 @@ Public Class frmProxy
         MicrosoftTranslatorError = ShowDialog()
 
         ' If OK or RETRY, then update and save settings
-        If MicrosoftTranslatorError = Windows.Forms.DialogResult.Retry Or _
-        MicrosoftTranslatorError = Windows.Forms.DialogResult.OK Then
+        If MicrosoftTranslatorError = System.Windows.Forms.DialogResult.Retry Or _
+        MicrosoftTranslatorError = System.Windows.Forms.DialogResult.OK Then
             ' Settings are written back only on Retry or OK. Ignore or closing the dialog leaves
             ' them unchanged. The address is saved as typed, even when the proxy box is unchecked.
             AddInSettings.UseMicrosoftTranslator = cbUseMicrosoftTranslator.Checked

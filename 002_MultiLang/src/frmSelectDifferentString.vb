@@ -77,7 +77,7 @@ Friend Class frmSelectDifferentString
         Else
             ' With no current row, for example an empty list, the result is forced to Cancel and
             ' NewStringID is left unchanged.
-            rc = Windows.Forms.DialogResult.Cancel
+            rc = System.Windows.Forms.DialogResult.Cancel
         End If
         Return rc
     End Function
@@ -115,7 +115,7 @@ Friend Class frmSelectDifferentString
             ' RowIndex is -1 for header cells, so double-clicking a header to sort does not close
             ' the dialog.
             If e.RowIndex >= 0 AndAlso dgvStrings.CurrentRow IsNot Nothing Then
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Hide()
             End If
         Catch ex As Exception

@@ -33,7 +33,7 @@ Partial Class frmTranslationMemory
                                           ByRef Status As ITranslation.enumTranslationStatus _
                                           ) As System.Windows.Forms.DialogResult
 
-        Response = Windows.Forms.DialogResult.Cancel
+        Response = System.Windows.Forms.DialogResult.Cancel
 
         mMlProject = MLProject
         mOriginal = OriginalCulture
@@ -440,9 +440,7 @@ Partial Class frmTranslationMemory
             If MicrosoftTranslatorReallyAvailable(mMlProject) _
                AndAlso mNew.MicrosoftTranslatorSupport Then
 
-                Dim binding As New ServiceModel.BasicHttpBinding(ServiceModel.BasicHttpSecurityMode.Transport)
-                Dim epa As New ServiceModel.EndpointAddress("https://api.microsofttranslator.com/V2/soap.svc")
-                Dim client As New TranslatorService.LanguageServiceClient(binding, epa)
+                Dim client As TranslatorService.LanguageServiceClient = MicrosoftTranslatorClient()
                 Dim token As AdmAccessToken
 
                 token = DirectCast(MTAccess.AccessToken, AdmAccessToken)
@@ -527,13 +525,13 @@ Partial Class frmTranslationMemory
             If GoogleTranslatorReallyAvailable(mMlProject) _
                AndAlso mNew.GoogleTranslatorSupport Then
 
-                Dim translt As New Google.Apis.Translate.v2.TranslateService
+                Dim translt As Google.Apis.Translate.v2.TranslateService
                 Dim Translation As String
 
                 If AddInSettings.GoogleApiKey.Length = 0 Then
                     Using f As New frmGoogleTranslateApiKey
                         Dim ApiResponse As DialogResult = f.ShowGoogleApiInfo
-                        If ApiResponse = Windows.Forms.DialogResult.Cancel _
+                        If ApiResponse = System.Windows.Forms.DialogResult.Cancel _
                            Then Exit Sub
 
                         ' when user has done something we try again
@@ -542,9 +540,9 @@ Partial Class frmTranslationMemory
 
                 ' now if ApiKey is empty we use our own
                 If AddInSettings.GoogleApiKey.Length > 0 Then
-                    translt.Key = AddInSettings.GoogleApiKey
+                    translt = GoogleTranslateService(AddInSettings.GoogleApiKey)
                 Else
-                    translt.Key = "YOUR_GOOGLE_API_KEY"
+                    translt = GoogleTranslateService("YOUR_GOOGLE_API_KEY")
                 End If
 
                 Dim TextToTranslate As String
@@ -558,8 +556,8 @@ Partial Class frmTranslationMemory
 
                 Dim l As Google.Apis.Translate.v2.TranslationsResource.ListRequest = translt.Translations.List(TextToTranslate, mNew.GoogleTranslatorIetfTag)
                 l.Source = mOriginal.GoogleTranslatorIetfTag
-                l.Format = Google.Apis.Translate.v2.TranslationsResource.Format.Text
-                Dim TransResponse As Google.Apis.Translate.v2.Data.TranslationsListResponse = l.Fetch()
+                l.Format = Google.Apis.Translate.v2.TranslationsResource.ListRequest.FormatEnum.Text
+                Dim TransResponse As Google.Apis.Translate.v2.Data.TranslationsListResponse = l.Execute()
 
                 Translation = TransResponse.Translations(0).TranslatedText
 

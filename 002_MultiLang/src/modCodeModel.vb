@@ -249,14 +249,14 @@ Module modCodeModel
     UpdateControlsMode = AddInSettings.UpdateControlsMode
 
     ' The mode setting is overridden per project. Web and alternative-support projects always use
-    ' ExplicitGlobal. WPF projects use ExplicitGlobal when WpfSupportMode is None or AddToVb.
+    ' ExplicitGlobal. WPF projects use ExplicitGlobal when WpfSupportMode is GlobalResources.
     ' Other WPF support modes keep the setting, except that ImplicitLocal is turned into
     ' ExplicitLocal.
     If Pro.WebProject Then
       UpdateControlsMode = clsAddInSettings.enumUpdateControlsMode.ExplicitGlobal
     ElseIf Pro.WPFProject Then
       Select Case AddInSettings.WpfSupportMode
-        Case clsAddInSettings.enumWpfSupportMode.None, clsAddInSettings.enumWpfSupportMode.AddToVb
+        Case clsAddInSettings.enumWpfSupportMode.GlobalResources
           UpdateControlsMode = clsAddInSettings.enumUpdateControlsMode.ExplicitGlobal
         Case Else
           If UpdateControlsMode = clsAddInSettings.enumUpdateControlsMode.ImplicitLocal Then
@@ -404,7 +404,7 @@ Module modCodeModel
 
       ' If the component is missing from the controls tree, the function is still written with its
       ' header, optional resources line and footer, but with an empty body.
-      Dim ControlNode As clsGridTreeNode = FindComponentNodeInControlsTree(Pro, InternalPath)
+      Dim ControlNode As clsLanguageGridRow = FindComponentNodeInControlsTree(Pro, InternalPath)
       If ControlNode IsNot Nothing Then
 
         ' This records the part of each resource name before its first dot. In ImplicitLocal mode

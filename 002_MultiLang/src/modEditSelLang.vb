@@ -103,20 +103,20 @@ Module modEditSelLang
 
                     If InComment Then
                         Select Case MLProject.ProgrammingLanguage
-                            Case enumProgrammingLanguage.VisualBasic
+                            Case enumProgrammingLanguage.clVisualBasic
                                 required = "#if false then"
-                            Case enumProgrammingLanguage.CSharp
+                            Case enumProgrammingLanguage.clCSharp
                                 required = "#if false"
-                            Case enumProgrammingLanguage.CPP
+                            Case enumProgrammingLanguage.clCpp
                                 required = "#if 0"
                         End Select
                     Else
                         Select Case MLProject.ProgrammingLanguage
-                            Case enumProgrammingLanguage.VisualBasic
+                            Case enumProgrammingLanguage.clVisualBasic
                                 required = "#if true then"
-                            Case enumProgrammingLanguage.CSharp
+                            Case enumProgrammingLanguage.clCSharp
                                 required = "#if true"
-                            Case enumProgrammingLanguage.CPP
+                            Case enumProgrammingLanguage.clCpp
                                 required = "#if 1"
                         End Select
                     End If

@@ -22,7 +22,7 @@ Friend Sub OpenGlobalDatabaseConnection()
         Ok = False
         Select Case AddInSettings.GlobalDBConnectionMode
 
-            Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_AccessFile
+            Case clsAddInSettings.enumGbdConnectionMode.Access
 
                 ConnectionShort = AddInSettings.GlobalDBAccessFileName
                 If ConnectionShort.Length = 0 Then
@@ -39,7 +39,7 @@ Friend Sub OpenGlobalDatabaseConnection()
                     ConnectionString = MakeAccessConnectionString(ConnectionShort)
                 End If
 
-            Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_ConnectString
+            Case clsAddInSettings.enumGbdConnectionMode.ConnectionString
 
                 ConnectionString = AddInSettings.GlobalDBConnectString
                 If ConnectionString.Length > 0 Then
@@ -50,7 +50,7 @@ Friend Sub OpenGlobalDatabaseConnection()
                         MLString.ml_string(957, "The connection string is empty."), MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
                 End If
 
-            Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_SQLCompactFile
+            Case clsAddInSettings.enumGbdConnectionMode.SQLServerCompact
 
                 ConnectionShort = AddInSettings.GlobalDBSQLCompactFileName
                 If ConnectionShort.Length = 0 Then
@@ -79,13 +79,13 @@ Friend Sub OpenGlobalDatabaseConnection()
             If gdb Is Nothing Then
                 Select Case AddInSettings.GlobalDBConnectionMode
 
-                    Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_AccessFile, _
-                         clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_ConnectString
+                    Case clsAddInSettings.enumGbdConnectionMode.Access, _
+                         clsAddInSettings.enumGbdConnectionMode.ConnectionString
 
                         gdb = New GlobalDatabase
                         gdb.Open(ConnectionString)
 
-                    Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_SQLCompactFile
+                    Case clsAddInSettings.enumGbdConnectionMode.SQLServerCompact
 
                         gdb = New GdbSqlCompact
                         gdb.Open(ConnectionString)
@@ -95,7 +95,7 @@ Friend Sub OpenGlobalDatabaseConnection()
                 If Not (Not gdb Is Nothing AndAlso gdb.State = ConnectionState.Open) Then
                     gdb = Nothing
                     Select Case AddInSettings.GlobalDBConnectionMode
-                        Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_AccessFile
+                        Case clsAddInSettings.enumGbdConnectionMode.Access
                             clsMessage.ShowMessage(MLString.ml_string(962, "Failed to open global database.") + _
                                                       vbCrLf + _
                                                       MLString.ml_string(960, "Database is configured to use the Access database file:") + _
@@ -105,14 +105,14 @@ Friend Sub OpenGlobalDatabaseConnection()
                                                       ConnectionString, _
                                                       MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1 _
                                                       )
-                        Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_ConnectString
+                        Case clsAddInSettings.enumGbdConnectionMode.ConnectionString
                             clsMessage.ShowMessage(MLString.ml_string(962, "Failed to open global database.") + _
                                                       vbCrLf + _
                                                       MLString.ml_string(963, "Database is configured to use the connection string:") + vbCrLf + _
                                                       ConnectionString, _
                                                       MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1 _
                                                       )
-                        Case clsAddInSettings.enumGbdConnectionMode.GlobalDBConnectionMode_SQLCompactFile
+                        Case clsAddInSettings.enumGbdConnectionMode.SQLServerCompact
                             clsMessage.ShowMessage(MLString.ml_string(962, "Failed to open global database.") + _
                                                       vbCrLf + _
                                                       MLString.ml_string(1249, "Database is configured to use the SQL Server Compact file:") + _

@@ -227,38 +227,38 @@ Module modNewGridsUtil
     Friend Function GetNodesForCopyOperation() As Generic.List(Of clsLanguageGridRow)
         Dim FoundNodes As New Generic.List(Of clsLanguageGridRow)
         Select Case CopyInfo.Scope1
-            Case enumCopyScope.csCurrentNode
+            Case enumCopyScope.csSingleText
                 'one node (the current node)
                 FoundNodes.Add(CopyInfo.CurrentNode)
-            Case enumCopyScope.csCurrentComponent
+            Case enumCopyScope.csComponent
                 Select Case CopyInfo.Scope2
-                    Case enumCopyScope.csControlsGrid
+                    Case enumSearchMode.smControls
                         'the current component in the controls grid
                         GetEnabledNodesForComponentInControlsTree(CopyInfo.MLProject, CopyInfo.ComponentName, FoundNodes)
-                    Case enumCopyScope.csSourceGrid
+                    Case enumSearchMode.smSourceCode
                         'the current component in the source grid
                         GetEnabledNodesForComponentInSourceTree(CopyInfo.MLProject, CopyInfo.ComponentName, FoundNodes)
-                    Case enumCopyScope.csResourcesGrid
+                    Case enumSearchMode.smAdditionalResources
                         'the current component in the resources grid
                         GetEnabledNodesForComponentInResourcesTree(CopyInfo.MLProject, CopyInfo.ComponentName, FoundNodes)
-                    Case enumCopyScope.csAllGrids
+                    Case enumSearchMode.smAll
                         'the current component in all grids
                         GetEnabledNodesForComponentInControlsTree(CopyInfo.MLProject, CopyInfo.ComponentName, FoundNodes)
                         GetEnabledNodesForComponentInSourceTree(CopyInfo.MLProject, CopyInfo.ComponentName, FoundNodes)
                         GetEnabledNodesForComponentInResourcesTree(CopyInfo.MLProject, CopyInfo.ComponentName, FoundNodes)
                 End Select
-            Case enumCopyScope.csCurrentProject
+            Case enumCopyScope.csProject
                 Select Case CopyInfo.Scope2
-                    Case enumCopyScope.csControlsGrid
+                    Case enumSearchMode.smControls
                         'the current project in the controls grid
                         GetEnabledNodes(CopyInfo.MLProject.RootNodeControls, FoundNodes)
-                    Case enumCopyScope.csSourceGrid
+                    Case enumSearchMode.smSourceCode
                         'the current project in the source code grid
                         GetEnabledNodes(CopyInfo.MLProject.RootNodeSource, FoundNodes)
-                    Case enumCopyScope.csResourcesGrid
+                    Case enumSearchMode.smAdditionalResources
                         'the current project in the resources grid
                         GetEnabledNodes(CopyInfo.MLProject.RootNodeResources, FoundNodes)
-                    Case enumCopyScope.csAllGrids
+                    Case enumSearchMode.smAll
                         'the current project in all grids
                         GetEnabledNodes(CopyInfo.MLProject.RootNodeControls, FoundNodes)
                         GetEnabledNodes(CopyInfo.MLProject.RootNodeSource, FoundNodes)
@@ -266,16 +266,16 @@ Module modNewGridsUtil
                 End Select
             Case enumCopyScope.csAllProjects
                 Select Case CopyInfo.Scope2
-                    Case enumCopyScope.csControlsGrid
+                    Case enumSearchMode.smControls
                         'all projects in the controls grid
                         GetEnabledNodes(tgvControlsGlobal.Nodes, FoundNodes)
-                    Case enumCopyScope.csSourceGrid
+                    Case enumSearchMode.smSourceCode
                         'all projects in the source code grid
                         GetEnabledNodes(tgvSourceGlobal.Nodes, FoundNodes)
-                    Case enumCopyScope.csResourcesGrid
+                    Case enumSearchMode.smAdditionalResources
                         'all projects in the resources grid
                         GetEnabledNodes(tgvResourcesGlobal.Nodes, FoundNodes)
-                    Case enumCopyScope.csAllGrids
+                    Case enumSearchMode.smAll
                         'all projects in all grids
                         GetEnabledNodes(tgvControlsGlobal.Nodes, FoundNodes)
                         GetEnabledNodes(tgvSourceGlobal.Nodes, FoundNodes)

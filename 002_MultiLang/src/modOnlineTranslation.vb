@@ -99,4 +99,90 @@ Module modOnlineTranslation
 
 #End Region
 
+#Region "Translation services"
+
+    ' The add-in's own Microsoft translator account; its values are not part of the source.
+    Private Const MicrosoftTranslatorClientId As String = "YOUR_CLIENT_ID"
+    Private Const MicrosoftTranslatorClientSecret As String = "YOUR_CLIENT_SECRET"
+
+    ''' <summary>
+    ''' Client of the Microsoft translator at the address of the setting MicrosoftTranslatorSoapUri:
+    ''' transport security for https, none for a plain http address.
+    ''' </summary>
+    Friend Function MicrosoftTranslatorClient() As TranslatorService.LanguageServiceClient
+        Dim epa As New ServiceModel.EndpointAddress(My.Settings.MicrosoftTranslatorSoapUri)
+        Dim binding As New ServiceModel.BasicHttpBinding(If(epa.Uri.Scheme = Uri.UriSchemeHttps, ServiceModel.BasicHttpSecurityMode.Transport, ServiceModel.BasicHttpSecurityMode.None))
+        Return New TranslatorService.LanguageServiceClient(binding, epa)
+    End Function
+
+    ''' <summary>
+    ''' Makes one call of Client with the bearer token of MTAccess in the Authorization header
+    ''' (MTAccess renews the token shortly before it expires).
+    ''' </summary>
+    Friend Function MicrosoftTranslatorCall(Of T)(ByVal Client As TranslatorService.LanguageServiceClient, ByVal Operation As Func(Of TranslatorService.LanguageServiceClient, T)) As T
+        Dim token As AdmAccessToken = DirectCast(MTAccess.AccessToken, AdmAccessToken)
+        Dim requestProperty As New ServiceModel.Channels.HttpRequestMessageProperty()
+        requestProperty.Method = "POST"
+        requestProperty.Headers.Add("Authorization", "Bearer " + token.access_token)
+        Using newScope As New ServiceModel.OperationContextScope(Client.InnerChannel)
+            ServiceModel.OperationContext.Current.OutgoingMessageProperties(ServiceModel.Channels.HttpRequestMessageProperty.Name) = requestProperty
+            Return Operation(Client)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Availability test of the Microsoft translator. MTAccess, the token source of every later
+    ''' call, is created here on first use. Returns the language tags the service translates.
+    ''' </summary>
+    Friend Function TestMicrosoftTranslator() As String()
+        If MTAccess Is Nothing Then MTAccess = New AdmAuthentication(MicrosoftTranslatorClientId, MicrosoftTranslatorClientSecret)
+        Dim client As TranslatorService.LanguageServiceClient = MicrosoftTranslatorClient()
+        Try
+            Return MicrosoftTranslatorCall(client, Function(c) c.GetLanguagesForTranslate(""))
+        Finally
+            client.Abort()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Google translator at the address of the setting GoogleTranslateBaseUri; ApiKey goes with
+    ''' every request.
+    ''' </summary>
+    Friend Function GoogleTranslateService(ByVal ApiKey As String) As Google.Apis.Translate.v2.TranslateService
+        Return New Google.Apis.Translate.v2.TranslateService(New Google.Apis.Services.BaseClientService.Initializer With {.ApiKey = ApiKey, .BaseUri = My.Settings.GoogleTranslateBaseUri})
+    End Function
+
+    ''' <summary>The user's Google API key, else the add-in's own.</summary>
+    Friend Function GoogleApiKeyOrOwn() As String
+        Return If(String.IsNullOrEmpty(AddInSettings.GoogleApiKey), "YOUR_GOOGLE_API_KEY", AddInSettings.GoogleApiKey)
+    End Function
+
+    ''' <summary>Availability test of the Google translator: the languages it translates.</summary>
+    Friend Function TestGoogleTranslator() As IList(Of Google.Apis.Translate.v2.Data.LanguagesResource)
+        Return GoogleTranslateService(GoogleApiKeyOrOwn()).Languages.List().Execute().Languages
+    End Function
+
+    ''' <summary>
+    ''' The translator status that a failed call tells: the service refused the credentials
+    ''' (HTTP 400, 401 or 403), could not be reached, or failed otherwise.
+    ''' </summary>
+    Friend Function OnlineTranslationErrorStatus(ByVal Ex As Exception) As enumMtStatus
+        Do While Ex IsNot Nothing
+            Dim HttpStatus As Integer = 0
+            If TypeOf Ex Is ServiceModel.Security.MessageSecurityException Then Return enumMtStatus.mtAccessDenied
+            If TypeOf Ex Is ServiceModel.EndpointNotFoundException OrElse TypeOf Ex Is Net.Sockets.SocketException Then Return enumMtStatus.mtNoConnection
+            If TypeOf Ex Is Google.GoogleApiException Then HttpStatus = DirectCast(Ex, Google.GoogleApiException).HttpStatusCode
+            If TypeOf Ex Is Net.WebException Then
+                Dim Response As Net.HttpWebResponse = TryCast(DirectCast(Ex, Net.WebException).Response, Net.HttpWebResponse)
+                If Response Is Nothing Then Return enumMtStatus.mtNoConnection
+                HttpStatus = Response.StatusCode
+            End If
+            If HttpStatus = 400 OrElse HttpStatus = 401 OrElse HttpStatus = 403 Then Return enumMtStatus.mtAccessDenied
+            Ex = Ex.InnerException
+        Loop
+        Return enumMtStatus.mtError
+    End Function
+
+#End Region
+
 End Module

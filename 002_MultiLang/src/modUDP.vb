@@ -55,7 +55,7 @@ Module modUDP
                 m_GroupAddress = IPAddress.Parse("224.0.0.1")
                 m_Client.JoinMulticastGroup(m_GroupAddress)
                 m_RemoteEP = New IPEndPoint(m_GroupAddress, m_Port)
-                Dim t As Thread = New Thread(AddressOf ListenerThreadMain)
+                Dim t As System.Threading.Thread = New System.Threading.Thread(AddressOf ListenerThreadMain)
                 t.Start()
             End If
 
@@ -148,7 +148,7 @@ Module modUDP
 
         Try
             If LoggedOnUsers.Count > mLicenseCount Then
-                Call clsMessage.ShowMessage(MLString.ml_string(349, "You have ") & mLicenseCount & IIf(mLicenseCount = 1, MLString.ml_string(298, " license"), MLString.ml_string(881, " licenses")) & MLString.ml_string(350, " for the Multi-Language Add-In.") + vbCrLf + String.Format(MLString.ml_string(883, "{0} concurrent users have been detected."), LoggedOnUsers.Count), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                Call clsMessage.ShowMessage(MLString.ml_string(349, "You have ") & mLicenseCount & If(mLicenseCount = 1, MLString.ml_string(298, " license"), MLString.ml_string(881, " licenses")) & MLString.ml_string(350, " for the Multi-Language Add-In.") + vbCrLf + String.Format(MLString.ml_string(883, "{0} concurrent users have been detected."), LoggedOnUsers.Count), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 IsLicensed = False
             End If
 
