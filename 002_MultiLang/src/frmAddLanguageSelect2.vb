@@ -968,14 +968,14 @@ Friend Class frmAddLanguageSelect2
                     ' in both files by the project's RootNamespace.
                     Using Wrap As New TextViewWrapper(Pit, False)
                       With Wrap.TextDoc
-                        .ReplacePattern("MultiLang~{\:\:ml}", ns, 8)
+                        .ReplacePattern("MultiLang~{\:\:ml}", ns, 8, Nothing)
                       End With
                       Wrap.SaveConditional()
                     End Using
 
                     Using WrapH As New TextViewWrapper(PitH, False)
                       With WrapH.TextDoc
-                        .ReplacePattern("MultiLang~{\:\:ml}", ns, 8)
+                        .ReplacePattern("MultiLang~{\:\:ml}", ns, 8, Nothing)
                       End With
                       WrapH.SaveConditional()
                     End Using
