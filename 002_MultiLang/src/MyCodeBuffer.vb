@@ -7,7 +7,8 @@ Imports System.Text.RegularExpressions
 ''' character offset on that line (EditPoint.LineCharOffset), so they can be handed to
 ''' MoveToLineAndOffset. BufferOffset is the 0-based index into the text held here.
 ''' A line break (CR, LF or CR LF) is never passed by the skip and search calls that stay on a line;
-''' the cursor stops on it (EOL), and one Skip passes the whole break.
+''' the cursor stops on it (EOL), and one Skip passes the whole break. The end of the text ends the
+''' last line as well.
 ''' The extractors are called with the cursor just after the opening quote. They return the text as
 ''' written in the source (escape sequences and doubled quotes kept), leave the cursor after the
 ''' closing quote and set StringStartLine/Char (first text character) and StringEndLine/Char
@@ -88,11 +89,11 @@ Friend Class MyCodeBuffer
         End Get
     End Property
     ''' <summary>
-    ''' The cursor is on a line break.
+    ''' The cursor is on a line break, or at the end of the text (which ends the last line too).
     ''' </summary>
     Public ReadOnly Property EOL() As Boolean
         Get
-            Return Not EOF AndAlso IsBreak(mText(mPos))
+            Return EOF OrElse IsBreak(mText(mPos))
         End Get
     End Property
     ''' <summary>
@@ -101,7 +102,7 @@ Friend Class MyCodeBuffer
     ''' </summary>
     Public ReadOnly Property EOLVB() As Boolean
         Get
-            Return EOL AndAlso Not LineContinuedVB(mLineStarts(LineIndexOf(mPos)), mPos)
+            Return EOL AndAlso Not LineContinuedVB(mLineStarts(LineIndexOf(mPos)), Math.Min(mPos, mText.Length))
         End Get
     End Property
 
@@ -315,7 +316,7 @@ Friend Class MyCodeBuffer
     ''' </summary>
     Public Sub GotoEndOfLineVB()
         GotoEndOfLine()
-        While EOL AndAlso Not EOLVB
+        While Not EOF AndAlso Not EOLVB
             Skip()
             GotoEndOfLine()
         End While

@@ -42,6 +42,14 @@ Friend Class clsActionListItem
     asNotApplicable = 0
     asDone = 1
     asNotDone = 2
+    ' The state of a step in the action grids: still to do, found done, done now.
+    asNotProcessed = asNotDone
+    asNoChangeNeeded = asDone
+    asChangeImplemented = 3
+    ' The state a check-box cell shows: no icon, cross, tick.
+    cNothing = asNotApplicable
+    cDisabled = 4
+    cEnabled = 5
   End Enum
 
   Public Sub New(ByVal ActionCode As enumActionCode, ByVal ActionName As String)

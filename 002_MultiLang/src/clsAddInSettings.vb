@@ -1906,10 +1906,10 @@ Class clsAddInSettings
       ' here belongs to that property alone. Keep that attribute on any colour property added to
       ' colourProps.
       Dim attib As ReadOnlyAttribute = CType(propertyDesc.Attributes(GetType(ReadOnlyAttribute)), ReadOnlyAttribute)
-      ' This writes the private "isReadOnly" field of the ReadOnlyAttribute instance that belongs
-      ' to one property. If that field is not found, GetField returns Nothing and the SetValue
-      ' call below throws.
-      Dim isReadOnlyField As FieldInfo = attib.GetType().GetField("isReadOnly", (BindingFlags.Instance Or BindingFlags.NonPublic))
+      ' This writes the private field of the ReadOnlyAttribute instance that belongs to one
+      ' property: "isReadOnly" on the .NET Framework, the auto-property's backing field on Mono.
+      Dim isReadOnlyField As FieldInfo = If(attib.GetType().GetField("isReadOnly", (BindingFlags.Instance Or BindingFlags.NonPublic)),
+                                            attib.GetType().GetField("<IsReadOnly>k__BackingField", (BindingFlags.Instance Or BindingFlags.NonPublic)))
       ' Set new value
       isReadOnlyField.SetValue(attib, value)
     Next

@@ -19,7 +19,12 @@ Imports System.Runtime.Serialization.Json
 End Class
 
 Class AdmAuthentication
-    Public Shared ReadOnly DatamarketAccessUri As String = "https://datamarket.accesscontrol.windows.net/v2/OAuth2-13"
+    ''' <summary>Token endpoint, from the setting MicrosoftTranslatorTokenUri.</summary>
+    Public Shared ReadOnly Property DatamarketAccessUri As String
+        Get
+            Return My.Settings.MicrosoftTranslatorTokenUri
+        End Get
+    End Property
     Private mClientId As String
     Private mClientSecret As String
     Private mRequest As String

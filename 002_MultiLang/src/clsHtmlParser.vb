@@ -198,7 +198,7 @@ Class clsHtmlParser
     ''' <summary>
     ''' Every resource key used in the page, kept so generated keys stay unique.
     ''' </summary>
-    Private mAllResouceKeys As Wintellect.PowerCollections.OrderedSet(Of String)
+    Private mAllResouceKeys As New Wintellect.PowerCollections.OrderedSet(Of String)
     Private mLineNumber As Integer
     Private mLineFileOffset As Integer
     ''' <summary>

@@ -346,6 +346,16 @@ Friend Class clsLanguageGridRow
         Return String.Compare(r1.Name, r2.Name)
     End Function
 
+    ''' <summary>Order of a flat property list: by name, without regard to case.</summary>
+    Public Shared Function CompareAlphaLSorted(ByVal n1 As TreeGridViewVirtual.TreeGridNode, ByVal n2 As TreeGridViewVirtual.TreeGridNode) As Integer
+        Return String.Compare(DirectCast(n1, clsLanguageGridRow).Name, DirectCast(n2, clsLanguageGridRow).Name, StringComparison.CurrentCultureIgnoreCase)
+    End Function
+
+    ''' <summary>Order of the flat list of a web page: as the texts stand in the page.</summary>
+    Public Shared Function WebSort(ByVal n1 As TreeGridViewVirtual.TreeGridNode, ByVal n2 As TreeGridViewVirtual.TreeGridNode) As Integer
+        Return CompareInnerPosAscending2(DirectCast(n1, clsLanguageGridRow), DirectCast(n2, clsLanguageGridRow))
+    End Function
+
     ''' <summary>
     ''' Leaves Line and Column untouched when the associated object is neither type.
     ''' </summary>

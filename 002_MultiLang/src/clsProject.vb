@@ -1257,6 +1257,15 @@ Friend Class clsProject
         If mSourceScanCache IsNot Nothing Then mSourceScanCache.WriteXml(SourceScanFile)
     End Sub
 
+    ''' <summary>Results of the last controls scan (from the cache file), to restore instead of scanning.</summary>
+    Public Function GetControlsScanResults() As ControlsScanResultsCache.ControlsScanResultsDataTable
+        Return ControlsCache.ControlsScanResults
+    End Function
+
+    Public Sub SaveControlsScanResults()
+        ControlsCache.WriteXml(ControlsScanFile)
+    End Sub
+
     Public ReadOnly Property SourceScanResultsAvailable() As Boolean
         Get
             Return GetSourceScanResults().Count > 0

@@ -347,7 +347,7 @@ Partial Public Class ctlToolWindow
                 Else
                     Dim Items As New clsProjectItemArray(MLProject.Project, clsProjectItemArray.enumFilter.AllExceptResX)
                     ' Each project item queues four actions: open the designer, set the neutral
-                    ' language, save if changed, and advance progress. The progress bar therefore
+                    ' language, close it with its changes saved, and advance progress. The progress bar therefore
                     ' spans Items.Count steps.
                     ActionList = New clsActionList()
                     ' The UI is disabled before the queue starts; DoNextAction then works through
@@ -356,10 +356,10 @@ Partial Public Class ctlToolWindow
                     ShowProgressBar()
                     InitProgressBar(Items.Count, ml_string(355, "Setting all designers back to default language"))
                     For Each pitm As ProjectItem In Items
-                        ActionList.AddNewPitAction(enumActionType.atOpenDesignerForPit, pitm)
-                        ActionList.AddNewLanguageAction(enumActionType.atSetDesignerLanguage, Nothing)
-                        ActionList.AddNewAction(enumActionType.atSaveConditional)
-                        ActionList.AddNewAction(enumActionType.atIncrementProgress)
+                        ActionList.AddNewPitAction(enumActionType.OpenDesigner, pitm)
+                        ActionList.AddNewLanguageAction(enumActionType.SetCultureInfo, Nothing)
+                        ActionList.AddNewAction(enumActionType.CloseDesigner)
+                        ActionList.AddNewAction(enumActionType.DoneFormOrControl)
                     Next
                     DoNextAction()
                 End If
@@ -376,7 +376,7 @@ Partial Public Class ctlToolWindow
     ''' stops a disposed control from being kept alive or called.
     ''' </summary>
     Private Sub ctlToolWindow_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
-        RemoveHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls
+        RemoveHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf LanguageChangedHandler
     End Sub
 
 #End Region

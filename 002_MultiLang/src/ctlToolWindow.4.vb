@@ -103,9 +103,9 @@ Partial Public Class ctlToolWindow
 
                 Using RescanForm As New frmRescanProject
                     Select Case RescanForm.ShowRescanDialog(ProjectNames, oDte.Solution.Projects.Count)
-                        Case frmRescanProject.enumRescanResponse.Rescan
+                        Case frmRescanProject.enumRescanResponse.rrRescan
                             DoubleScanAllProjects(enumScanRestore.Rescan, enumScanRestore.Rescan, True, False)
-                        Case frmRescanProject.enumRescanResponse.SelectProjects
+                        Case frmRescanProject.enumRescanResponse.rrSelectProject
                             ShowSelectProjectDialog()
                     End Select
                 End Using
@@ -114,7 +114,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub SolutionEv_ProjectAdded(ByVal Proj As Project)
+    Private Sub SolutionEv_ProjectAdded(ByVal Proj As Project) Handles SolutionEv.ProjectAdded
         Try
             AddProject(Proj)
         Catch Ex As Exception
@@ -125,7 +125,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub SolutionEv_ProjectRemoved(ByVal Proj As Project)
+    Private Sub SolutionEv_ProjectRemoved(ByVal Proj As Project) Handles SolutionEv.ProjectRemoved
         Try
             Select Case Proj.Kind.ToUpper
                 Case "{F184B08F-C81C-45F6-A57F-5ABD9991F28F}", "{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}"
@@ -178,7 +178,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub SolutionEv_ProjectRenamed(ByVal Proj As Project, ByVal OldName As String)
+    Private Sub SolutionEv_ProjectRenamed(ByVal Proj As Project, ByVal OldName As String) Handles SolutionEv.ProjectRenamed
         Try
             Select Case Proj.Kind.ToUpper
                 Case "{F184B08F-C81C-45F6-A57F-5ABD9991F28F}", "{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}"
@@ -220,7 +220,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub SolutionEv_Opened()
+    Private Sub SolutionEv_Opened() Handles SolutionEv.Opened
         Dim LP As Integer
 
         Try
@@ -254,7 +254,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub SolutionEv_AfterClosing()
+    Private Sub SolutionEv_AfterClosing() Handles SolutionEv.AfterClosing
         Try
             ' Reset sets the cell value to the edit control value, but we explicitly don't want this
             ' We also set mEditCancelled to true, so LangEdit_TextChanged becomes a no-op
@@ -283,7 +283,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub ProjectItemsEv_ItemAdded(ByVal ProjectItem As EnvDTE.ProjectItem)
+    Private Sub ProjectItemsEv_ItemAdded(ByVal ProjectItem As EnvDTE.ProjectItem) Handles ProjectItemsEv.ItemAdded
         Try
 
         Catch Ex As Exception
@@ -292,7 +292,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub ProjectItemsEv_ItemRemoved(ByVal ProjectItem As EnvDTE.ProjectItem)
+    Private Sub ProjectItemsEv_ItemRemoved(ByVal ProjectItem As EnvDTE.ProjectItem) Handles ProjectItemsEv.ItemRemoved
         Try
             ' Remove the file from the forms and controls list
             For Each aProjectObject As clsProject In ActiveProjects
@@ -330,7 +330,7 @@ Partial Public Class ctlToolWindow
     End Sub
 
 
-    Private Sub ProjectItemsEv_ItemRenamed(ByVal ProjectItem As EnvDTE.ProjectItem, OldName As String)
+    Private Sub ProjectItemsEv_ItemRenamed(ByVal ProjectItem As EnvDTE.ProjectItem, OldName As String) Handles ProjectItemsEv.ItemRenamed
 
 
         Try
@@ -358,7 +358,7 @@ Partial Public Class ctlToolWindow
         End Try
     End Sub
 
-    Private Sub CodeModelEv_ElementChanged(ByVal Element As CodeElement, ByVal Change As vsCMChangeKind)
+    Private Sub CodeModelEv_ElementChanged(ByVal Element As CodeElement, ByVal Change As vsCMChangeKind) Handles CodeModelEv.ElementChanged
         Try
 
         Catch Ex As Exception

@@ -8,7 +8,7 @@ Partial Public Class ctlToolWindow
 
 #Region "Handle the window events..."
 
-    Private Sub WindowEv_WindowActivated(ByVal GotFocus As EnvDTE.Window, ByVal LostFocus As EnvDTE.Window)
+    Private Sub WindowEv_WindowActivated(ByVal GotFocus As EnvDTE.Window, ByVal LostFocus As EnvDTE.Window) Handles WindowEv.WindowActivated
         Try
 
             If bInternalUpdate Then
@@ -134,7 +134,7 @@ Partial Public Class ctlToolWindow
 
     End Sub
 
-    Private Sub WindowEv_WindowClosing(ByVal Window As EnvDTE.Window)
+    Private Sub WindowEv_WindowClosing(ByVal Window As EnvDTE.Window) Handles WindowEv.WindowClosing
 
         If tsbGotoLine.Enabled = True Then
             Dim doc As Document = oDte.ActiveDocument
@@ -175,7 +175,7 @@ Partial Public Class ctlToolWindow
 
 #Region "Handle the BuildEvents and DocumentEvents ..."
 
-    Private Sub BuildEv_OnBuildBegin(ByVal Scope As EnvDTE.vsBuildScope, ByVal Action As EnvDTE.vsBuildAction)
+    Private Sub BuildEv_OnBuildBegin(ByVal Scope As EnvDTE.vsBuildScope, ByVal Action As EnvDTE.vsBuildAction) Handles BuildEv.OnBuildBegin
         Try
 
         Catch ex As Exception
@@ -184,7 +184,7 @@ Partial Public Class ctlToolWindow
 
     End Sub
 
-    Private Sub GotoLineEv_Click(ByVal CommandBarControl As Object, ByRef Handled As Boolean, ByRef CancelDefault As Boolean)
+    Private Sub GotoLineEv_Click(ByVal CommandBarControl As Object, ByRef Handled As Boolean, ByRef CancelDefault As Boolean) Handles GotoLineEv.Click, HtmlLineEv.Click, HtmlCodeLineEv.Click, HtmlVBCodeLineEv.Click, XamlEditorLineEv.Click
         Try
             GotoLine()
             Handled = True

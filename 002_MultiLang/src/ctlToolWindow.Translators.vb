@@ -129,10 +129,9 @@ Partial Class ctlToolWindow
     End Sub
 
     ''' <summary>
-    ''' Translates the original text of every used string ID that has no text in one of the
-    ''' languages (those the translator supports, original language excluded) and stores it with
-    ''' status tsOnlineTranslation. Format specifiers are protected as in the translation-memory
-    ''' dialog. Stops at the unlicensed limit.
+    ''' Online translation of the project's used string IDs into those of Languages that the
+    ''' translator supports (original language excluded), with a progress bar; tells why when the
+    ''' translator is not available for the project.
     ''' </summary>
     Private Sub OnlineTranslation(ByVal MLProject As clsProject, ByVal Translator As enumOnlineTranslator, ByVal Languages As List(Of MyCultureInfo))
 
@@ -154,70 +153,34 @@ Partial Class ctlToolWindow
             Exit Sub
         End If
 
-        Dim Original As MyCultureInfo = MLProject.OriginalLanguage
         Dim Targets As List(Of MyCultureInfo) = Languages.FindAll(Function(l) Not MLProject.IsOriginalLanguage(l) _
                                                    AndAlso If(IsMicrosoft, l.MicrosoftTranslatorSupport, l.GoogleTranslatorSupport))
         If Targets.Count = 0 Then Exit Sub
-
-        Dim Client As TranslatorService.LanguageServiceClient = Nothing
-        Dim Service As Google.Apis.Translate.v2.TranslateService = Nothing
-        If IsMicrosoft Then
-            Client = MicrosoftTranslatorClient()
-        Else
-            If AddInSettings.GoogleApiKey.Length = 0 Then
-                Using f As New frmGoogleTranslateApiKey
-                    If f.ShowGoogleApiInfo() = DialogResult.Cancel Then Exit Sub
-                End Using
-            End If
-            Service = GoogleTranslateService(GoogleApiKeyOrOwn())
+        If Not IsMicrosoft AndAlso AddInSettings.GoogleApiKey.Length = 0 Then
+            Using f As New frmGoogleTranslateApiKey
+                If f.ShowGoogleApiInfo() = DialogResult.Cancel Then Exit Sub
+            End Using
         End If
 
-        Dim Store As ITranslationStore = MLProject.TranslationStore
         Dim IDs As List(Of Integer) = ListOfUsedIDs(MLProject)
         Dim Count As Integer = 0
+        Dim LimitReached As Boolean
         Log("{0} translation of {1}: {2} string IDs, {3} languages", Name, MLProject.ProjectName, IDs.Count, Targets.Count)
 
         ShowProgressBar()
         InitProgressBar(IDs.Count * Targets.Count, MLString.ml_string(1259, "Online Translation"))
         Try
-            For Each Lang As MyCultureInfo In Targets
-                Dim FromTag As String = If(IsMicrosoft, Original.MicrosoftTranslatorIetfTag, Original.GoogleTranslatorIetfTag)
-                Dim ToTag As String = If(IsMicrosoft, Lang.MicrosoftTranslatorIetfTag, Lang.GoogleTranslatorIetfTag)
-                For Each ID As Integer In IDs
-                    Dim Existing As ITranslation = Store.TranslationForIDAndLang(ID, Lang.IetfTag)
-                    Dim OriginalText As ITranslation = Store.TranslationForIDAndLang(ID, Original.IetfTag)
-                    If (Existing Is Nothing OrElse String.IsNullOrEmpty(Existing.Text)) _
-                       AndAlso OriginalText IsNot Nothing AndAlso Not String.IsNullOrEmpty(OriginalText.Text) Then
-
-                        ' Bug 68: the translators cut & at the end of a text, so it is removed first.
-                        Dim Text As String = PreProcessOnlineTranslation(MLProject, OriginalText.Text.Replace("&", ""))
-                        If IsMicrosoft Then
-                            Text = MicrosoftTranslatorCall(Client, Function(c) c.Translate("", Text, FromTag, ToTag, "text/plain", "general"))
-                        Else
-                            Dim l As Google.Apis.Translate.v2.TranslationsResource.ListRequest = Service.Translations.List(Text, ToTag)
-                            l.Source = FromTag
-                            l.Format = Google.Apis.Translate.v2.TranslationsResource.ListRequest.FormatEnum.Text
-                            Text = l.Execute().Translations(0).TranslatedText
-                        End If
-                        Text = PostProcessOnlineTranslation(MLProject, Text)
-
-                        If MLProject.StoreText(ID, Lang, Text, ITranslation.enumTranslationStatus.tsOnlineTranslation) = ITranslationStore.AddTranslationStatus.Cancelled Then
-                            clsMessage.ShowMessage(String.Format(MLString.ml_string(266, "Unlicensed version is limited to {0} translations."), 100), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                            Exit Try
-                        End If
-                        Count += 1
-                    End If
-                    IncrementProgressBar()
-                Next
-            Next
+            Count = TranslateMissingTexts(MLProject, Translator, Targets, IDs, AddressOf IncrementProgressBar, LimitReached)
         Finally
-            If Client IsNot Nothing Then Client.Abort()
             Log("{0} translation of {1}: {2} texts translated", Name, MLProject.ProjectName, Count)
             ShowProjectsList()
             tgvControls.Invalidate()
             tgvSource.Invalidate()
             tgvResources.Invalidate()
         End Try
+        If LimitReached Then
+            clsMessage.ShowMessage(String.Format(MLString.ml_string(266, "Unlicensed version is limited to {0} translations."), 100), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+        End If
 
     End Sub
 

@@ -163,6 +163,58 @@ Module modOnlineTranslation
     End Function
 
     ''' <summary>
+    ''' Translates online the original text of each of IDs that has no text yet in one of Targets
+    ''' and stores it with status tsOnlineTranslation; format specifiers are protected as in the
+    ''' translation-memory dialog. Progress is called once per ID and language. Returns the number
+    ''' of texts stored; stops with LimitReached when the store refuses one (unlicensed limit).
+    ''' </summary>
+    Friend Function TranslateMissingTexts(ByVal MLProject As clsProject, ByVal Translator As enumOnlineTranslator, ByVal Targets As List(Of MyCultureInfo), ByVal IDs As List(Of Integer), ByVal Progress As Action, ByRef LimitReached As Boolean) As Integer
+        Dim IsMicrosoft As Boolean = Translator = enumOnlineTranslator.otMicrosoft
+        Dim Store As ITranslationStore = MLProject.TranslationStore
+        Dim Original As MyCultureInfo = MLProject.OriginalLanguage
+        Dim Client As TranslatorService.LanguageServiceClient = Nothing
+        Dim Service As Google.Apis.Translate.v2.TranslateService = Nothing
+        Dim Count As Integer = 0
+        LimitReached = False
+        If IsMicrosoft Then Client = MicrosoftTranslatorClient() Else Service = GoogleTranslateService(GoogleApiKeyOrOwn())
+        Try
+            For Each Lang As MyCultureInfo In Targets
+                Dim FromTag As String = If(IsMicrosoft, Original.MicrosoftTranslatorIetfTag, Original.GoogleTranslatorIetfTag)
+                Dim ToTag As String = If(IsMicrosoft, Lang.MicrosoftTranslatorIetfTag, Lang.GoogleTranslatorIetfTag)
+                For Each ID As Integer In IDs
+                    Dim Existing As ITranslation = Store.TranslationForIDAndLang(ID, Lang.IetfTag)
+                    Dim OriginalText As ITranslation = Store.TranslationForIDAndLang(ID, Original.IetfTag)
+                    If (Existing Is Nothing OrElse String.IsNullOrEmpty(Existing.Text)) _
+                       AndAlso OriginalText IsNot Nothing AndAlso Not String.IsNullOrEmpty(OriginalText.Text) Then
+
+                        ' Bug 68: the translators cut & at the end of a text, so it is removed first.
+                        Dim Text As String = PreProcessOnlineTranslation(MLProject, OriginalText.Text.Replace("&", ""))
+                        If IsMicrosoft Then
+                            Text = MicrosoftTranslatorCall(Client, Function(c) c.Translate("", Text, FromTag, ToTag, "text/plain", "general"))
+                        Else
+                            Dim l As Google.Apis.Translate.v2.TranslationsResource.ListRequest = Service.Translations.List(Text, ToTag)
+                            l.Source = FromTag
+                            l.Format = Google.Apis.Translate.v2.TranslationsResource.ListRequest.FormatEnum.Text
+                            Text = l.Execute().Translations(0).TranslatedText
+                        End If
+                        Text = PostProcessOnlineTranslation(MLProject, Text)
+
+                        If MLProject.StoreText(ID, Lang, Text, ITranslation.enumTranslationStatus.tsOnlineTranslation) = ITranslationStore.AddTranslationStatus.Cancelled Then
+                            LimitReached = True
+                            Return Count
+                        End If
+                        Count += 1
+                    End If
+                    Progress()
+                Next
+            Next
+        Finally
+            If Client IsNot Nothing Then Client.Abort()
+        End Try
+        Return Count
+    End Function
+
+    ''' <summary>
     ''' The translator status that a failed call tells: the service refused the credentials
     ''' (HTTP 400, 401 or 403), could not be reached, or failed otherwise.
     ''' </summary>

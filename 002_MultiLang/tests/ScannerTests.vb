@@ -1,0 +1,178 @@
+Imports System.Globalization
+Imports System.IO
+Imports MultiLang
+
+''' <summary>
+''' The scanners on small inputs: the source parser over VB and C# text, the .rc scanner over a
+''' two-language resource script and the XAML scanner over a window of a WPF project opened in the
+''' host stand-in. Each is driven as its callers in the tool window drive it.
+''' </summary>
+Public Class ScannerTests
+    Implements IDisposable
+
+    Private ReadOnly mDir As String = Path.Combine(Path.GetTempPath(), "mlscan" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(mDir)
+        modGlobal.AddInSettings = New clsAddInSettings(12)
+        modGlobal.AddInSettings.DefaultProjectStorage = enumProjectStorage.SingleXML
+        modGlobal.spProgressGlobal = New SmoothProgress
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        modGlobal.oDte = Nothing
+        Directory.Delete(mDir, True)
+    End Sub
+
+    Private Function Parse(ByVal Language As enumProgrammingLanguage, ByVal Text As String) As List(Of SubStringInfo)
+        Dim Parser As New clsSourceParser(Language, "MLHIDE")
+        Parser.Parse(New MyCodeBuffer(Text, 1, 1), New clsProject(New FakeProject(Path.Combine(mDir, "App.vbproj"))), Nothing, True)
+        Return Parser.SubStrings
+    End Function
+
+    ''' <summary>A project opened with its store as the tool window opens it, en-US original.</summary>
+    Private Function OpenProject(ByVal Proj As EnvDTE.Project) As clsProject
+        Dim p As New clsProject(Proj)
+        p.OpenDataStore()
+        p.ProjectInfo.SetStringAttribute("OriginalLanguageIetfTag", "en-US")
+        p.InitAttributes(False, True, False)
+        p.Languages.AddToPdb(New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE")), p.TranslationStore)
+        p.RootNodeControls = New clsLanguageGridRow(enumNodeType.ntProject, p, "Controls", "")
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub SourceParser_VB_TakesLiteralsAndMlStringsNotCommentsOrConstants()
+        Dim Found As List(Of SubStringInfo) = Parse(enumProgrammingLanguage.clVisualBasic,
+            "Dim a = ""Say """"hi"""""" ' a ""comment""" & vbCrLf &
+            "Const K = ""constant""" & vbCrLf &
+            "b = ml_string(12, ""Tagged"") : c = ""Hidden"" 'MLHIDE" & vbCrLf &
+            "Call F(""one"", _" & vbCrLf &
+            "       ""two"")")
+        Assert.Equal({"Say ""hi""", "Tagged", "Hidden", "one", "two"}, Found.Select(Function(s) s.Text))
+        ' Editor positions: the outer range of the first literal covers its quotes, columns 9 to 21.
+        Assert.Equal("""Say """"hi""""""", Found(0).OuterText)
+        Assert.Equal(9, Found(0).OuterChar)
+        Assert.Equal(21, Found(0).OuterEndChar)
+        Assert.Equal(12, Found(1).StringId)
+        Assert.Equal("ml_string(12, ""Tagged"")", Found(1).OuterText)
+        Assert.True(Found(2).IsHiddenLine)
+        Assert.False(Found(0).IsHiddenLine)
+        ' A statement continued with " _" is one statement: lines 4 to 5, second literal in it.
+        Assert.Equal(4, Found(4).StartOfStatement)
+        Assert.Equal(5, Found(4).EndOfStatement)
+        Assert.Equal(1, Found(4).IndexOnLine)
+    End Sub
+
+    <Fact>
+    Public Sub SourceParser_CSharp_UnescapesAndKeepsVerbatimStringsWhole()
+        Dim Found As List(Of SubStringInfo) = Parse(enumProgrammingLanguage.clCSharp,
+            "var p = ""C:\\dir\""x""; // MLHIDE" & vbLf &
+            "/* ""not this"" */ var v = @""a """"b""""" & vbLf & "c""; char q = '""';" & vbLf &
+            "var m = ml.ml_string(7, ""Menu"");")
+        Assert.Equal({"C:\dir""x", "a ""b""" & vbLf & "c", "Menu"}, Found.Select(Function(s) s.Text))
+        Assert.True(Found(0).IsHiddenLine)
+        Assert.True(Found(1).IsVerbatim)
+        Assert.Equal(2, Found(1).InnerLine)
+        Assert.Equal(3, Found(1).OuterEndLIne)
+        Assert.Equal(7, Found(2).StringId)
+        Assert.False(Found(2).IsHiddenLine)
+    End Sub
+
+    <Fact>
+    Public Sub RcFile_ReadsStringTablesDialogsAndMenusOfEachLanguage()
+        Dim p As clsProject = OpenProject(New FakeProject(Path.Combine(mDir, "App.vcxproj")))
+        Dim RcPath As String = Path.Combine(mDir, "App.rc")
+        File.WriteAllText(RcPath, String.Join(vbCrLf, {
+            "#if !defined(AFX_RESOURCE_DLL) || defined(AFX_TARG_ENU)",
+            "LANGUAGE LANG_ENGLISH, SUBLANG_ENGLISH_US",
+            "IDD_ABOUT DIALOGEX 0, 0, 170, 62",
+            "CAPTION ""About""",
+            "BEGIN",
+            "    DEFPUSHBUTTON   ""OK"",IDOK,113,41,50,14",
+            "    CONTROL         ""Check it"",IDC_CHECK,""Button"",BS_AUTOCHECKBOX |",
+            "                    WS_TABSTOP,7,7,50,10",
+            "END",
+            "IDR_MAIN MENU",
+            "BEGIN",
+            "    POPUP ""&File""",
+            "    BEGIN",
+            "        MENUITEM ""E&xit"", ID_FILE_EXIT",
+            "    END",
+            "END",
+            "STRINGTABLE",
+            "BEGIN",
+            "    101 ""Ready""",
+            "END",
+            "#endif",
+            "#if !defined(AFX_RESOURCE_DLL) || defined(AFX_TARG_DEU)",
+            "LANGUAGE LANG_GERMAN, SUBLANG_GERMAN",
+            "IDD_ABOUT DIALOGEX 0, 0, 170, 62",
+            "CAPTION ""Info""",
+            "BEGIN",
+            "    DEFPUSHBUTTON   ""OK"",IDOK,113,41,50,14",
+            "END",
+            "STRINGTABLE",
+            "BEGIN",
+            "    101 ""Bereit""",
+            "END",
+            "#endif", ""}))
+        Dim Rc As New clsRcFile(p, RcPath, "App.rc")
+
+        Dim LanguageAdded As Boolean = False
+        Rc.ImportRcFileStrings(LanguageAdded)
+        Assert.Equal("Ready", p.TranslationStore.TranslationForIDAndLang(101, "en-US").Text)
+        Assert.Equal("Bereit", p.TranslationStore.TranslationForIDAndLang(101, "de-DE").Text)
+
+        Rc.ScanSingleRcFileEx("App.rc")
+        Assert.Equal("About", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDD_ABOUT.CAPTION").OriginalText)
+        Assert.Equal("Check it", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDD_ABOUT.IDC_CHECK").OriginalText)
+        Assert.Equal("&File", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDR_MAIN.Popup.1").OriginalText)
+        Assert.Equal("E&xit", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDR_MAIN.1.ID_FILE_EXIT").OriginalText)
+
+        Dim StringsImported As Boolean = False
+        Dim WarningDisplayed As Boolean = False
+        Rc.ImportAllRcStringsFromFile(StringsImported, WarningDisplayed)
+        Dim Caption As IControlProperty = p.ProjectInfo.FindProperty("IDD_ABOUT", "IDD_ABOUT.CAPTION")
+        Assert.Equal("Info", p.TranslationStore.TranslationForIDAndLang(Caption.StringID, "de-DE").Text)
+        p.CloseDatabase()
+    End Sub
+
+    <Fact>
+    Public Sub XamlParser_FindsTheTextsOfAWindow()
+        Dim RefDir As String = Path.Combine(If(Environment.GetEnvironmentVariable("NUGET_PACKAGES"), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".nuget", "packages")),
+                                            "microsoft.netframework.referenceassemblies.net48", "1.0.3", "build", ".NETFramework", "v4.8")
+        Dim Refs As String = String.Concat({"PresentationFramework", "PresentationCore", "WindowsBase", "System.Xaml"}.Select(
+            Function(n) String.Format("<Reference Include=""{0}""><HintPath>{1}</HintPath></Reference>", n, Path.Combine(RefDir, n & ".dll"))))
+        File.WriteAllText(Path.Combine(mDir, "Wpf1.vbproj"),
+            "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Wpf1</RootNamespace>" &
+            "<ProjectTypeGuids>{60dc8134-eba5-43b8-bcc9-bb4bc16c2548};{F184B08F-C81C-45F6-A57F-5ABD9991F28F}</ProjectTypeGuids></PropertyGroup>" &
+            "<ItemGroup>" & Refs & "</ItemGroup><ItemGroup><Page Include=""MainWindow.xaml"" /><Compile Include=""MainWindow.xaml.vb""><DependentUpon>MainWindow.xaml</DependentUpon></Compile></ItemGroup></Project>")
+        File.WriteAllText(Path.Combine(mDir, "MainWindow.xaml.vb"), "Class MainWindow" & vbCrLf & "End Class" & vbCrLf)
+        File.WriteAllText(Path.Combine(mDir, "MainWindow.xaml"),
+            "<Window x:Class=""MainWindow"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
+            "        xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" Title=""Main window"">" & vbCrLf &
+            "    <StackPanel>" & vbCrLf &
+            "        <Button x:Name=""btnOk"" Content=""OK"" />" & vbCrLf &
+            "        <TextBlock>Some   text</TextBlock>" & vbCrLf &
+            "    </StackPanel>" & vbCrLf &
+            "</Window>" & vbCrLf)
+        Dim Dte As New VisualStudioHost.DteRoot(mDir)
+        modGlobal.oDte = Dte
+        Dim p As clsProject = OpenProject(Dte.Solution.Projects.Item(1))
+        p.InitialiseFormsAndControls()
+        p.LoadMetaData()
+        Dim foc As clsFormOrControl = p.FormsAndControls.FindByInternalName("MainWindow.xaml")
+
+        Dim Component As clsLanguageGridRow = New clsXamlParser().ScanSingleXamlFile(foc)
+        Dim Texts As New List(Of clsLanguageGridRow)
+        GetTranslatableNodes(Component.Nodes, Texts)
+        Assert.Equal({"Main window", "OK", "Some text"}, Texts.Select(Function(r) r.OriginalText).OrderBy(Function(t) t))
+        Dim Button As clsXamlNode = Texts.OfType(Of clsXamlNode)().Single(Function(r) r.OriginalText = "OK")
+        Assert.Equal("btnOk.Content", Button.FullName)
+        Assert.Equal("System.Windows.Controls.Button", Button.ProgID)
+        Assert.Equal(4, Button.LineNumber)
+        p.CloseDatabase()
+    End Sub
+
+End Class
