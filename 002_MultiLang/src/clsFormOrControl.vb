@@ -138,9 +138,9 @@ Friend Class clsFormOrControl
     Public ReadOnly Property HasDesigner() As Boolean
         Get
             Select Case mUiType
-                ' Global resource files and plain code files have no designer; every other UI type
-                ' reports one.
-                Case enumFormOrControl.GlobalResourceFile, enumFormOrControl.CodeFile
+                ' Global resource files and plain code files (NoneOfThem, as clsFormsAndControls
+                ' adds them) have no designer; every other UI type reports one.
+                Case enumFormOrControl.GlobalResourceFile, enumFormOrControl.CodeFile, enumFormOrControl.NoneOfThem
                     Return False
                 Case Else
                     Return True

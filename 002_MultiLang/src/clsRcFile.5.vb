@@ -253,7 +253,7 @@ Partial Friend Class clsRcFile
         For i As Integer = 0 To Lines.Count - 1
             Dim Line As String = Lines(i)
             If Depth = 0 Then
-                If RegExResDll.IsMatch(Line) AndAlso BlockLanguageIs(i + 1, IetfTag) Then
+                If LanguageSectionStart(Line).Success AndAlso BlockLanguageIs(i + 1, IetfTag) Then
                     Depth = 1
                 Else
                     Output.Add(Line)
@@ -272,9 +272,7 @@ Partial Friend Class clsRcFile
 
     Private Function BlockLanguageIs(ByVal LineNumber As Integer, ByVal IetfTag As String) As Boolean
         For Each Block As BlockInfo In mBlockList
-            If Block.Line = LineNumber Then
-                Return Block.ci IsNot Nothing AndAlso String.Equals(Block.ci.Name, IetfTag, StringComparison.OrdinalIgnoreCase)
-            End If
+            If Block.Line = LineNumber AndAlso Block.ci IsNot Nothing AndAlso String.Equals(Block.ci.Name, IetfTag, StringComparison.OrdinalIgnoreCase) Then Return True
         Next
         Return False
     End Function
@@ -295,9 +293,9 @@ Partial Friend Class clsRcFile
     ''' <summary>
     ''' Splits the file into blocks (mBlockList): block 0 from line 1, then a block for each
     ''' language section #if !defined(AFX_RESOURCE_DLL) || defined(AFX_TARG_xxx), in the language
-    ''' of its LANGUAGE statement (or of the xxx tag), and a language-less block from the #endif
-    ''' that closes it. mInsertionPoint gives for each language its first block; what is added for
-    ''' the language goes in before the line that ends that block.
+    ''' of its LANGUAGE statement (or of the xxx tag), one for the #endif that closes it, and a
+    ''' language-less block after that. mInsertionPoint gives for each language its first block;
+    ''' what is added for the language goes in when that block is left, before the #endif.
     ''' </summary>
     Private Sub DetectConditionalCompilation(ByVal FileName As String)
         mBlockList = New List(Of BlockInfo)
@@ -309,16 +307,19 @@ Partial Friend Class clsRcFile
         Dim LanguagePending As Boolean = False
         For i As Integer = 0 To Lines.Count - 1
             Dim Line As String = Lines(i)
-            Dim m As Match = RegExResDll.Match(Line)
+            Dim m As Match = LanguageSectionStart(Line)
             If m.Success Then
                 IfStack.Push(True)
-                mBlockList.Add(New BlockInfo(i + 1, CultureForWindowsLanguageName(m.Groups("tag").Value)))
+                AddBlock(i + 1, CultureForWindowsLanguageName(m.Groups("tag").Value))
                 LanguagePending = True
             ElseIf RegExIfDirective.IsMatch(Line) Then
                 IfStack.Push(False)
             ElseIf RegExEndIfDirective.IsMatch(Line) Then
                 If IfStack.Count > 0 AndAlso IfStack.Pop() Then
-                    mBlockList.Add(New BlockInfo(i + 1, Nothing))
+                    ' The #endif is a block of the section's language (the same culture object, so
+                    ' it is no change of language); the language-less block follows it.
+                    AddBlock(i + 1, mBlockList(mBlockList.Count - 1).ci)
+                    AddBlock(i + 2, Nothing)
                     LanguagePending = False
                 End If
             ElseIf LanguagePending Then
@@ -334,6 +335,28 @@ Partial Friend Class clsRcFile
             If ci IsNot Nothing AndAlso Not mInsertionPoint.ContainsKey(ci.Name) Then mInsertionPoint.Add(ci.Name, Index)
         Next
     End Sub
+
+    ''' <summary>
+    ''' A block starting on the line of the block before replaces it (the callers cross one block
+    ''' boundary per line); block 0 stays.
+    ''' </summary>
+    Private Sub AddBlock(ByVal Line As Integer, ByVal ci As CultureInfo)
+        Dim Last As Integer = mBlockList.Count - 1
+        If Last > 0 AndAlso mBlockList(Last).Line = Line Then
+            mBlockList(Last) = New BlockInfo(Line, ci)
+        Else
+            mBlockList.Add(New BlockInfo(Line, ci))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The #if line of a language section; a directive only, not the same text in a string (as in
+    ''' a TEXTINCLUDE block).
+    ''' </summary>
+    Private Function LanguageSectionStart(ByVal Line As String) As Match
+        If Not Line.TrimStart().StartsWith("#") Then Return Match.Empty
+        Return RegExResDll.Match(Line)
+    End Function
 
     ''' <summary>
     ''' The culture of a `LANGUAGE lang, sublang` statement; Nothing for other lines.

@@ -609,6 +609,8 @@ Partial Public Class ctlToolWindow
     Private Function RescanSourceSingleComponent(ByVal cf As clsFile) As clsLanguageGridRow
         Dim MLProject As clsProject = cf.MLProject
         Dim ComponentNode As clsLanguageGridRow
+        ' The main file of a resource file is no code.
+        If Not cf.CodeFile Then Return Nothing
         Tabber.SelectedIndex = 1
         InitProgressBar(10, String.Format(ml_string(238, "Scanning Source Code: {0}"), cf.InternalName))
         If MLProject.FunctionsInSourceFiles IsNot Nothing Then MLProject.FunctionsInSourceFiles(cf.FullPath.ToLower) = CreateFunctionNameMap(cf.Pit)

@@ -156,26 +156,22 @@ Partial Public Class ctlToolWindow
             Grid.BackgroundColor = AddInSettings.PlainTextBackground
             If Not tsbColumnSizeMode.Checked Then Grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         Next
-        cmiUseBackgroundColours.Checked = AddInSettings.TranslationStatusColours
-        cmiUseStatusTooltip.Checked = AddInSettings.TranslationStatusTooltips
-        tsbWrapMode.Checked = AddInSettings.WrapText
         EnableDisableWordWrap()
 
         ' The comment column follows ShowCommentColumn and CommentInLastColumn.
         InitLanguageColumns(Nothing)
         ShowOrHideResourceTab()
 
-        ' A changed connection is opened anew; an unchanged one stays open.
-        If gdb Is Nothing OrElse GlobalDbSettings() <> mGdbSettings Then
+        ' At start and after a change of the connection settings the global database is opened
+        ' (anew); otherwise it stays as it is.
+        If GlobalDbSettings() <> mGdbSettings Then
             If gdb IsNot Nothing Then gdb.Close()
             gdb = Nothing
             OpenGlobalDatabaseConnection()
             mGdbSettings = GlobalDbSettings()
         End If
 
-        tgvControls.Invalidate()
-        tgvSource.Invalidate()
-        tgvResources.Invalidate()
+        InvalidateGrids()
     End Sub
 
     Private Function GlobalDbSettings() As String
@@ -297,9 +293,7 @@ Partial Public Class ctlToolWindow
         Dim NewLanguage As MyCultureInfo = MLProject.Languages.FirstOrDefault(Function(mci) Not ActiveLanguages.ExistsByIetfTag(mci.IetfTag))
         InitLanguageColumns(NewLanguage)
         If UpdateSupportedCultures Then MLProject.GenerateSupportedCulturesList()
-        tgvControls.Invalidate()
-        tgvSource.Invalidate()
-        tgvResources.Invalidate()
+        InvalidateGrids()
     End Sub
 
 #End Region
@@ -447,10 +441,10 @@ Partial Public Class ctlToolWindow
         cmiSMShowProperty.Text = ml_string(2447, "Show this property everywhere")
         cmiSMHideAllNonSelected.Text = ml_string(2448, "Hide all non selected properties")
         cmiSMHideText.Text = ml_string(2449, "Hide this text everywhere")
-        cmiSMShowText.Text = ml_string(2450, "Show this text everywhere")
+        cmiSMShowText.Text = ml_string(2512, "Show this text everywhere")
         cmiSMFilterRegEx.Text = ml_string(767, "Filter using regular expressions")
-        lblTip.Text = ml_string(2451, "Use F3 (or F12) for Translation Memory")
-        tsbRefreshMenu.ToolTipText = ml_string(2452, "Refresh the project trees")
+        lblTip.Text = ml_string(2513, "Use F3 (or F12) for Translation Memory")
+        tsbRefreshMenu.ToolTipText = ml_string(2514, "Refresh the project trees")
         tsmiFullRescanAllProjects.Text = ml_string(2453, "Full rescan")
         tsmiFullRescanCurrentProject.Text = ml_string(2453, "Full rescan")
         tsmiRescanControlsCurrentProject.Text = ml_string(2454, "Rescan controls")
@@ -478,7 +472,6 @@ Partial Public Class ctlToolWindow
         tsmiExpandTwoLevels.Text = ml_string(2475, "Expand two levels")
         tsmiExpandThreeLevels.Text = ml_string(2476, "Expand three levels")
         tsmiExpandFourLevels.Text = ml_string(2477, "Expand four levels")
-        tsmiFlatListOrTreeStructure.Text = ml_string(2478, "Flat list")
         tsbGotoLine.ToolTipText = ml_string(2479, "Goto string selected in edit window")
         tsbHideHidden.ToolTipText = ml_string(2480, "Show or hide hidden texts")
         tsbColumnSizeMode.ToolTipText = ml_string(2481, "Resize columns freely")

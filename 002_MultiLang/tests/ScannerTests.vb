@@ -1,5 +1,6 @@
 Imports System.Globalization
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports MultiLang
 
 ''' <summary>
@@ -79,9 +80,11 @@ Public Class ScannerTests
         Assert.False(Found(2).IsHiddenLine)
     End Sub
 
-    <Fact>
-    Public Sub RcFile_ReadsStringTablesDialogsAndMenusOfEachLanguage()
-        Dim p As clsProject = OpenProject(New FakeProject(Path.Combine(mDir, "App.vcxproj")))
+    ''' <summary>
+    ''' An .rc file with an English and a German section, read as the tool window's .rc scan reads
+    ''' it (clsRcUtil.RcFileScan): strings first, then dialogs and menus.
+    ''' </summary>
+    Private Function ScanRcFile(ByVal p As clsProject) As clsRcFile
         Dim RcPath As String = Path.Combine(mDir, "App.rc")
         File.WriteAllText(RcPath, String.Join(vbCrLf, {
             "#if !defined(AFX_RESOURCE_DLL) || defined(AFX_TARG_ENU)",
@@ -118,13 +121,17 @@ Public Class ScannerTests
             "END",
             "#endif", ""}))
         Dim Rc As New clsRcFile(p, RcPath, "App.rc")
+        Rc.ImportRcFileStrings(False)
+        Rc.ScanSingleRcFileEx("App.rc")
+        Return Rc
+    End Function
 
-        Dim LanguageAdded As Boolean = False
-        Rc.ImportRcFileStrings(LanguageAdded)
+    <Fact>
+    Public Sub RcFile_ReadsStringTablesDialogsAndMenusOfEachLanguage()
+        Dim p As clsProject = OpenProject(New FakeProject(Path.Combine(mDir, "App.vcxproj")))
+        Dim Rc As clsRcFile = ScanRcFile(p)
         Assert.Equal("Ready", p.TranslationStore.TranslationForIDAndLang(101, "en-US").Text)
         Assert.Equal("Bereit", p.TranslationStore.TranslationForIDAndLang(101, "de-DE").Text)
-
-        Rc.ScanSingleRcFileEx("App.rc")
         Assert.Equal("About", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDD_ABOUT.CAPTION").OriginalText)
         Assert.Equal("Check it", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDD_ABOUT.IDC_CHECK").OriginalText)
         Assert.Equal("&File", FindNodeWithFullName(p.RootNodeControls.Nodes, "IDR_MAIN.Popup.1").OriginalText)
@@ -135,6 +142,21 @@ Public Class ScannerTests
         Rc.ImportAllRcStringsFromFile(StringsImported, WarningDisplayed)
         Dim Caption As IControlProperty = p.ProjectInfo.FindProperty("IDD_ABOUT", "IDD_ABOUT.CAPTION")
         Assert.Equal("Info", p.TranslationStore.TranslationForIDAndLang(Caption.StringID, "de-DE").Text)
+        p.CloseDatabase()
+    End Sub
+
+    <Fact>
+    Public Sub RcFile_LanguageFileHoldsOnlyItsOwnClosedSectionCompleted()
+        modGlobal.oDte = New VisualStudioHost.DteRoot(mDir)
+        Dim p As clsProject = OpenProject(New FakeProject(Path.Combine(mDir, "App.vcxproj")))
+        Dim Rc As clsRcFile = ScanRcFile(p)
+        Rc.ExportRcStringsToMultipleFiles()
+        Dim German As String = File.ReadAllText(Path.Combine(mDir, "App_de-DE.rc"))
+        Assert.DoesNotContain("AFX_TARG_ENU", German)
+        Assert.Equal(Regex.Matches(German, "^#if", RegexOptions.Multiline).Count, Regex.Matches(German, "^#endif", RegexOptions.Multiline).Count)
+        Assert.Contains("""Bereit""", German)
+        ' The menu the German section lacked is added inside it, before its #endif.
+        Assert.InRange(German.IndexOf("IDR_MAIN MENU"), 0, German.LastIndexOf("#endif"))
         p.CloseDatabase()
     End Sub
 

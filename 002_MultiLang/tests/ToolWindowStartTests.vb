@@ -1,5 +1,7 @@
+Imports System.Drawing
 Imports System.Globalization
 Imports System.IO
+Imports System.Linq
 Imports System.Windows.Forms
 Imports MultiLang
 
