@@ -598,6 +598,8 @@ Friend Class MyCultureInfoCollection
             Dim mci As MyCultureInfo = AddIetfTag(lang.IetfTag)
             Dim LangId As Integer = lang.LCID
             mci.AddSpecificAndNeutralToGDB()
+            mci.InitMicrosoftTranslatorSupport()
+            mci.InitGoogleTranslatorSupport()
             Log("Language={0}, IetfTag {1}, ProjectLanguageID={2:X8}", mci.CultureInfo.DisplayName, lang.IetfTag, LangId)
         Next
     End Sub

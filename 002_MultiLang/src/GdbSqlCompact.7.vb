@@ -370,32 +370,4 @@ Partial Public Class GdbSqlCompact
             End Get
         End Property
     End Class
-
-    ''' <summary>
-    ''' Creates a new, empty global database file (SQL Server Compact mode) with the tables of the
-    ''' embedded script GlobalDatabaseSchema.sql; the file must not exist yet. Open it afterwards
-    ''' with MakeSQLCompactConnectionString(FileName).
-    ''' </summary>
-    Friend Shared Sub CreateDatabase(ByVal FileName As String)
-        Dim ConnectionString As String = MakeSQLCompactConnectionString(FileName)
-        Using Engine As New System.Data.SqlServerCe.SqlCeEngine(ConnectionString)
-            Engine.CreateDatabase()
-        End Using
-        Dim Script As String
-        Using Reader As New System.IO.StreamReader(GetType(GdbSqlCompact).Assembly.GetManifestResourceStream("MultiLang.GlobalDatabaseSchema.sql"))
-            Script = Reader.ReadToEnd()
-        End Using
-        ' comment lines are dropped, then the script runs one statement at a time
-        Dim Lines = Script.Split(New Char() {ChrW(10)}).Where(Function(l) Not l.TrimStart().StartsWith("--"))
-        Using Connection As New System.Data.SqlServerCe.SqlCeConnection(ConnectionString)
-            Connection.Open()
-            For Each Statement As String In String.Join(vbLf, Lines).Split(";"c)
-                If Statement.Trim().Length > 0 Then
-                    Using Cmd As New System.Data.SqlServerCe.SqlCeCommand(Statement, Connection)
-                        Cmd.ExecuteNonQuery()
-                    End Using
-                End If
-            Next
-        End Using
-    End Sub
 End Class

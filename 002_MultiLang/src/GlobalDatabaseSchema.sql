@@ -1,5 +1,5 @@
 -- Tables of a new, empty global translation database (SQL Server Compact mode, kept as a SQLite file by
--- the SqlServerCe stand-in); run statement by statement by GdbSqlCompact.CreateDatabase.
+-- the SqlServerCe stand-in). A new file: sqlite3 GlobalTranslations.sdf < GlobalDatabaseSchema.sql
 -- GeneralTextsNeutral and TranslationMemory are queries of their table adapters, not tables.
 -- Text columns are COLLATE NOCASE: compared ignoring case and trailing spaces, as in SQL Server Compact.
 -- StringID, TextID and WordID are identity keys; LanguageID is set by the program.

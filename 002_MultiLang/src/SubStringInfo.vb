@@ -333,7 +333,7 @@ Friend Class SubStringInfo
         Else
             ' String has had ml() applied to its contents...
             Select Case Me.mProgLang
-                Case enumProgrammingLanguage.clCPP
+                Case enumProgrammingLanguage.clCPP, enumProgrammingLanguage.clVisualBasic
                     sRet = String.Format("ml_string({0},""{1}"")", Me.mStringID, Me.mText)
                 Case enumProgrammingLanguage.clCSharp
                     If mIsVerbatim Then

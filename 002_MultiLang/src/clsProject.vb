@@ -479,9 +479,11 @@ Friend Class clsProject
         End Set
     End Property
 
+    ' A new project reads its controls from the InitializeComponent text; the designer mode is chosen
+    ' in the project properties or when the project is reopened.
     Public Property ScanInitializeComponents() As Boolean
         Get
-            Return GetFlag("ScanInitializeComponents", False)
+            Return GetFlag("ScanInitializeComponents", True)
         End Get
         Set(ByVal value As Boolean)
             SetFlag("ScanInitializeComponents", value)

@@ -399,6 +399,24 @@ Partial Public Class ctlToolWindow
         Handles tgvControls.EditingControlShowing, tgvSource.EditingControlShowing, tgvResources.EditingControlShowing
         LangEdit = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         mEditCancelled = False
+        ' A right click on the cell being edited opens the grid menu, not the text box's own.
+        e.Control.ContextMenuStrip = cmGrids
+    End Sub
+
+    Private Sub cmGrids_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmGrids.Opening
+        If LangEdit Is Nothing OrElse cmGrids.SourceControl IsNot LangEdit Then Exit Sub
+        Dim Grid As TreeGridView = DirectCast(LangEdit.EditingControlDataGridView, TreeGridView)
+        SetMouseClick(Grid, LangEdit.EditingControlRowIndex, Grid.CurrentCell.ColumnIndex)
+        If MouseClickNode Is Nothing Then e.Cancel = True Else PrepareContextMenus()
+    End Sub
+
+    ''' <summary>
+    ''' A cell being edited shows the text a menu command just stored.
+    ''' </summary>
+    Private Sub RefreshEditor()
+        For Each Grid As TreeGridView In New TreeGridView() {tgvControls, tgvSource, tgvResources}
+            If Grid.IsCurrentCellInEditMode Then Grid.RefreshEdit()
+        Next
     End Sub
 
     Private Sub LangEdit_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles LangEdit.Enter
@@ -479,7 +497,9 @@ Partial Public Class ctlToolWindow
             If Node Is Nothing Then Exit Sub
             Select Case e.KeyData
                 Case Keys.Control Or Keys.Shift Or Keys.Space
-                    IgnoreOrRestoreComponent(Node)
+                    ' The same as the context menu's "Ignore this component" on the current row.
+                    SetMouseClick(Grid, Grid.CurrentCell.RowIndex, Grid.CurrentCell.ColumnIndex)
+                    cmiIgnoreThisComponent_Click(cmiIgnoreThisComponent, EventArgs.Empty)
                 Case Keys.Shift Or Keys.Space
                     ToggleHidden(Grid, Node)
                 Case Keys.Space
@@ -555,20 +575,6 @@ Partial Public Class ctlToolWindow
         ' Selected texts and texts of a hidden block have no sun/moon of their own.
         If Not IsTranslatableDisabled(Node.NodeType) OrElse Node.IsHiddenBlock Then Exit Sub
         ShowOrHideNodes(RowsForAction(Grid, Node).FindAll(Function(n) Not IsEnabled(n.NodeType)), Not Node.IsHidden)
-    End Sub
-
-    ''' <summary>
-    ''' Ctrl+Shift+Space: the component of the row is ignored from now on (or no longer), and it is
-    ''' scanned again so the grids show it as such.
-    ''' </summary>
-    Private Sub IgnoreOrRestoreComponent(ByVal Node As clsLanguageGridRow)
-        Dim p As clsProject = Node.MLProject
-        If p Is Nothing OrElse String.IsNullOrEmpty(Node.ComponentName) Then Exit Sub
-        Dim foc As clsFormOrControl = p.FormsAndControls.FindByInternalName(Node.ComponentName)
-        If foc Is Nothing Then Exit Sub
-        p.ProjectInfo.SetBooleanAttribute("IgnoredModule:" & Node.ComponentName, Not p.ProjectInfo.IsIgnoredModule(Node.ComponentName))
-        p.ProjectInfo.SaveProperties()
-        RescanSingleComponent(foc)
     End Sub
 
 #End Region
@@ -700,6 +706,7 @@ Partial Public Class ctlToolWindow
             If Translation Is Nothing Then Exit Sub
             MouseClickNode.MLProject.TranslationStore.SetTranslationStatus(Translation, StatusOfMenuItem(DirectCast(sender, ToolStripMenuItem)))
             InvalidateNodesForStringId(MouseClickNode.MLProject.TranslationStore, MouseClickNode.StringId)
+            RefreshEditor()
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
@@ -716,6 +723,7 @@ Partial Public Class ctlToolWindow
     Private Sub cmiFallback_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmiFallback.Click, cmiRemoveTranslation.Click
         Try
             If MouseClickTranslation() IsNot Nothing Then StoreCellText(MouseClickNode, MouseClickLang, "", ITranslation.enumTranslationStatus.tsUnknown)
+            RefreshEditor()
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
@@ -755,6 +763,7 @@ Partial Public Class ctlToolWindow
             End If
             DoCopyOperation()
             StoreDirtyResources(MouseClickNode.MLProject, True)
+            RefreshEditor()
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
@@ -798,6 +807,7 @@ Partial Public Class ctlToolWindow
     Private Sub cmiTranslationMemory_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmiTranslationMemory.Click
         Try
             If MouseClickLang IsNot Nothing Then OpenTranslationMemory(MouseClickNode, MouseClickLang, False)
+            RefreshEditor()
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
@@ -1365,18 +1375,19 @@ Partial Public Class ctlToolWindow
                 Dim Parser As clsSourceParser = ParseStatement(MLProject, cf, ptv, Line, Line)
                 For i As Integer = 0 To Parser.SubStrings.Count - 1
                     If TextAt(Parser, i, Row) Then
+                        Dim Index As Integer = i
                         LastMove = Line - Origin
                         Log("{0}: text of line {1} found at line {2}", ComponentName, sni.LineNumber, Line)
                         sni.LineNumber = Line
                         sni.StartOfStatement = Line
                         sni.EndOfStatement = Line
-                        sni.IndexOnLine = i
+                        sni.IndexOnLine = Index
                         If UpdateCache Then
                             UpdateSourceCache(Row, Sub(ssr)
                                                        ssr.LineNumber = Line
                                                        ssr.StartOfStatement = Line
                                                        ssr.EndOfStatement = Line
-                                                       ssr.IndexOnLine = i
+                                                       ssr.IndexOnLine = Index
                                                    End Sub)
                         End If
                         Found = True

@@ -80,7 +80,7 @@ Partial Public Class ctlToolWindow
         Dim Root As IComponent = IDH.RootComponent
         Dim VB As Boolean = MLProject.ProgrammingLanguage = enumProgrammingLanguage.clVisualBasic
         Dim Self As String = If(VB, "Me.", "this.")
-        Log("ScanControlsSingleComponent() for {0} ({1})", CompName, Doc.FullName)
+        Log("ScanControlsSingleComponent() for {0} ({1})", CompName, If(Doc Is Nothing, "", Doc.FullName))
 
         Dim Info As New typeControlsScanInfo
         Info.ScanResourceNames = ScanResourceNames

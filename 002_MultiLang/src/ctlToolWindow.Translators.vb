@@ -170,7 +170,17 @@ Partial Class ctlToolWindow
         ShowProgressBar()
         InitProgressBar(IDs.Count * Targets.Count, MLString.ml_string(1259, "Online Translation"))
         Try
-            Count = TranslateMissingTexts(MLProject, Translator, Targets, IDs, AddressOf IncrementProgressBar, LimitReached)
+            ' A failed call (service not reached, credentials refused) is asked about; Retry goes on
+            ' with the texts still missing.
+            Do
+                Try
+                    Count = TranslateMissingTexts(MLProject, Translator, Targets, IDs, AddressOf IncrementProgressBar, LimitReached)
+                    Exit Do
+                Catch ex As Exception When OnlineTranslationErrorStatus(ex) <> enumMtStatus.mtError
+                    Log("{0} translation failed: {1}", Name, ex.Message)
+                    If AskRetryAfterTranslatorError(Translator, ex) <> DialogResult.Retry Then Exit Do
+                End Try
+            Loop
         Finally
             Log("{0} translation of {1}: {2} texts translated", Name, MLProject.ProjectName, Count)
             ShowProjectsList()

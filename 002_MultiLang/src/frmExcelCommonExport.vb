@@ -223,6 +223,7 @@ Friend Class frmExcelCommonExport
             ' Only a successful export closes the dialog. After a failure the user can adjust the
             ' options and try again.
             DialogResult = System.Windows.Forms.DialogResult.OK
+            Response = DialogResult
             Me.Hide()
         End If
 

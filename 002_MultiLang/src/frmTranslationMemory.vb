@@ -463,7 +463,7 @@ Partial Class frmTranslationMemory
                 Using newScope As New ServiceModel.OperationContextScope(client.InnerChannel)
                     ServiceModel.OperationContext.Current.OutgoingMessageProperties(ServiceModel.Channels.HttpRequestMessageProperty.Name) = requestProperty
 
-                    Translated = client.Translate("", TextToTranslate, mOriginal.MicrosoftTranslatorIetfTag, mNew.MicrosoftTranslatorIetfTag, "text/plain", "general")
+                    Translated = WithoutSynchronizationContext(Function() client.Translate("", TextToTranslate, mOriginal.MicrosoftTranslatorIetfTag, mNew.MicrosoftTranslatorIetfTag, "text/plain", "general"))
                 End Using
 
                 Translated = PostProcessOnlineTranslation(mMlProject, Translated)
@@ -497,6 +497,9 @@ Partial Class frmTranslationMemory
                 clsMessage.ShowMessage(s, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
             End If
+
+        Catch ex As Exception When OnlineTranslationErrorStatus(ex) <> enumMtStatus.mtError
+            If AskRetryAfterTranslatorError(enumOnlineTranslator.otMicrosoft, ex) = DialogResult.Retry Then btMicrosoftTranslator_Click(sender, e)
 
         Catch ex As Exception
 
@@ -592,6 +595,9 @@ Partial Class frmTranslationMemory
                 clsMessage.ShowMessage(s, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
             End If
+
+        Catch ex As Exception When OnlineTranslationErrorStatus(ex) <> enumMtStatus.mtError
+            If AskRetryAfterTranslatorError(enumOnlineTranslator.otGoogle, ex) = DialogResult.Retry Then btGoogleTranslator_Click(sender, e)
 
         Catch ex As Exception
 

@@ -126,8 +126,23 @@ Module modOnlineTranslation
         requestProperty.Headers.Add("Authorization", "Bearer " + token.access_token)
         Using newScope As New ServiceModel.OperationContextScope(Client.InnerChannel)
             ServiceModel.OperationContext.Current.OutgoingMessageProperties(ServiceModel.Channels.HttpRequestMessageProperty.Name) = requestProperty
-            Return Operation(Client)
+            Return WithoutSynchronizationContext(Function() Operation(Client))
         End Using
+    End Function
+
+    ''' <summary>
+    ''' Runs [Call] with no synchronization context. Mono's WCF client hands part of a call's work
+    ''' to the calling thread's context; on the UI thread, which waits for the reply, a call could
+    ''' hang for good.
+    ''' </summary>
+    Friend Function WithoutSynchronizationContext(Of T)(ByVal [Call] As Func(Of T)) As T
+        Dim Context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+        Try
+            Return [Call]()
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(Context)
+        End Try
     End Function
 
     ''' <summary>
@@ -233,6 +248,21 @@ Module modOnlineTranslation
             Ex = Ex.InnerException
         Loop
         Return enumMtStatus.mtError
+    End Function
+
+    ''' <summary>
+    ''' Tells of a failed call of an online translator; Retry when the user wants it made again. The
+    ''' Microsoft translator's dialog (frmProxy) also edits the proxy and can switch it off.
+    ''' </summary>
+    Friend Function AskRetryAfterTranslatorError(ByVal Translator As enumOnlineTranslator, ByVal Ex As Exception) As DialogResult
+        If Translator = enumOnlineTranslator.otGoogle Then
+            Return clsMessage.ShowMessage("Google translator: " & OnlineTranslationStatusText(OnlineTranslationErrorStatus(Ex)) & vbCrLf & Ex.Message,
+                                          MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning)
+        End If
+        Using f As New frmProxy
+            Dim Result As DialogResult = f.MicrosoftTranslatorError(Ex)
+            Return If(AddInSettings.UseMicrosoftTranslator, Result, DialogResult.Ignore)
+        End Using
     End Function
 
 #End Region

@@ -35,7 +35,7 @@ Public Class ToolWindowStartTests
             .GlobalDBConnectionMode = clsAddInSettings.enumGbdConnectionMode.SQLServerCompact
             .GlobalDBSQLCompactFileName = Path.Combine(mDir, "Global.sdf")
         End With
-        GdbSqlCompact.CreateDatabase(modGlobal.AddInSettings.GlobalDBSQLCompactFileName)
+        GlobalDatabaseTests.MakeDatabase(modGlobal.AddInSettings.GlobalDBSQLCompactFileName)
         ' A dialog would wait for a user: it is noted and closed.
         mDialogTimer.Start()
     End Sub

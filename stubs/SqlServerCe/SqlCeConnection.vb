@@ -1,4 +1,4 @@
-' Stand-in for SqlCeConnection, SqlCeTransaction and SqlCeEngine of System.Data.SqlServerCe (SQL Server
+' Stand-in for SqlCeConnection and SqlCeTransaction of System.Data.SqlServerCe (SQL Server
 ' Compact, Windows-only): the database is a SQLite file opened through Mono.Data.Sqlite.
 Imports System.Data.Common
 Imports System.Globalization
@@ -6,8 +6,8 @@ Imports Mono.Data.Sqlite
 
 ''' <summary>
 ''' "Data Source=file.sdf;..." opens file.sdf as a SQLite database. As with SQL Server Compact the file
-''' must exist (SqlCeEngine.CreateDatabase makes a new one); "Mode=Read..." opens it read-only, and a
-''' password is ignored (SQLite here has no encryption).
+''' must exist (a new one: sqlite3 file.sdf < GlobalDatabaseSchema.sql); "Mode=Read..." opens it read-only,
+''' and a password is ignored (SQLite here has no encryption).
 ''' </summary>
 Public NotInheritable Class SqlCeConnection
     Inherits DbConnection
@@ -156,28 +156,6 @@ Public NotInheritable Class SqlCeTransaction
 
     Public Overrides Sub Rollback()
         Inner.Rollback()
-    End Sub
-End Class
-
-''' <summary>Creates a new, empty database file, as SQL Server Compact's SqlCeEngine does.</summary>
-Public NotInheritable Class SqlCeEngine
-    Implements IDisposable
-
-    Public Property LocalConnectionString As String
-
-    Public Sub New(connectionString As String)
-        LocalConnectionString = connectionString
-    End Sub
-
-    Public Sub CreateDatabase()
-        Dim file = SqlCeConnection.FileName(LocalConnectionString)
-        If IO.File.Exists(file) Then Throw New IO.IOException("File already exists. Try using a different database name. [ File name = " & file & " ]")
-        Using c As New SqliteConnection(New SqliteConnectionStringBuilder() With {.DataSource = file}.ConnectionString)
-            c.Open()
-        End Using
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
     End Sub
 End Class
 

@@ -24,6 +24,8 @@ Public Module Program
             Console.Error.WriteLine("Usage: VisualStudioHost.exe SOLUTION(.sln or folder) [/addin:ADDIN.dll]  (add-in: " & AddInPath & ")")
             Return 2
         End If
+        ' Like Visual Studio, find the add-in's own dependencies (e.g. System.Resources.Extensions) in its folder.
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, Function(S, E) LoadBeside(AddInPath, E.Name)
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
 
@@ -51,6 +53,11 @@ Public Module Program
         CallAddIn("OnDisconnection", Sub() Ext.OnDisconnection(ext_DisconnectMode.ext_dm_HostShutdown, Custom))
         AddIn.Connected = False
         Return 0
+    End Function
+
+    Private Function LoadBeside(ByVal AddInPath As String, ByVal Name As String) As Assembly
+        Dim P As String = Path.Combine(Path.GetDirectoryName(AddInPath), New AssemblyName(Name).Name & ".dll")
+        Return If(File.Exists(P), Assembly.LoadFrom(P), Nothing)
     End Function
 
     ''' <summary>Runs one call into the add-in; like Visual Studio, the host goes on when it fails.</summary>

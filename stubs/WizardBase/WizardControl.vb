@@ -78,6 +78,8 @@ Namespace WizardBase
         Private mButtonHeight As Integer = 24
         Private mButtonWidth As Integer = 75
         Private mButtonSpacing As Integer = 8
+        ' Own visibility: Control.Visible reads False while the form is not shown yet.
+        Private mCancelVisible As Boolean = True, mHelpVisible As Boolean = True
         Private mNextCaption As String = "Next >"
         Private mFinishCaption As String = "Finish"
         Private mPageInformationMask As String = "Page {0} of {1}"
@@ -94,7 +96,8 @@ Namespace WizardBase
             ' The bar is docked first because it is added last.
             Controls.Add(mHost)
             Controls.Add(mBar)
-            AddHandler mBar.Resize, Sub() LayoutButtons()
+            ' On Layout, not Resize: it comes after the form's auto-scaling has moved the buttons.
+            AddHandler mBar.Layout, Sub() LayoutButtons()
             AddHandler mBar.Paint, Sub(s, e) e.Graphics.DrawLine(SystemPens.ControlDark, 0, 0, mBar.Width, 0)
             AddHandler mBack.Click, Sub() MoveBy(-1)
             AddHandler mNext.Click, AddressOf NextClicked
@@ -141,9 +144,10 @@ Namespace WizardBase
 
         Public Property CancelVisible As Boolean
             Get
-                Return mCancel.Visible
+                Return mCancelVisible
             End Get
             Set(value As Boolean)
+                mCancelVisible = value
                 mCancel.Visible = value
                 LayoutButtons()
             End Set
@@ -160,9 +164,10 @@ Namespace WizardBase
 
         Public Property HelpVisible As Boolean
             Get
-                Return mHelp.Visible
+                Return mHelpVisible
             End Get
             Set(value As Boolean)
+                mHelpVisible = value
                 mHelp.Visible = value
                 LayoutButtons()
             End Set
@@ -261,14 +266,14 @@ Namespace WizardBase
             mBar.Height = mButtonHeight + 2 * mButtonSpacing
             Dim x As Integer = mBar.Width - mButtonSpacing
             For Each b As Button In New Button() {mCancel, mNext, mBack}
-                If b IsNot mCancel OrElse b.Visible Then
+                If b IsNot mCancel OrElse mCancelVisible Then
                     x -= mButtonWidth
                     b.SetBounds(x, mButtonSpacing, mButtonWidth, mButtonHeight)
                     x -= If(b Is mCancel, mButtonSpacing, 0)
                 End If
             Next
             mHelp.SetBounds(mButtonSpacing, mButtonSpacing, mButtonWidth, mButtonHeight)
-            Dim left As Integer = If(mHelp.Visible, mHelp.Right + mButtonSpacing, mButtonSpacing)
+            Dim left As Integer = If(mHelpVisible, mHelp.Right + mButtonSpacing, mButtonSpacing)
             mPageInfo.Location = New Point(left, mButtonSpacing + (mButtonHeight - mPageInfo.Height) \ 2)
         End Sub
 #End Region

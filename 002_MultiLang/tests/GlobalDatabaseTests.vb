@@ -1,0 +1,181 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Linq
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports MultiLang
+
+''' <summary>
+''' The global translation database in SQL Server Compact mode (the SqlServerCe stand-in), on a file made
+''' from GlobalDatabaseSchema.sql as the README says: saving a project's translations from the tool window,
+''' finding them for a project of another solution, text matching, a language's IDs.
+''' </summary>
+Public Class GlobalDatabaseTests
+    Implements IDisposable
+
+    Private ReadOnly mDir As String = Path.Combine(Path.GetTempPath(), "mlgdb" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mFile As String = Path.Combine(mDir, "Global.sdf")
+    Private ReadOnly mDialogs As New List(Of String)
+    Private WithEvents mDialogTimer As New Timer With {.Interval = 300}
+
+    Public Sub New()
+        Directory.CreateDirectory(mDir)
+        MakeDatabase(mFile)
+        modGlobal.AddInSettings = New clsAddInSettings(12)
+        With modGlobal.AddInSettings
+            .ShowReselecedDialog = False
+            .UseMicrosoftTranslator = False
+            .UseGoogleTranslator = False
+            .GlobalDBAlwaysScan = False
+            .DefaultProjectStorage = enumProjectStorage.SingleXML
+            .GlobalDBConnectionMode = clsAddInSettings.enumGbdConnectionMode.SQLServerCompact
+            .GlobalDBSQLCompactFileName = mFile
+        End With
+        ' A dialog would wait for a user: it is noted and closed.
+        mDialogTimer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mDialogTimer.Dispose()
+        If modGlobal.gdb IsNot Nothing Then modGlobal.gdb.Close()
+        modGlobal.gdb = Nothing
+        Directory.Delete(mDir, True)
+    End Sub
+
+    ''' <summary>A new global database file: sqlite3 FileName &lt; GlobalDatabaseSchema.sql.</summary>
+    Friend Shared Sub MakeDatabase(ByVal FileName As String)
+        Using Connection As New SqliteConnection("Data Source=" & FileName)
+            Connection.Open()
+            Using Command As New SqliteCommand(File.ReadAllText(Path.Combine(RepositoryFolder(), "002_MultiLang", "src", "GlobalDatabaseSchema.sql")), Connection)
+                Command.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function RepositoryFolder() As String
+        Dim Folder As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(Folder, "stubs", "VisualStudioHost", "Sample"))
+            Folder = Path.GetDirectoryName(Folder)
+        Loop
+        Return Folder
+    End Function
+
+    Private Shared Sub CopyFolder(ByVal Source As String, ByVal Target As String)
+        Directory.CreateDirectory(Target)
+        For Each F As String In Directory.GetFiles(Source)
+            File.Copy(F, Path.Combine(Target, Path.GetFileName(F)))
+        Next
+        For Each D As String In Directory.GetDirectories(Source)
+            CopyFolder(D, Path.Combine(Target, Path.GetFileName(D)))
+        Next
+    End Sub
+
+    Private Sub mDialogTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mDialogTimer.Tick
+        For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+            mDialogs.Add(F.GetType().Name & ": " & F.Text)
+            F.Close()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A copy of the sample solution in the started tool window (which opens the global database), with
+    ''' WinFormsSample chosen: original language English, German added.
+    ''' </summary>
+    Private Function OpenSample(ByVal Name As String) As ctlToolWindow
+        CopyFolder(Path.Combine(RepositoryFolder(), "stubs", "VisualStudioHost", "Sample"), Path.Combine(mDir, Name))
+        Dim Dte As New VisualStudioHost.DteRoot(Path.Combine(mDir, Name, "Sample.sln"))
+        modGlobal.oDte = Dte
+        modGlobal.oDte2 = Dte
+        Dim Window As New ctlToolWindow With {.Dock = DockStyle.Fill}
+        Dim Frame As New Form With {.Size = New Drawing.Size(900, 600)}
+        Frame.Controls.Add(Window)
+        Frame.Show()
+        Window.InitAddInWindow()
+        Dim Project As clsProject = Window.cboProjects.Items.OfType(Of clsProject)().Single(Function(p) p.ProjectName = "WinFormsSample")
+        Project.ChangeOriginalLanguage("en-US")
+        Project.ScanInitializeComponents = True
+        Window.cboProjects.SelectedItem = Project
+        Project.Languages.AddToPdb(New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE")), Project.TranslationStore)
+        Return Window
+    End Function
+
+    ''' <summary>Opens the Tools menu (which picks the current project) and clicks one of its items.</summary>
+    Private Shared Sub ClickToolsItem(ByVal Window As ctlToolWindow, ByVal ItemName As String)
+        GetType(ctlToolWindow).GetMethod("tsbToolsMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Window, {Nothing, EventArgs.Empty})
+        Dim Item As ToolStripMenuItem = DirectCast(GetType(ctlToolWindow).GetField("_" & ItemName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Window), ToolStripMenuItem)
+        Assert.True(Item.Enabled, ItemName)
+        Item.PerformClick()
+    End Sub
+
+    Private Shared Function StringIdOf(ByVal Project As clsProject, ByVal Text As String) As Integer
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(Project.RootNodeControls.Nodes, Rows)
+        Return Rows.First(Function(r) r.OriginalText = Text).StringId
+    End Function
+
+    Private Function OpenDatabase() As IGlobalDatabase
+        Dim Db As IGlobalDatabase = New GdbSqlCompact
+        Db.Open(MakeSQLCompactConnectionString(mFile))
+        Return Db
+    End Function
+
+    <Fact>
+    Public Sub SavedTranslationsAreFoundForAProjectOfAnotherSolution()
+        Dim Window As ctlToolWindow = OpenSample("A")
+        Dim Project As clsProject = Assert.Single(modGlobal.ActiveProjects)
+        Project.StoreText(StringIdOf(Project, "Say hello"), Project.Languages.GetByIetfTag("de-DE"), "Sag hallo", ITranslation.enumTranslationStatus.tsEdited)
+        ClickToolsItem(Window, "tsmiSaveAllToGdbCurrentProject")
+        Dim Texts As Integer = modGlobal.gdb.GeneralTexts_Fill()
+        ' Saving again finds every text already there.
+        ClickToolsItem(Window, "tsmiSaveAllToGdbCurrentProject")
+        Assert.Equal(Texts, modGlobal.gdb.GeneralTexts_Fill())
+        Window.TermAddInWindow()
+        Window.FindForm().Dispose()
+
+        Window = OpenSample("B")
+        Project = Assert.Single(modGlobal.ActiveProjects)
+        ClickToolsItem(Window, "tsmiLookInGdbCurrentProject")
+        Dim Found As ITranslation = Project.TranslationStore.TranslationForIDAndLang(StringIdOf(Project, "Say hello"), "de-DE")
+        Assert.Equal("Sag hallo", Found.Text)
+        Assert.Equal(ITranslation.enumTranslationStatus.tsGlobalDatabase, Found.Status)
+        Window.TermAddInWindow()
+        Window.FindForm().Dispose()
+        Assert.Empty(mDialogs)
+    End Sub
+
+    <Fact>
+    Public Sub TextsMatchIgnoringCaseAndTrailingSpacesOnly()
+        Dim Db As IGlobalDatabase = OpenDatabase()
+        Dim English As IGdbLanguagesRow = Db.AddCultureInfoToGlobalDb(CultureInfo.GetCultureInfo("en"))
+        Db.GeneralIds_FillByStringID(Db.NewStringId(English.LanguageID))
+        Db.GeneralTexts_Update(Db.GeneralTexts.AddGeneralTextsRow(Db.GeneralIds(0), English, "Café menu", -1, True))
+
+        For Each Text As String In {"CAFÉ MENU", "café menu   "}
+            Assert.Equal(1, Db.GeneralTexts_FillByNeutralIDAndText(English.NeutralID, Text))
+        Next
+        For Each Text As String In {"Cafe menu", " Café menu", "Café menu."}
+            Assert.Equal(0, Db.GeneralTexts_FillByNeutralIDAndText(English.NeutralID, Text))
+        Next
+        Db.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AddedLanguageKeepsItsIdsInTheFile()
+        modGlobal.gdb = OpenDatabase()
+        Dim Austrian As New MyCultureInfo(CultureInfo.GetCultureInfo("de-AT"))
+        Austrian.AddToGdb()
+        modGlobal.gdb.Close()
+
+        modGlobal.gdb = OpenDatabase()
+        Dim Row As IGdbLanguagesRow = modGlobal.gdb.Languages.FindByIetfTag("de-AT")
+        Assert.Equal(Austrian.GdbLanguageId, Row.LanguageID)
+        Assert.Equal(CultureInfo.GetCultureInfo("de").LCID, Row.NeutralID)
+        ' Added again, it is found, not doubled.
+        Dim Again As New MyCultureInfo(CultureInfo.GetCultureInfo("de-AT"))
+        Again.AddToGdb()
+        Assert.Equal(Row.LanguageID, Again.GdbLanguageId)
+        Assert.Equal(1, modGlobal.gdb.Languages_Fill())
+    End Sub
+
+End Class

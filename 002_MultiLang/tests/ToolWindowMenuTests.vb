@@ -1,0 +1,144 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports System.Resources
+Imports MultiLang
+
+''' <summary>
+''' Menu jobs of the tool window over a copy of the sample solution (host stand-in): resources
+''' stored and imported again, duplicate string IDs merged, spreadsheets exported and imported.
+''' </summary>
+Public Class ToolWindowMenuTests
+    Implements IDisposable
+
+    Private ReadOnly mDir As String = Path.Combine(Path.GetTempPath(), "mlmenus" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mWindow As ctlToolWindow
+    Private ReadOnly mProject As clsProject
+    Private ReadOnly mGerman As New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE"))
+
+    Public Sub New()
+        Dim Sample As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "VisualStudioHost", "Sample")
+        CopyFolder(Path.GetFullPath(Sample), mDir)
+        If modGlobal.AddInSettings Is Nothing Then modGlobal.AddInSettings = New clsAddInSettings(12)
+        With modGlobal.AddInSettings
+            .DefaultProjectStorage = enumProjectStorage.SingleXML
+            .ShowReselecedDialog = False
+            .GlobalDBAlwaysScan = False
+        End With
+        Dim Dte As New VisualStudioHost.DteRoot(Path.Combine(mDir, "Sample.sln"))
+        modGlobal.oDte = Dte
+        modGlobal.oOutputPane = Dte.ToolWindows.OutputWindow.OutputWindowPanes.Add("Multi-Language Add-In")
+        mWindow = New ctlToolWindow()
+        modGlobal.tgvControlsGlobal = mWindow.tgvControls
+        modGlobal.tgvSourceGlobal = mWindow.tgvSource
+        modGlobal.tgvResourcesGlobal = mWindow.tgvResources
+        modGlobal.spProgressGlobal = mWindow.spProgress
+        GetType(ctlToolWindow).GetMethod("SolutionEv_Opened", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, Nothing)
+        mProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "WinFormsSample")
+        OpenProject()
+        mProject.Languages.AddToPdb(mGerman, mProject.TranslationStore)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mWindow.cboProjects.SelectedIndex = 0
+        mWindow.Dispose()
+        Directory.Delete(mDir, True)
+    End Sub
+
+    Private Sub OpenProject()
+        mProject.ChangeOriginalLanguage("en-US")
+        mProject.ScanInitializeComponents = True
+        mWindow.cboProjects.SelectedItem = mProject
+    End Sub
+
+    Private Shared Sub CopyFolder(ByVal Source As String, ByVal Target As String)
+        Directory.CreateDirectory(Target)
+        For Each F As String In Directory.GetFiles(Source)
+            File.Copy(F, Path.Combine(Target, Path.GetFileName(F)))
+        Next
+        For Each D As String In Directory.GetDirectories(Source)
+            CopyFolder(D, Path.Combine(Target, Path.GetFileName(D)))
+        Next
+    End Sub
+
+    Private Function ButtonRow() As clsLanguageGridRow
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(mProject.RootNodeControls.Nodes, Rows)
+        Return Rows.First(Function(r) r.OriginalText = "Say hello")
+    End Function
+
+    <Fact>
+    Public Sub StoredResourcesAreReadBackIntoAFreshStore()
+        mProject.StoreText(ButtonRow().StringId, mGerman, "Sag hallo", ITranslation.enumTranslationStatus.tsEdited)
+
+        mWindow.StoreResources(mProject, New MyCultureInfoCollection From {mGerman}, False, False)
+
+        Dim ResX As String = Path.Combine(mDir, "WinFormsSample", "Form1.de-DE.resx")
+        Using Reader As New ResXResourceReader(ResX)
+            Assert.Equal("Sag hallo", Reader.Cast(Of DictionaryEntry)().Single(Function(d) CStr(d.Key) = "Button1.Text").Value)
+        End Using
+        Assert.NotNull(mProject.GetPit("Form1.de-DE.resx"))
+
+        ' A fresh store: the project opened again without its store and caches.
+        mWindow.cboProjects.SelectedIndex = 0
+        For Each F As String In Directory.GetFiles(Path.Combine(mDir, "WinFormsSample"), "*_ml.xml")
+            File.Delete(F)
+        Next
+        OpenProject()
+        Assert.False(mProject.Languages.ExistsByIetfTag("de-DE"))
+
+        mWindow.ImportResources(mProject, New MyCultureInfoCollection From {New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE"))})
+
+        Dim Imported As ITranslation = mProject.TranslationStore.TranslationForIDAndLang(ButtonRow().StringId, "de-DE")
+        Assert.Equal("Sag hallo", Imported.Text)
+        Assert.Equal(ITranslation.enumTranslationStatus.tsImportedLocalization, Imported.Status)
+    End Sub
+
+    <Fact>
+    Public Sub MergeJoinsTwoStringIDsWithTheSameText()
+        Dim Store As ITranslationStore = mProject.TranslationStore
+        Dim Row As clsLanguageGridRow = ButtonRow()
+        Dim OldId As Integer = Row.StringId
+        Dim NewId As Integer = mProject.GetNewStringIDValue("")
+        mProject.StoreText(NewId, mProject.OriginalLanguage, "Say hello", ITranslation.enumTranslationStatus.tsOriginalText)
+        mProject.StoreText(OldId, mGerman, "Sag hallo", ITranslation.enumTranslationStatus.tsEdited)
+        Dim Item As New clsMergeItem(Store.TranslationForIDAndLang(OldId, "en-US"), mProject.ProjectName, Store) With {.NewStringID = NewId}
+
+        mWindow.MergeStringIDs(New List(Of clsMergeItem) From {Item})
+
+        Assert.Null(Store.GetStringID(OldId))
+        Assert.Equal(NewId, Row.StringId)
+        Assert.Equal(NewId, mProject.ProjectInfo.FindProperty("Form1.vb", "Button1.Text").StringID)
+        ' The target keeps its own texts and takes over those it lacked.
+        Assert.Equal("Sag hallo", Store.TranslationForIDAndLang(NewId, "de-DE").Text)
+    End Sub
+
+    <Fact>
+    Public Sub EditedSpreadsheetImportsBackAsSpreadsheetImport()
+        Dim Id As Integer = ButtonRow().StringId
+        mProject.StoreText(Id, mGerman, "Sag hallo", ITranslation.enumTranslationStatus.tsEdited)
+        For Each mci As MyCultureInfo In mProject.Languages
+            mci.Selected = True
+        Next
+        Dim Workbook As String = Path.Combine(mDir, "Texts.xls")
+        Dim Excel As Object = CreateObject("Excel.Application")
+        Assert.True(New clsSimpleExcel().ExportToWorksheet(mProject, Excel, Workbook, mProject.ProjectName, False, False, False, False))
+        ' The German text of the button is changed in the workbook, which is then saved as .ods.
+        Dim Book As Object = Excel.Workbooks.Open(Workbook)
+        Dim Sheet As Object = Book.Worksheets(1)
+        Dim Row As Integer = Enumerable.Range(1, 100).First(Function(r) CStr(Sheet.Cells(r, 1).Text) = CStr(Id))
+        Dim Column As Integer = Enumerable.Range(2, 10).First(Function(c) CStr(Sheet.Cells(Row, c).Text) = "Sag hallo")
+        Sheet.Cells(Row, Column).Value = "Hallo sagen"
+        Book.Save()
+        Book.Close(False)
+        Excel.Quit()
+        Dim Ods As String = mWindow.SaveAsOpenDocument(Workbook)
+
+        Assert.True(mWindow.ImportSpreadsheetFile(mProject, Ods))
+
+        Dim Imported As ITranslation = mProject.TranslationStore.TranslationForIDAndLang(Id, "de-DE")
+        Assert.Equal("Hallo sagen", Imported.Text)
+        Assert.Equal(ITranslation.enumTranslationStatus.tsExcelImport, Imported.Status)
+    End Sub
+
+End Class
