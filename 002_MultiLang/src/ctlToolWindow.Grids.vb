@@ -400,6 +400,7 @@ Partial Public Class ctlToolWindow
         LangEdit = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         mEditCancelled = False
         ' A right click on the cell being edited opens the grid menu, not the text box's own.
+        e.Control.ContextMenu = Nothing
         e.Control.ContextMenuStrip = cmGrids
     End Sub
 

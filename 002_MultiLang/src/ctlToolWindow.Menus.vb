@@ -689,9 +689,7 @@ Partial Public Class ctlToolWindow
                 AddInSettings.ExcelRecentDirectory = Path.GetDirectoryName(FileName)
                 AddInSettings.SaveToRegistry()
             End If
-            If Not ImportSpreadsheetFile(MenuCommandProject, FileName) Then
-                clsMessage.ShowMessage(String.Format("{0}{1}holds no sheet in a format of the spreadsheet export.", FileName, vbCrLf), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-            End If
+            ImportSpreadsheetFile(MenuCommandProject, FileName)
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
@@ -700,7 +698,7 @@ Partial Public Class ctlToolWindow
     ''' <summary>
     ''' Imports the translations of a workbook (.xls, .xlsx, .ods) in one of the export formats: the
     ''' whole-workbook formats first (structured, then multiple projects), else every sheet in the
-    ''' standard or the simple format. False when no format fits.
+    ''' standard or the simple format. False (after telling the user) when no format fits.
     ''' </summary>
     Friend Function ImportSpreadsheetFile(ByVal MLProject As clsProject, ByVal FileName As String) As Boolean
         Dim Imported As Boolean = False
@@ -731,6 +729,9 @@ Partial Public Class ctlToolWindow
                                       End If
                                   Next
                               Next
+                              If Not Imported Then
+                                  clsMessage.ShowMessage(String.Format("{0}{1}holds no sheet in a format of the spreadsheet export.", FileName, vbCrLf), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+                              End If
                           Finally
                               Book.Close(False)
                           End Try
