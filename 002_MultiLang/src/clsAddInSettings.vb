@@ -1704,8 +1704,9 @@ Class clsAddInSettings
   Public Sub LoadFromRegistry()
     Try
       ' The help file defaults to MLNET.chm beside the add-in assembly. For example, an assembly
-      ' at C:\AddIn\ml.dll gives C:\AddIn\MLNET.chm. A saved HelpFileName overrides this.
-      Dim strLocationOfDLL As String = System.Reflection.Assembly.GetExecutingAssembly.Location
+      ' at C:\AddIn\ml.dll gives C:\AddIn\MLNET.chm. A saved HelpFileName overrides this. CodeBase is the
+      ' assembly's own place also when it runs from a shadow copy.
+      Dim strLocationOfDLL As String = New Uri(System.Reflection.Assembly.GetExecutingAssembly.CodeBase).LocalPath
       Dim strDirectoryOfDLL As String = System.IO.Path.GetDirectoryName(strLocationOfDLL)
       mHelpFileName = strDirectoryOfDLL + "\MLNET.chm"
       ' CreateSubKey opens the key, or creates it empty on first run, so the GetValue calls below
@@ -1713,6 +1714,12 @@ Class clsAddInSettings
       Dim Key As RegistryKey = Registry.CurrentUser.CreateSubKey(mRegKeySettings)
       Dim KeyCommon As RegistryKey = Registry.CurrentUser.CreateSubKey(RegKeyCommon)
       Dim KeyBoulevard As RegistryKey = Registry.CurrentUser.CreateSubKey(RegKeyBoulevard)
+      ' The managed-code templates ship in Templates beside the add-in assembly. They are used when
+      ' the registry has no path or an empty one (SaveToRegistry stores unset paths as "").
+      Dim Template = Function(Name As String, FileName As String) As String
+                       Dim Value As String = Key.GetValue(Name, "")
+                       Return If(String.IsNullOrEmpty(Value), System.IO.Path.Combine(strDirectoryOfDLL, "Templates", FileName), Value)
+                     End Function
 
       ' String settings default to an empty string, so after a full load none of them is Nothing.
       ' SaveToRegistry relies on this, because SetValue throws on a Nothing value.
@@ -1721,10 +1728,10 @@ Class clsAddInSettings
       mHelpFileName = Key.GetValue("HelpFileName", mHelpFileName)
       mPdbTemplate = Key.GetValue("PdbTemplate", "")
       mSdfTemplate = Key.GetValue("SdfTemplate", "")
-      mVBMlStringTemplate = Key.GetValue("VB_MlStringTemplate", "")
-      mVBLangSelectTemplate = Key.GetValue("VB_LangSelectTemplate", "")
-      mCSMlStringTemplate = Key.GetValue("CS_MlStringTemplate", "")
-      mCSLangSelectTemplate = Key.GetValue("CS_LangSelectTemplate", "")
+      mVBMlStringTemplate = Template("VB_MlStringTemplate", "MlString.vb")
+      mVBLangSelectTemplate = Template("VB_LangSelectTemplate", "SelectLanguage.vb")
+      mCSMlStringTemplate = Template("CS_MlStringTemplate", "MlString.cs")
+      mCSLangSelectTemplate = Template("CS_LangSelectTemplate", "SelectLanguage.cs")
       mSD_VBMlStringTemplate = Key.GetValue("VB_SD_MlStringTemplate", "")
       mSD_VBLangSelectTemplate = Key.GetValue("VB_SD_LangSelectTemplate", "")
       mSD_CSMlStringTemplate = Key.GetValue("CS_SD_MlStringTemplate", "")

@@ -12,7 +12,7 @@ Imports System.Web
 Imports Wintellect.PowerCollections
 
 
-Class clsHtmlParser
+Partial Class clsHtmlParser
     ''' <summary>
     ''' Values are row indices into StateEventTable, so they must stay consecutive from 0 and in the
     ''' same order as the table rows.

@@ -193,6 +193,8 @@ Partial Public Class ctlToolWindow
             p.DropText(Node.StringId, lng)
         Else
             Dim Old As ITranslation = p.TranslationStore.TranslationForIDAndLang(Node.StringId, lng.IetfTag)
+            ' The store may change the translation object itself, so its old text is kept here.
+            Dim OldText As String = If(Old Is Nothing, Nothing, Old.Text)
             If p.StoreText(Node.StringId, lng, NewText, Status) = ITranslationStore.AddTranslationStatus.Cancelled Then
                 Cancelled = True
                 If Behaviour = enumMultipleUsageBehaviour.MultipleUsageAsk Then
@@ -201,7 +203,7 @@ Partial Public Class ctlToolWindow
                 Exit Sub
             End If
             ' A new current text puts the translations made from the old one out of date.
-            If p.IsOriginalLanguage(lng) AndAlso Old IsNot Nothing AndAlso Old.Text <> NewText Then
+            If p.IsOriginalLanguage(lng) AndAlso OldText IsNot Nothing AndAlso OldText <> NewText Then
                 For Each t As ITranslation In p.TranslationStore.TranslationsForID(Node.StringId)
                     If Not p.IsOriginalLanguage(t.IetfTag) Then p.TranslationStore.SetTranslationStatus(t, ITranslation.enumTranslationStatus.tsOutOfDate)
                 Next
@@ -295,6 +297,9 @@ Partial Public Class ctlToolWindow
     ''' </summary>
     Private Sub UsageForm_NodeClicked(ByVal Node As clsLanguageGridRow) Handles UsageForm.NodeClicked
         Try
+            ' While the edit that opened the usage dialog is still being committed, moving the current
+            ' cell would commit it again and open the dialog once more.
+            If Node.Grid IsNot Nothing AndAlso Node.Grid.IsCurrentCellInEditMode Then Exit Sub
             ShowNodeInGrid(Node, -1)
         Catch ex As Exception
             Log("NodeClicked: {0}", ex.Message)
@@ -1345,7 +1350,11 @@ Partial Public Class ctlToolWindow
 
     Private Function ParseStatement(ByVal p As clsProject, ByVal cf As clsFile, ByVal ptv As TextViewWrapper, ByVal FirstLine As Integer, ByVal LastLine As Integer) As clsSourceParser
         Dim Parser As New clsSourceParser(cf.ProgLang, p.MlHideCommentString)
-        Parser.Parse(New MyCodeBuffer(ptv, FirstLine, LastLine), p, cf, False, Nothing)
+        ' Without the line break after the statement, so that the parser ends on its last line
+        ' (QuickSetHidden writes the MLHIDE comment on that line).
+        Dim epEnd As EnvDTE.EditPoint = ptv.EditPointAtLineAndOffset(LastLine, 1)
+        epEnd.EndOfLine()
+        Parser.Parse(New MyCodeBuffer(ptv.EditPointAtLineAndOffset(FirstLine, 1).GetText(epEnd), FirstLine, 1), p, cf, False, Nothing)
         Return Parser
     End Function
 

@@ -394,8 +394,8 @@ Partial Public Class ctlToolWindow
             Case Else : SetComponentNodeImageControls(ComponentNode, "System.Web.UI.Page")
         End Select
         ComponentNode.Collapse()
-        ' clsHtmlParser has no page scan yet (only web.config): the markup of the page gives no rows.
-        Log("The markup of {0} is not scanned", foc.InternalName)
+        ' The page's node tree; no rows are made from it yet.
+        HtmlParser.ScanHtmlFile(foc)
         Return ComponentNode
     End Function
 

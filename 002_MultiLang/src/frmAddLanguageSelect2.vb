@@ -1720,7 +1720,7 @@ Friend Class frmAddLanguageSelect2
   ''' <summary>
   ''' Clears the row selection the grid makes when shown, so no step looks selected.
   ''' </summary>
-  Private Sub frmAddLanguageSelect2_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+  Private Sub frmAddLanguageSelect2_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.Shown
 
     dgActionList.ClearSelection()
 

@@ -103,7 +103,7 @@ Partial Class frmGlobalAlternatives
         Me.MinimizeBox = False
         Me.Name = "frmGlobalAlternatives"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Alternative Translations"
         CType(Me.dgvTexts, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

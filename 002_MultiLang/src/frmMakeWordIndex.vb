@@ -6,7 +6,7 @@ Friend Class frmMakeWordIndex
 
   Private Sub frmMakeWordIndex_Activated(ByVal sender As System.Object, _
                                          ByVal e As System.EventArgs) _
-                                         Handles Me.Activated
+                                         Handles Me.Activated, Me.Shown
     Dim cultureInfo As System.Globalization.CultureInfo
     Dim languageID As Integer
     Dim neutralLanguageID As Integer

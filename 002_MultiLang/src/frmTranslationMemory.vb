@@ -262,7 +262,7 @@ Partial Class frmTranslationMemory
         Return NewList
     End Function
 
-    Private Sub frmTranslationMemory_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub frmTranslationMemory_Activated(sender As Object, e As EventArgs) Handles Me.Activated, Me.Shown
 
         Try
 

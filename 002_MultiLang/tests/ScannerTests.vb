@@ -197,4 +197,44 @@ Public Class ScannerTests
         p.CloseDatabase()
     End Sub
 
+    <Fact>
+    Public Sub HtmlParser_FindsPageTextAndLabelTextAndHidesMlHidePart()
+        File.WriteAllText(Path.Combine(mDir, "Web1.vbproj"),
+            "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Web1</RootNamespace></PropertyGroup>" &
+            "<ItemGroup><Content Include=""Default.aspx"" /><Compile Include=""Default.aspx.vb""><DependentUpon>Default.aspx</DependentUpon></Compile></ItemGroup></Project>")
+        File.WriteAllText(Path.Combine(mDir, "Default.aspx.vb"), "Partial Class _Default" & vbCrLf & "End Class" & vbCrLf)
+        File.WriteAllText(Path.Combine(mDir, "Default.aspx"),
+            "<%@ Page Language=""VB"" %>" & vbCrLf &
+            "<html><head><title>Start</title></head><body>" & vbCrLf &
+            "  <p>Hello <b>big</b>   world</p>" & vbCrLf &
+            "  <asp:Label ID=""lblName"" runat=""server"" Text=""Your name"" />" & vbCrLf &
+            "  <%-- MLHIDE --%><p>Secret</p>" & vbCrLf &
+            "</body></html>" & vbCrLf)
+        Dim Dte As New VisualStudioHost.DteRoot(mDir)
+        modGlobal.oDte = Dte
+        modGlobal.oOutputPane = Dte.ToolWindows.OutputWindow.OutputWindowPanes.Add("MultiLang")
+        Dim p As clsProject = OpenProject(Dte.Solution.Projects.Item(1))
+        p.InitialiseFormsAndControls()
+        Dim foc As clsFormOrControl = p.FormsAndControls.FindByInternalName("Default.aspx")
+
+        Dim Parser As New clsHtmlParser
+        Parser.ScanWebConfig(p)
+        Dim Nodes As New List(Of HtmlStringInfo)
+        Dim Walk As Action(Of HtmlStringInfo) = Sub(n)
+                                                   Nodes.Add(n)
+                                                   n.ChildNodes.ForEach(Walk)
+                                               End Sub
+        Walk(Parser.ScanHtmlFile(foc))
+        Dim Texts = Nodes.Where(Function(n) n.AspNodeType = enumAspNodeType.Text).ToList()
+        Assert.Equal({"Hello <b>big</b> world", "Secret"}, Texts.Select(Function(n) n.Text))
+        Assert.Equal(3, Texts(0).OuterPos.Line)
+        Assert.Equal(enumHtmlStringType.Basic, Texts(0).StringType)
+        Assert.Equal(enumHtmlStringType.Hidden, Texts(1).StringType)
+        Dim Label As HtmlStringInfo = Nodes.Single(Function(n) n.AspNodeType = enumAspNodeType.AspTag AndAlso n.TagIs("Label"))
+        Assert.Equal("lblName", Label.TagIdAttribute)
+        Assert.Equal("Your name", Label.ChildNodes.Single().Text)
+        Assert.Equal("Text", Label.ChildNodes.Single().AttributeName)
+        p.CloseDatabase()
+    End Sub
+
 End Class

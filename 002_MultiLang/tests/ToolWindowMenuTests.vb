@@ -141,4 +141,41 @@ Public Class ToolWindowMenuTests
         Assert.Equal(ITranslation.enumTranslationStatus.tsExcelImport, Imported.Status)
     End Sub
 
+    <Fact>
+    Public Sub LanguageSelectionFormAndMlStringModuleAreAddedWithTheProjectsCultures()
+        Dim Before As Boolean
+        mProject.AddMlStringModule(Before)
+        ' The menu's dialog is run with Add Now; message boxes it may show are closed.
+        Dim Shown As New List(Of String)
+        Dim Closer As New Timer With {.Interval = 300}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                        Shown.Add(F.GetType().Name)
+                                        If TypeOf F Is frmAddLanguageSelect2 Then
+                                            ' Clicked later, so that this handler can close the message boxes the click shows.
+                                            Closer.Stop()
+                                            F.BeginInvoke(Sub()
+                                                              Closer.Start()
+                                                              DirectCast(F, frmAddLanguageSelect2).btDoIt.PerformClick()
+                                                              F.Close()
+                                                          End Sub)
+                                        Else
+                                            F.Close()
+                                        End If
+                                    Next
+                                End Sub
+        Closer.Start()
+        GetType(ctlToolWindow).GetMethod("tsbRuntimeSupportMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
+        DirectCast(GetType(ctlToolWindow).GetField("_tsmiAddLanguageSelectionFormOrControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
+        Closer.Dispose()
+
+        Assert.False(Before)
+        Assert.Equal({"frmAddLanguageSelect2"}, Shown)
+        Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
+        Dim Module1 As String = File.ReadAllText(Path.Combine(Dir, "MlString.vb"))
+        Assert.Contains("SupportedCultures As String() = {""en-US"", ""de-DE""}", Module1)
+        Assert.Contains("RootNamespace As String = ""WinFormsSample""", Module1)
+        Assert.NotNull(mProject.GetPit("SelectLanguage.vb"))
+    End Sub
+
 End Class

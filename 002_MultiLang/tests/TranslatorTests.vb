@@ -92,6 +92,19 @@ Public Class TranslatorTests
     End Sub
 
     <Fact>
+    Public Sub ReopenedProjectLanguagesKnowTheirTranslatorSupport()
+        MTIetfTags = TestMicrosoftTranslator()
+        MTStatus = enumMtStatus.mtAvailable
+        OpenProject("Hello").CloseDatabase()
+
+        Dim p As New clsProject(New FakeProject(Path.Combine(mDir, "WindowsApp1.vbproj")))
+        p.OpenDataStore()
+        Assert.True(p.Languages.GetByIetfTag("de-DE").MicrosoftTranslatorSupport)
+        Assert.Equal("de", p.Languages.GetByIetfTag("de-DE").MicrosoftTranslatorIetfTag)
+        p.CloseDatabase()
+    End Sub
+
+    <Fact>
     Public Sub RefusedCredentialsAndUnreachableServiceGiveTheirStatus()
         MTAccess = New AdmAuthentication("", "")
         Assert.Equal(enumMtStatus.mtAccessDenied, OnlineTranslationErrorStatus(Record.Exception(Sub() TestMicrosoftTranslator())))

@@ -51,6 +51,7 @@ Public Class StandInServer
     Private Const SoapNs As String = "http://schemas.xmlsoap.org/soap/envelope/"
     Private Const TranslatorNs As String = "http://api.microsofttranslator.com/V2"
     Private Const ArraysNs As String = "http://schemas.microsoft.com/2003/10/Serialization/Arrays"
+    Private Const TokenMark As String = "standin."
 
     ' Tags, format specifiers ({0}, %s, %-5.2f, %%), escapes (\n) and entities are kept as they are.
     Private Shared ReadOnly Kept As New Regex("(<[^>]*>|\{[0-9][^}]*\}|%[-+ #0-9.]*[diufFeEgGxXoscpn%]|\\[abfnrtv]|&#?[a-zA-Z0-9]+;)")
@@ -58,7 +59,6 @@ Public Class StandInServer
     Private ReadOnly mListener As New HttpListener()
     Private ReadOnly mGlossary As New Dictionary(Of String, String)
     Private ReadOnly mLanguages As New SortedSet(Of String) From {"en"}
-    Private ReadOnly mTokens As New HashSet(Of String)
 
     Public ReadOnly Property Port As Integer
     Public Property Log As TextWriter
@@ -221,10 +221,8 @@ Public Class StandInServer
             Reply(ctx, 400, "application/json", "{""error"":""invalid_client"",""error_description"":""ACS50012: Authentication failed.""}")
             Return 400
         End If
-        Dim tok As String = Guid.NewGuid().ToString("N")
-        SyncLock mTokens
-            mTokens.Add(tok)
-        End SyncLock
+        ' Tokens carry the stand-in's mark, so a token stays good when the stand-in is restarted.
+        Dim tok As String = TokenMark & Guid.NewGuid().ToString("N")
         Reply(ctx, 200, "application/json", String.Format(
               "{{""token_type"":""http://schemas.xmlsoap.org/ws/2009/11/swt-token-profile-1.0"",""access_token"":""{0}"",""expires_in"":""600"",""scope"":""{1}""}}",
               tok, Json(If(form("scope"), ""))))
@@ -239,10 +237,7 @@ Public Class StandInServer
         Dim op As XElement = XDocument.Parse(body).Root.Element(XName.Get("Body", SoapNs)).Elements().First()
         Dim arg = Function(n As String) CStr(op.Element(XName.Get(n, TranslatorNs)))
         Dim auth As String = If(ctx.Request.Headers("Authorization"), arg("appId"))
-        Dim known As Boolean
-        SyncLock mTokens
-            known = auth IsNot Nothing AndAlso auth.StartsWith("Bearer ") AndAlso mTokens.Contains(auth.Substring(7).Trim())
-        End SyncLock
+        Dim known As Boolean = auth IsNot Nothing AndAlso auth.StartsWith("Bearer " & TokenMark)
         If Not known Then
             Reply(ctx, 401, "text/plain", "Invalid or missing access token")
             Return 401

@@ -1,0 +1,166 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports MultiLang
+
+''' <summary>
+''' The grids of the tool window over a copy of the sample solution (host stand-in): texts typed
+''' into a language cell, the current text, selecting, hiding and filtering source code strings,
+''' and the navigation and search rules.
+''' </summary>
+Public Class ToolWindowGridTests
+    Implements IDisposable
+
+    Private ReadOnly mDir As String = Path.Combine(Path.GetTempPath(), "mlgrids" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly mWindow As ctlToolWindow
+    Private ReadOnly mProject As clsProject
+    Private ReadOnly mGerman As New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE"))
+
+    Public Sub New()
+        Dim Sample As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "VisualStudioHost", "Sample")
+        CopyFolder(Path.GetFullPath(Sample), mDir)
+        If modGlobal.AddInSettings Is Nothing Then modGlobal.AddInSettings = New clsAddInSettings(12)
+        With modGlobal.AddInSettings
+            .DefaultProjectStorage = enumProjectStorage.SingleXML
+            .ShowReselecedDialog = False
+            .CacheAdditionalInformation = True
+            .GlobalDBAlwaysScan = False
+            .ShowEscapeSequences = clsAddInSettings.DisplayEscapeSequences.FormattedText
+        End With
+        modGlobal.oDte = New VisualStudioHost.DteRoot(Path.Combine(mDir, "Sample.sln"))
+        mWindow = New ctlToolWindow()
+        modGlobal.tgvControlsGlobal = mWindow.tgvControls
+        modGlobal.tgvSourceGlobal = mWindow.tgvSource
+        modGlobal.tgvResourcesGlobal = mWindow.tgvResources
+        modGlobal.spProgressGlobal = mWindow.spProgress
+        Invoke("SolutionEv_Opened")
+        mProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "WinFormsSample")
+        mProject.ChangeOriginalLanguage("en-US")
+        mProject.UseNamedResources = False
+        mProject.ScanInitializeComponents = True
+        mWindow.cboProjects.SelectedItem = mProject
+        mProject.Languages.AddToPdb(mGerman, mProject.TranslationStore)
+        Invoke("InitLanguageColumns", New Object() {Nothing})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mWindow.cboProjects.SelectedIndex = 0
+        mWindow.Dispose()
+        Directory.Delete(mDir, True)
+    End Sub
+
+    Private Sub Invoke(ByVal Method As String, Optional ByVal Args() As Object = Nothing)
+        GetType(ctlToolWindow).GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, Args)
+    End Sub
+
+    Private Shared Sub CopyFolder(ByVal Source As String, ByVal Target As String)
+        Directory.CreateDirectory(Target)
+        For Each F As String In Directory.GetFiles(Source)
+            File.Copy(F, Path.Combine(Target, Path.GetFileName(F)))
+        Next
+        For Each D As String In Directory.GetDirectories(Source)
+            CopyFolder(D, Path.Combine(Target, Path.GetFileName(D)))
+        Next
+    End Sub
+
+    Private Function SourceRow(ByVal Text As String) As clsLanguageGridRow
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(mProject.RootNodeSource.Nodes, Rows)
+        Return Rows.First(Function(r) r.OriginalText = Text)
+    End Function
+
+    Private Function Column(ByVal IetfTag As String) As Integer
+        Return mWindow.tgvSource.Columns.OfType(Of clsDgvLanguageTextColumn)().First(Function(c) c.LanguageIetfTag = IetfTag).Index
+    End Function
+
+    ''' <summary>What the user types into the cell, as the grid hands it over when the edit ends.</summary>
+    Private Sub Type(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String, ByVal Text As String)
+        mWindow.tgv_CellValuePushed(mWindow.tgvSource, New DataGridViewCellValueEventArgs(Column(IetfTag), Row.VirtualIndex) With {.Value = Text})
+    End Sub
+
+    Private Function Shown(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String) As Object
+        Dim e As New DataGridViewCellValueEventArgs(Column(IetfTag), Row.VirtualIndex)
+        mWindow.tgv_CellValueNeeded(mWindow.tgvSource, e)
+        Return e.Value
+    End Function
+
+    Private Function Code(ByVal FileName As String) As String
+        Using View As New TextViewWrapper(mProject.FormsAndControls.Files.FindByInternalName(FileName).Pit)
+            Return View.FullText
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub SelectedStringTakesATypedTranslationAndLosesItWhenEmptied()
+        Dim Hello As clsLanguageGridRow = SourceRow("Hello ")
+        mWindow.ToggleSelected(mWindow.tgvSource, Hello)
+        Assert.True(modGlobal.IsEnabled(Hello.NodeType))
+        Assert.Contains(String.Format("ml_string({0},""Hello "")", Hello.StringId), Code("Form1.vb"))
+
+        Type(Hello, "de-DE", "Hallo ")
+        Dim t As ITranslation = mProject.TranslationStore.TranslationForIDAndLang(Hello.StringId, "de-DE")
+        Assert.Equal("Hallo ", t.Text)
+        Assert.Equal(ITranslation.enumTranslationStatus.tsEdited, t.Status)
+        Assert.Equal("Hallo ", Shown(Hello, "de-DE"))
+
+        Type(Hello, "de-DE", "")
+        Assert.Null(mProject.TranslationStore.TranslationForIDAndLang(Hello.StringId, "de-DE"))
+        Assert.Null(Shown(Hello, "de-DE"))
+    End Sub
+
+    <Fact>
+    Public Sub NewCurrentTextPutsTheTranslationsOutOfDate()
+        Dim Hello As clsLanguageGridRow = SourceRow("Hello ")
+        mWindow.ToggleSelected(mWindow.tgvSource, Hello)
+        Type(Hello, "de-DE", "Hallo ")
+        Type(Hello, "en-US", "Hi ")
+        Assert.Equal(ITranslation.enumTranslationStatus.tsOutOfDate, mProject.TranslationStore.TranslationForIDAndLang(Hello.StringId, "de-DE").Status)
+    End Sub
+
+    <Fact>
+    Public Sub HiddenLineGetsTheMlHideCommentAndShowingRemovesIt()
+        Dim Goodbye As clsLanguageGridRow = SourceRow("Goodbye")
+        mWindow.ToggleHidden(mWindow.tgvSource, Goodbye)
+        Assert.True(Goodbye.IsHidden)
+        Assert.Contains("MLHIDE", Code("Form1.vb").Split(ControlChars.Lf).First(Function(l) l.Contains("""Goodbye""")))
+        mWindow.ToggleHidden(mWindow.tgvSource, Goodbye)
+        Assert.False(Goodbye.IsHidden)
+        Assert.DoesNotContain("MLHIDE", Code("Form1.vb"))
+    End Sub
+
+    <Fact>
+    Public Sub FilterSelectsOnlyTheMatchingStrings()
+        mWindow.FilterInSourceCode("^Opened", enumFilterAction.faSelect, False, False, enumSearchOption.soStringOnly)
+        Assert.True(modGlobal.IsEnabled(SourceRow("Opened at {0:t}").NodeType))
+        Assert.False(modGlobal.IsEnabled(SourceRow("Goodbye").NodeType))
+        Assert.Contains("ml_string(", Code("Form2.vb"))
+    End Sub
+
+    <Fact>
+    Public Sub NextMissingTranslationSkipsTranslatedAndUnselectedRowsAndWrapsAround()
+        Dim Hello As clsLanguageGridRow = SourceRow("Hello "), Greeting As clsLanguageGridRow = SourceRow("Greeting")
+        mWindow.SelectOrDeselectNodes(New List(Of clsLanguageGridRow) From {Hello, Greeting}, True)
+        Type(Greeting, "de-DE", "Gruß")
+        ' From Greeting on, the next row without German text is Hello, before it in the tree.
+        Assert.Same(Hello, mWindow.FindNextNode(mWindow.tgvSource, Greeting, ctlToolWindow.enumGotoNext.gnMissing, "de-DE"))
+        Type(Hello, "de-DE", "Hallo ")
+        Assert.Null(mWindow.FindNextNode(mWindow.tgvSource, Greeting, ctlToolWindow.enumGotoNext.gnMissing, "de-DE"))
+    End Sub
+
+    <Fact>
+    Public Sub SearchIgnoresAmpersandsAndCaseOnlyWhenAsked()
+        Dim Hello As clsLanguageGridRow = SourceRow("Hello ")
+        modGlobal.SearchInfo.SearchText = "h&ELLO"
+        modGlobal.SearchInfo.LanguageMode = enumSearchLanguages.slCurrentText
+        modGlobal.SearchInfo.IgnoreAndSigns = True
+        modGlobal.SearchInfo.CaseSensitive = False
+        modGlobal.SearchInfo.MatchFullString = False
+        Assert.True(mWindow.SearchMatches(Hello))
+        modGlobal.SearchInfo.CaseSensitive = True
+        Assert.False(mWindow.SearchMatches(Hello))
+        modGlobal.SearchInfo.CaseSensitive = False
+        modGlobal.SearchInfo.MatchFullString = True
+        Assert.False(mWindow.SearchMatches(Hello))
+    End Sub
+
+End Class
