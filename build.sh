@@ -21,7 +21,7 @@ rc=${PIPESTATUS[0]}
 python3 - <<'PY'
 import re
 t=f=s=0
-for m in re.finditer(r"Total: (\d+), Errors: (\d+), Failed: (\d+), Skipped: (\d+)", open('/tmp/xunit.out').read()):
+for m in re.finditer(r"Total:\s+(\d+),\s+Errors:\s+(\d+),\s+Failed:\s+(\d+),\s+Skipped:\s+(\d+)", open('/tmp/xunit.out').read()):
     t+=int(m[1]); f+=int(m[2])+int(m[3]); s+=int(m[4])
 print(f"{t-f-s} passed, {f} failed, {s} skipped")
 PY
