@@ -394,10 +394,44 @@ Partial Public Class ctlToolWindow
             Case Else : SetComponentNodeImageControls(ComponentNode, "System.Web.UI.Page")
         End Select
         ComponentNode.Collapse()
-        ' The page's node tree; no rows are made from it yet.
-        HtmlParser.ScanHtmlFile(foc)
+        AddHtmlRows(foc, ComponentNode, HtmlParser.ScanHtmlFile(foc), New HashSet(Of String))
         Return ComponentNode
     End Function
+
+    ''' <summary>
+    ''' Rows for the child nodes of a page node, nested as the nodes are. A text gets its string ID
+    ''' as a control property does: the stored one, else a new one holding the text in the original
+    ''' language. It is enabled when its tag has a meta:resourcekey, hidden when marked MLHIDE or
+    ''' hidden in the store. A full name already taken in the page gets a "#n" suffix.
+    ''' </summary>
+    Private Sub AddHtmlRows(ByVal foc As clsFormOrControl, ByVal ParentRow As clsLanguageGridRow, ByVal Parent As HtmlStringInfo, ByVal Names As HashSet(Of String))
+        For Each hsi As HtmlStringInfo In Parent.ChildNodes
+            Dim IsTag As Boolean = hsi.AspNodeType = enumAspNodeType.AspTag OrElse hsi.AspNodeType = enumAspNodeType.Template
+            Dim Name As String = If(IsTag, If(String.IsNullOrEmpty(hsi.TagIdAttribute), hsi.Tag, hsi.TagIdAttribute), hsi.AttributeName)
+            If String.IsNullOrEmpty(Name) Then Name = hsi.AspNodeType.ToString()
+            Dim FullName As String = If(ParentRow.NodeType = enumNodeType.ntComponent, Name, ParentRow.FullName & "." & Name)
+            Dim n As Integer = 1
+            Do While Not Names.Add(If(n = 1, FullName, FullName & "#" & n))
+                n += 1
+            Loop
+            If n > 1 Then FullName &= "#" & n
+            Dim Translatable As Boolean = hsi.StringType <> enumHtmlStringType.NotString AndAlso Not String.IsNullOrEmpty(hsi.Text)
+            Dim NodeType As enumNodeType = enumNodeType.ntAspInertTag
+            If Translatable Then NodeType = If(hsi.AspNodeType = enumAspNodeType.InferredAttribute, enumNodeType.ntAspTagInferredTextDisabled, enumNodeType.ntAspTagDisabled) Or If(hsi.ResourceKeyPresent, enumNodeType.ntEnabledBit, 0)
+            Dim Row As New clsLanguageGridRow(NodeType, foc.MLProject, Name, foc.InternalName, hsi)
+            Row.FullName = FullName
+            Row.OriginalText = If(hsi.Text, "")
+            If Translatable Then
+                Dim ResourceName As String = hsi.ResourceName
+                Dim Selected, Hidden, InProjectDB As Boolean
+                Row.StringId = modDbUtil.GetStringID(foc.MLProject, foc.InternalName, FullName, ResourceName, Selected, Hidden, InProjectDB, False, False, False)
+                If Not InProjectDB AndAlso foc.MLProject.OriginalLanguageDefined Then Row.StringId = modDbUtil.NewPropertyWithString(foc.MLProject, foc.InternalName, FullName, hsi.ResourceName, hsi.Text, foc)
+                Row.IsHidden = Hidden OrElse hsi.StringType = enumHtmlStringType.Hidden
+            End If
+            ParentRow.Nodes.Add(Row)
+            AddHtmlRows(foc, Row, hsi, Names)
+        Next
+    End Sub
 
     ''' <summary>A single page again, with the expand state and texts of the other rows kept.</summary>
     Private Function RescanSingleHtmlFile(ByVal foc As clsFormOrControl, ByVal Progress As enumProgress) As clsLanguageGridRow

@@ -234,6 +234,16 @@ Public Class ScannerTests
         Assert.Equal("lblName", Label.TagIdAttribute)
         Assert.Equal("Your name", Label.ChildNodes.Single().Text)
         Assert.Equal("Text", Label.ChildNodes.Single().AttributeName)
+        ' The tool window makes grid rows of the page, each text with a string ID of the store.
+        Dim Window As New ctlToolWindow
+        Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        GetType(ctlToolWindow).GetField("HtmlParser", Flags).SetValue(Window, Parser)
+        Dim Component As clsLanguageGridRow = DirectCast(GetType(ctlToolWindow).GetMethod("ScanSingleHtmlFile", Flags).Invoke(Window, {foc}), clsLanguageGridRow)
+        Dim Rows As New List(Of clsLanguageGridRow)
+        GetTranslatableNodes(Component.Nodes, Rows)
+        Assert.Equal({"Title", "Text", "lblName.Text", "Text#2"}, Rows.Select(Function(r) r.FullName))
+        Assert.Equal({False, False, False, True}, Rows.Select(Function(r) r.IsHidden))
+        Assert.Equal(4, Rows.Select(Function(r) r.StringId).Where(Function(id) id > 0).Distinct().Count())
         p.CloseDatabase()
     End Sub
 
