@@ -148,6 +148,15 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub GotoLineShowsTheStringOnTheCaretsLine()
+        mProject.FormsAndControls.Files.FindByInternalName("Form1.vb").Pit.Open(EnvDTE.Constants.vsViewKindTextView).Activate()
+        ' Line 10 of Form1.vb: Dim Strings As New Resources.ResourceManager("WinFormsSample.Strings", ...)
+        DirectCast(modGlobal.oDte.ActiveDocument.Selection, EnvDTE.TextSelection).MoveToLineAndOffset(10, 9)
+        mWindow.GotoLine()
+        Assert.Equal(SourceRow("WinFormsSample.Strings").VirtualIndex, mWindow.tgvSource.CurrentCell.RowIndex)
+    End Sub
+
+    <Fact>
     Public Sub SearchIgnoresAmpersandsAndCaseOnlyWhenAsked()
         Dim Hello As clsLanguageGridRow = SourceRow("Hello ")
         modGlobal.SearchInfo.SearchText = "h&ELLO"

@@ -1,8 +1,12 @@
-' Stand-in for Visual Studio: the text of a file (Document, TextDocument), the open documents (Documents) and
-' positions in a text (TextPoint, EditPoint). As in Visual Studio, live points keep their place when the text
-' around them is edited, and a CR LF pair counts as one character when moving.
+' Stand-in for Visual Studio: the text of a file (Document, TextDocument), the open documents (Documents),
+' positions in a text (TextPoint, EditPoint) and a text view's caret (TextSelection). As in Visual Studio, live
+' points keep their place when the text around them is edited, and a CR LF pair counts as one character when moving.
 Imports EnvDTE
 Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.Remoting
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
 Imports System.Text
 Imports System.Text.RegularExpressions
 
@@ -18,6 +22,7 @@ Partial Public Class Doc
     Private ReadOnly mPoints As New List(Of WeakReference)
     Private mSaved As Boolean
     Private mStamp As Date
+    Private mCaret As EditPt
     Friend Version As Integer
     Friend Pit As Item
     Friend ReadOnly WinList As New List(Of Win)
@@ -286,6 +291,37 @@ Partial Public Class Doc
         End Get
     End Property
 
+    ''' <summary>The caret of the text view: where the user put it in the editor, else where it was moved to.</summary>
+    Friend Function CaretPoint() As EditPt
+        If mCaret Is Nothing Then mCaret = New EditPt(Me, 0)
+        Dim T As TextBox = WinList.Select(Function(W) W.Editor).FirstOrDefault(Function(E) E IsNot Nothing)
+        If T IsNot Nothing Then
+            Dim Line As Integer = T.GetLineFromCharIndex(T.SelectionStart)
+            mCaret.MoveToLineAndOffset(Line + 1, T.SelectionStart - T.GetFirstCharIndexFromLine(Line) + 1)
+        End If
+        Return mCaret
+    End Function
+
+    Friend Sub ShowCaret()
+        For Each T As TextBox In WinList.Select(Function(W) W.Editor).Where(Function(E) E IsNot Nothing)
+            T.SelectionStart = T.GetFirstCharIndexFromLine(mCaret.Line - 1) + mCaret.LineCharOffset - 1
+            T.SelectionLength = 0
+            T.ScrollToCaret()
+        Next
+    End Sub
+
+    Public ReadOnly Property Selection As Object Implements Document.Selection
+        Get
+            Return New Caret(Me).GetTransparentProxy()
+        End Get
+    End Property
+
+    Private ReadOnly Property TextDocument_Selection As TextSelection Implements TextDocument.Selection
+        Get
+            Return DirectCast(Selection, TextSelection)
+        End Get
+    End Property
+
     Public ReadOnly Property StartPoint As TextPoint Implements TextDocument.StartPoint
         Get
             Return New EditPt(Me, 0)
@@ -352,7 +388,9 @@ Partial Public Class Docs
 
     Public Function Open(ByVal PathName As String, Optional ByVal Kind As String = "Auto", Optional ByVal [ReadOnly] As Boolean = False) As Document Implements Documents.Open
         Dim D As Doc = mHost.Buffer(PathName, mHost.SlnObj.FindItem(PathName))
-        D.OpenWindow(Constants.vsViewKindTextView).Activate()
+        Dim W As Win = D.OpenWindow(Constants.vsViewKindTextView)
+        W.Visible = True
+        W.Activate()
         Return D
     End Function
 
@@ -572,5 +610,55 @@ Partial Public Class EditPt
             mDoc.Edit(S + Found(i).Index, Found(i).Length, If(IsRegex, Found(i).Result(Replace), Replace), Nothing)
         Next
         Return Found.Count > 0
+    End Function
+End Class
+
+''' <summary>
+''' The selection of a text view (TextSelection) and its ActivePoint (VirtualPoint): only the caret, no selected
+''' range, kept by the document. Answered through a transparent proxy, as the command bars are; a point's member is
+''' the TextPoint member of the caret's EditPt.
+''' </summary>
+Public Class Caret
+    Inherits RealProxy
+    Implements IRemotingTypeInfo
+
+    Private ReadOnly mDoc As Doc
+
+    Friend Sub New(ByVal D As Doc)
+        MyBase.New(GetType(TextSelection))
+        mDoc = D
+    End Sub
+
+    Public Overrides Function Invoke(ByVal Msg As IMessage) As IMessage
+        Dim C As IMethodCallMessage = DirectCast(Msg, IMethodCallMessage)
+        Dim Result As Object = Nothing
+        Try
+            Dim P As EditPt = mDoc.CaretPoint()
+            Select Case C.MethodName
+                Case "get_ActivePoint", "get_AnchorPoint", "get_TopPoint", "get_BottomPoint"
+                    Result = GetTransparentProxy()
+                Case "MoveToLineAndOffset"
+                    P.MoveToLineAndOffset(CInt(C.Args(0)), CInt(C.Args(1)))
+                    mDoc.ShowCaret()
+                Case "MoveToAbsoluteOffset"
+                    P.MoveToAbsoluteOffset(CInt(C.Args(0)))
+                    mDoc.ShowCaret()
+                Case Else
+                    Dim M As MethodInfo = GetType(TextPoint).GetMethod(C.MethodName)
+                    If M Is Nothing Then Throw New NotImplementedException(C.MethodBase.DeclaringType.Name & "." & C.MethodName)
+                    Result = M.Invoke(P, C.Args)
+            End Select
+        Catch ex As TargetInvocationException
+            Return New ReturnMessage(ex.InnerException, C)
+        Catch ex As Exception
+            Return New ReturnMessage(ex, C)
+        End Try
+        Return New ReturnMessage(Result, Nothing, 0, C.LogicalCallContext, C)
+    End Function
+
+    Public Property TypeName As String Implements IRemotingTypeInfo.TypeName
+
+    Public Function CanCastTo(ByVal fromType As Type, ByVal o As Object) As Boolean Implements IRemotingTypeInfo.CanCastTo
+        Return fromType Is GetType(TextSelection) OrElse fromType Is GetType(VirtualPoint) OrElse fromType Is GetType(TextPoint)
     End Function
 End Class

@@ -20,6 +20,7 @@ Partial Public Class DteRoot
     Public Sub New(ByVal SolutionPath As String)
         Dim MenuBar As BarNode = Bars.AddChild("MenuBar", Microsoft.VisualStudio.CommandBars.MsoControlType.msoControlCustom)
         MenuBar.AddChild("Tools", Microsoft.VisualStudio.CommandBars.MsoControlType.msoControlPopup).Values("Caption") = "&Tools"
+        Bars.AddChild("Code Window", Microsoft.VisualStudio.CommandBars.MsoControlType.msoControlPopup)
         MainWin = New Win(Me, "Microsoft Visual Studio", vsWindowType.vsWindowTypeMainWindow, "{00000000-0000-0000-0000-000000000000}")
         Dim OutWin As New Win(Me, "Output", vsWindowType.vsWindowTypeOutput, Constants.vsWindowKindOutput)
         OutWin.Obj = OutputWin
@@ -143,7 +144,7 @@ Partial Public Class DteRoot
     End Property
 
     ''' <summary>Commands the add-in runs: "File.SaveAll" saves the open documents, "File.OpenFile" opens one
-    ''' (its path quoted in the name or given as argument), the view switches do nothing, others come from add-ins.</summary>
+    ''' (its path quoted in the name or given as argument) and shows it, the view switches do nothing, others come from add-ins.</summary>
     Public Sub ExecuteCommand(ByVal CommandName As String, Optional ByVal CommandArgs As String = "") Implements DTE2.ExecuteCommand, DTE.ExecuteCommand
         Dim Cmd As String = CommandName.Trim()
         Dim Arg As String = If(CommandArgs, "").Trim()
@@ -160,7 +161,9 @@ Partial Public Class DteRoot
             Case "File.OpenFile"
                 Dim FileName As String = Arg.Trim(""""c)
                 Dim Pit As Item = SlnObj.FindItem(FileName)
-                Buffer(FileName, Pit).OpenWindow(Constants.vsViewKindTextView).Activate()
+                Dim W As Win = Buffer(FileName, Pit).OpenWindow(Constants.vsViewKindTextView)
+                W.Visible = True
+                W.Activate()
             Case "View.ViewDesigner", "View.ViewMarkup", "View.ViewCode"
             Case Else
                 If Not CommandList.Run(Cmd, Arg) Then Throw New ArgumentException("Command """ & Cmd & """ is not available.")

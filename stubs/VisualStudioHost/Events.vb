@@ -83,6 +83,7 @@ Partial Public Class EvSrc
     Public Event DocumentOpened As _dispDocumentEvents_DocumentOpenedEventHandler Implements _dispDocumentEvents_Event.DocumentOpened
     Public Event DocumentClosing As _dispDocumentEvents_DocumentClosingEventHandler Implements _dispDocumentEvents_Event.DocumentClosing
     Public Event DocumentSaved As _dispDocumentEvents_DocumentSavedEventHandler Implements _dispDocumentEvents_Event.DocumentSaved
+    Public Event Click As _dispCommandBarControlEvents_ClickEventHandler Implements _dispCommandBarControlEvents_Event.Click
 
     Friend Sub RaiseOpened()
         RaiseEvent Opened()
@@ -127,5 +128,9 @@ Partial Public Class EvSrc
 
     Friend Sub RaiseDocumentSaved(ByVal D As Document)
         RaiseEvent DocumentSaved(D)
+    End Sub
+
+    Friend Sub RaiseClick(ByVal Control As Object)
+        RaiseEvent Click(Control, False, False)
     End Sub
 End Class

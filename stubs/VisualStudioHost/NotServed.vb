@@ -222,7 +222,6 @@ Partial Class Doc
         Throw New NotImplementedException()
     End Function
     Private Property Document_ReadOnly As Boolean Implements Document.[ReadOnly]
-    Private ReadOnly Property Document_Selection As Object Implements Document.Selection
     Private ReadOnly Property Document_Extender(ExtenderName As String) As Object Implements Document.Extender
         Get
             Throw New NotImplementedException()
@@ -236,7 +235,6 @@ Partial Class Doc
     Private Function TextDocument_MarkText(Pattern As String, Optional vsFindOptionsValue As Integer = 0) As Boolean Implements TextDocument.MarkText
         Throw New NotImplementedException()
     End Function
-    Private ReadOnly Property TextDocument_Selection As TextSelection Implements TextDocument.Selection
 End Class
 
 Partial Class Docs
@@ -624,7 +622,6 @@ Partial Class EvSrc
     Public Event ElementDeleted As _dispCodeModelEvents_ElementDeletedEventHandler Implements _dispCodeModelEvents_Event.ElementDeleted
     Public Event BeforeExecute As _dispCommandEvents_BeforeExecuteEventHandler Implements _dispCommandEvents_Event.BeforeExecute
     Public Event AfterExecute As _dispCommandEvents_AfterExecuteEventHandler Implements _dispCommandEvents_Event.AfterExecute
-    Public Event Click As _dispCommandBarControlEvents_ClickEventHandler Implements _dispCommandBarControlEvents_Event.Click
 End Class
 
 Partial Class Output

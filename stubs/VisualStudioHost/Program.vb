@@ -69,11 +69,19 @@ Public Module Program
         End Try
     End Sub
 
-    ''' <summary>The main window: the solution's name and a Tools menu with the buttons the add-in put on the
-    ''' "Tools" command bar. Closing it ends the host.</summary>
+    ''' <summary>The main window: the solution's name, a File menu to open a file in a text view and a Tools menu with
+    ''' the buttons the add-in put on the "Tools" command bar. Closing it ends the host.</summary>
     Private Function MainForm(ByVal Dte As DteRoot) As Form
         Dim F As New Form With {.Text = Path.GetFileNameWithoutExtension(Dte.SlnObj.FullName) & " - " & Dte.Name, .Size = New Size(500, 120)}
         Dim Menu As New MenuStrip()
+        Dim FileMenu As New ToolStripMenuItem("&File")
+        FileMenu.DropDownItems.Add("&Open File...", Nothing,
+            Sub()
+                Using D As New OpenFileDialog With {.InitialDirectory = Path.GetDirectoryName(Dte.SlnObj.FullName)}
+                    If D.ShowDialog(F) = DialogResult.OK Then Dte.ExecuteCommand("File.OpenFile", """" & D.FileName & """")
+                End Using
+            End Sub)
+        Menu.Items.Add(FileMenu)
         Dim Tools As New ToolStripMenuItem("&Tools")
         Tools.DropDownItems.Add("(none)")
         Menu.Items.Add(Tools)

@@ -1,6 +1,6 @@
 ' Stand-in for Visual Studio: windows (Window, TextWindow, Windows2) and the output window, whose panes write
 ' to the console. A tool window is the add-in's UserControl shown in a top-level Form; a document window has
-' no frame of its own (its text is the Doc).
+' no frame of its own (its text is the Doc) until a text view is shown, which is then a read-only text box.
 Imports EnvDTE
 Imports EnvDTE80
 
@@ -15,6 +15,7 @@ Partial Public Class Win
     Friend Doc As Doc
     Friend Obj As Object
     Friend Frame As Form
+    Friend Editor As TextBox
 
     Friend Sub New(ByVal Host As DteRoot, ByVal Caption As String, ByVal Type As vsWindowType, ByVal ObjectKind As String)
         mHost = Host
@@ -52,9 +53,49 @@ Partial Public Class Win
         End Get
         Set(ByVal value As Boolean)
             mVisible = value
+            If value AndAlso Frame Is Nothing AndAlso Doc IsNot Nothing AndAlso ObjKind = Constants.vsViewKindTextView Then ShowEditor()
             If Frame IsNot Nothing Then Frame.Visible = value
         End Set
     End Property
+
+    ''' <summary>A text view the user opens is shown in a form of its own: the document's text, read-only (the add-in
+    ''' edits it; the view reads it again when activated after a change), with the caret the view's Selection
+    ''' reports and the buttons of the "Code Window" command bar as its context menu.</summary>
+    Private Sub ShowEditor()
+        Editor = New TextBox With {.Multiline = True, .ReadOnly = True, .WordWrap = False, .HideSelection = False, .ScrollBars = ScrollBars.Both,
+                                   .Dock = DockStyle.Fill, .Font = New Font(FontFamily.GenericMonospace, 9), .Text = Doc.Text, .Tag = Doc.Version}
+        Dim Menu As New ContextMenuStrip()
+        Menu.Items.Add("(none)")
+        AddHandler Menu.Opening,
+            Sub()
+                Menu.Items.Clear()
+                Dim Bar As BarNode = mHost.Bars.Children.First(Function(N) N.Values("Name") = "Code Window")
+                For Each Button As BarNode In Bar.Children.Where(Function(N) N.Values("Visible"))
+                    Dim Ctl As Object = Button.GetTransparentProxy()
+                    Menu.Items.Add(CStr(Button.Values("Caption")), Nothing, Sub() mHost.Evs.RaiseClick(Ctl))
+                Next
+            End Sub
+        Editor.ContextMenu = Nothing ' Mono's text box has a menu of its own
+        Editor.ContextMenuStrip = Menu
+        Frame = New Form With {.Text = mCaption, .Size = New Size(800, 600), .ShowInTaskbar = False, .Owner = mHost.MainForm}
+        Frame.Controls.Add(Editor)
+        AddHandler Frame.Activated,
+            Sub()
+                If CInt(Editor.Tag) <> Doc.Version Then
+                    Doc.CaretPoint()
+                    Editor.Text = Doc.Text
+                    Editor.Tag = Doc.Version
+                    Doc.ShowCaret()
+                End If
+                mHost.Activate(Me)
+            End Sub
+        AddHandler Frame.FormClosed,
+            Sub()
+                Frame = Nothing
+                Editor = Nothing
+                Close(vsSaveChanges.vsSaveChangesPrompt)
+            End Sub
+    End Sub
 
     Public Sub Activate() Implements Window.Activate
         If Frame IsNot Nothing AndAlso mVisible Then Frame.Activate()
