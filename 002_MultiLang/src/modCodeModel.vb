@@ -1126,7 +1126,7 @@ Module modCodeModel
                 'Yes, we are searching for a function
                 FunctionElement = DirectCast(ce, CodeFunction)
                 Select Case SharedOption
-                  Case enumShared.ShouldBeShared
+                  Case enumShared.DontCare, enumShared.ShouldBeShared
                     RetVal = ce
                   Case enumShared.IsNotShared
                     If Not FunctionElement.IsShared Then

@@ -176,6 +176,9 @@ Public Class ToolWindowMenuTests
         Assert.Contains("SupportedCultures As String() = {""en-US"", ""de-DE""}", Module1)
         Assert.Contains("RootNamespace As String = ""WinFormsSample""", Module1)
         Assert.NotNull(mProject.GetPit("SelectLanguage.vb"))
+        ' The project's own Sub Main shows the form; no second one is added.
+        Assert.Contains("frmLang.LoadSettingsAndShow", File.ReadAllText(Path.Combine(Dir, "Program.vb")))
+        Assert.Equal(1, Directory.GetFiles(Dir, "*.vb", SearchOption.AllDirectories).Count(Function(f) File.ReadAllText(f).Contains("Sub Main(")))
     End Sub
 
 End Class
