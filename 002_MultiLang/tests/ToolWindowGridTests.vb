@@ -118,6 +118,42 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub TextTypedForItsOwnRowOnlyMovesThatRowToANewStringId()
+        Dim Cs As clsProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "CsSample")
+        Cs.ChangeOriginalLanguage("en-US")
+        Cs.UseNamedResources = False
+        Cs.ScanInitializeComponents = True
+        mWindow.cboProjects.SelectedItem = Cs
+        Cs.Languages.AddToPdb(mGerman, Cs.TranslationStore)
+        Invoke("InitLanguageColumns", New Object() {Nothing})
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(Cs.RootNodeSource.Nodes, Rows)
+        Dim Caption As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "C# sample")
+        ' Selected, the caption takes the string ID of the form's title, which has the same text.
+        mWindow.ToggleSelected(mWindow.tgvSource, Caption)
+        Dim SharedId As Integer = Caption.StringId
+        ' The usage dialog is answered with "Apply to edited text only".
+        Dim Answer As New Timer With {.Interval = 200}
+        AddHandler Answer.Tick, Sub()
+                                    For Each F As frmMultipleUsage2 In Application.OpenForms.OfType(Of frmMultipleUsage2)().ToList()
+                                        Answer.Stop()
+                                        F.btSingle.PerformClick()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Type(Caption, "de-DE", "C#-Beispiel")
+        Answer.Dispose()
+
+        Assert.NotEqual(SharedId, Caption.StringId)
+        Assert.Equal("C#-Beispiel", Cs.TranslationStore.TranslationForIDAndLang(Caption.StringId, "de-DE").Text)
+        Assert.Equal("C# sample", Cs.TranslationStore.TranslationForIDAndLang(Caption.StringId, "en-US").Text)
+        Assert.Null(Cs.TranslationStore.TranslationForIDAndLang(SharedId, "de-DE"))
+        Using View As New TextViewWrapper(Cs.FormsAndControls.Files.FindByInternalName("MainForm.cs").Pit)
+            Assert.Contains(String.Format("ml_string({0},", Caption.StringId), View.FullText)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HiddenLineGetsTheMlHideCommentAndShowingRemovesIt()
         Dim Goodbye As clsLanguageGridRow = SourceRow("Goodbye")
         mWindow.ToggleHidden(mWindow.tgvSource, Goodbye)
