@@ -82,7 +82,7 @@ Partial Public Class Win
         AddHandler Frame.Activated,
             Sub()
                 If CInt(Editor.Tag) <> Doc.Version Then
-                    Doc.CaretPoint()
+                    Doc.CaretPoint() ' takes the caret's place from the old text first
                     Editor.Text = Doc.Text
                     Editor.Tag = Doc.Version
                     Doc.ShowCaret()
