@@ -703,6 +703,9 @@ Partial Public Class ctlToolWindow
     Friend Function ImportSpreadsheetFile(ByVal MLProject As clsProject, ByVal FileName As String) As Boolean
         Dim Imported As Boolean = False
         Dim LangAdded As Boolean = False
+        ' The formats stop at the unlicensed limit with one of these progress texts.
+        Dim LimitTexts() As String = {String.Format(ml_string(800, "Limited to {0} strings in the unlicensed version"), 100), String.Format(ml_string(266, "Unlicensed version is limited to {0} translations."), 100)}
+        Dim Limit As String = Nothing
         Log("Spreadsheet import of {0} into {1}", FileName, MLProject.ProjectName)
         ShowProgressBar()
         Try
@@ -713,6 +716,7 @@ Partial Public Class ctlToolWindow
                               For Each Format As ifSpreadsheet In New ifSpreadsheet() {New clsStructuredExcel, New clsMultipleProjectSimpleExcel}
                                   If Format.CheckWorkbookFormat(Book, Nothing) Then
                                       HookProgress(Format)
+                                      AddHandler Format.ProgressText, Sub(Text) If LimitTexts.Contains(Text) Then Limit = Text
                                       Format.ImportFromWorkbook(MLProject, Book, AddInSettings.ImportSetStatusOfAllTexts, MLProject.ReallyShowEscapeSequences, Format.GetLanguagesFromWorkbook(MLProject, Book), LangAdded, OrigIDs)
                                       Imported = True
                                       Exit For
@@ -723,6 +727,7 @@ Partial Public Class ctlToolWindow
                                   For Each Format As ifSpreadsheet In New ifSpreadsheet() {New clsStandardExcel, New clsSimpleExcel}
                                       If Format.CheckWorksheetFormat(Sheet) Then
                                           HookProgress(Format)
+                                          AddHandler Format.ProgressText, Sub(Text) If LimitTexts.Contains(Text) Then Limit = Text
                                           Format.ImportFromWorksheet(MLProject, Sheet, AddInSettings.ImportSetStatusOfAllTexts, MLProject.ReallyShowEscapeSequences, Format.GetLanguagesFromWorksheet(MLProject, Sheet), LangAdded, OrigIDs)
                                           Imported = True
                                           Exit For
@@ -739,6 +744,7 @@ Partial Public Class ctlToolWindow
         Finally
             ShowProjectsList()
         End Try
+        If Limit IsNot Nothing Then clsMessage.ShowMessage(Limit, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         If LangAdded Then ReinitAfterAddingLanguage(MLProject, True)
         For Each p As clsProject In ActiveProjects
             StoreDirtyResources(p, True)

@@ -477,6 +477,7 @@ Friend Class frmImportLocalization
                         Next
 
                     End If
+                    If Not Cancelled AndAlso Pit.ProjectItems IsNot Nothing Then ImportCultureResxFiles(Pit.ProjectItems, rx, Cancelled)
                 Case Else
                     If Not Pit.ProjectItems Is Nothing Then
                         ImportCultureResxFiles(Pit.ProjectItems, rx, Cancelled)

@@ -142,6 +142,46 @@ Public Class ToolWindowMenuTests
     End Sub
 
     <Fact>
+    Public Sub SpreadsheetImportPastTheUnlicensedLimitTellsTheUser()
+        modLicenseCalc.IsLicensed = False
+        For Each mci As MyCultureInfo In mProject.Languages
+            mci.Selected = True
+        Next
+        Dim Workbook As String = Path.Combine(mDir, "Texts.xls")
+        Dim Excel As Object = CreateObject("Excel.Application")
+        Assert.True(New clsSimpleExcel().ExportToWorksheet(mProject, Excel, Workbook, mProject.ProjectName, False, False, False, False))
+        ' 101 new strings get a German text in the workbook.
+        Dim Book As Object = Excel.Workbooks.Open(Workbook)
+        Dim Sheet As Object = Book.Worksheets(1)
+        Dim Column As Integer = Enumerable.Range(2, 10).First(Function(c) CStr(Sheet.Cells(1, c).Text) = mProject.Languages.GetByIetfTag("de-DE").VisibleName)
+        Dim Row As Integer = Enumerable.Range(3, 100).First(Function(r) CStr(Sheet.Cells(r, 1).Text) = "")
+        For i As Integer = 1 To 101
+            Dim Id As Integer = mProject.GetNewStringIDValue(Nothing)
+            mProject.StoreText(Id, mProject.OriginalLanguage, "Text " & i, ITranslation.enumTranslationStatus.tsOriginalText)
+            Sheet.Cells(Row + i - 1, 1).Value = Id
+            Sheet.Cells(Row + i - 1, Column).Value = "Text " & i & " de"
+        Next
+        Book.Save()
+        Book.Close(False)
+        Excel.Quit()
+        Dim Shown As New List(Of String)
+        Dim Closer As New Timer With {.Interval = 300}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As frmMessage In Application.OpenForms.OfType(Of frmMessage)().ToList()
+                                        Shown.Add(F.lbMessage.Text)
+                                        F.Close()
+                                    Next
+                                End Sub
+        Closer.Start()
+
+        Assert.True(mWindow.ImportSpreadsheetFile(mProject, Workbook))
+        Closer.Dispose()
+
+        Assert.Equal(100, mProject.TranslationStore.CountForNotLang("en-US"))
+        Assert.Contains(Shown, Function(t) t.Contains("Limited to 100 strings in the unlicensed version"))
+    End Sub
+
+    <Fact>
     Public Sub LanguageSelectionFormAndMlStringModuleAreAddedWithTheProjectsCultures()
         Dim Before As Boolean
         mProject.AddMlStringModule(Before)
@@ -179,6 +219,34 @@ Public Class ToolWindowMenuTests
         ' The project's own Sub Main shows the form; no second one is added.
         Assert.Contains("frmLang.LoadSettingsAndShow", File.ReadAllText(Path.Combine(Dir, "Program.vb")))
         Assert.Equal(1, Directory.GetFiles(Dir, "*.vb", SearchOption.AllDirectories).Count(Function(f) File.ReadAllText(f).Contains("Sub Main(")))
+    End Sub
+
+    <Fact>
+    Public Sub ImportedLocalizationTakesTheTextsOfCultureFilesUnderTheNeutralFile()
+        Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
+        Using Writer As New ResXResourceWriter(Path.Combine(Dir, "Strings.de-DE.resx"))
+            Writer.AddResource("Goodbye", "Auf Wiedersehen!")
+        End Using
+        mProject.GetPit("Strings.resx").ProjectItems.AddFromFile(Path.Combine(Dir, "Strings.de-DE.resx"))
+        ' The dialog searches for Strings.GetString("key") in Strings.resx and imports what it finds.
+        Dim Closer As New Timer With {.Interval = 300}
+        AddHandler Closer.Tick, Sub()
+                                    Dim F As frmImportLocalization = Application.OpenForms.OfType(Of frmImportLocalization)().FirstOrDefault()
+                                    If F Is Nothing Then Return
+                                    Closer.Stop()
+                                    F.cboRegEx.Text = "Strings\.GetString\(""(?<param>\w+)""\)"
+                                    F.cboResourceFile.SelectedItem = F.cboResourceFile.Items.Cast(Of EnvDTE.ProjectItem)().Single(Function(p) p.Name = "Strings.resx")
+                                    F.btSearch.PerformClick()
+                                    F.btImport.PerformClick()
+                                End Sub
+        Closer.Start()
+        GetType(ctlToolWindow).GetMethod("tsbToolsMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
+        DirectCast(GetType(ctlToolWindow).GetField("_tsmiImportExistingLocalization", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
+        Closer.Dispose()
+
+        Dim Call1 As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(Dir, "Form1.vb")), "ml_string\((\d+),""Goodbye!""\)")
+        Assert.True(Call1.Success)
+        Assert.Equal("Auf Wiedersehen!", mProject.TranslationStore.TranslationForIDAndLang(CInt(Call1.Groups(1).Value), "de-DE").Text)
     End Sub
 
 End Class
