@@ -159,12 +159,19 @@ Friend Class clsProjectInfo
         End If
     End Sub
 
+    ''' <summary>
+    ''' The old control's properties and resource names take the new name; a property the new name
+    ''' already has (one a rescan added) gives way, so the old string ID and its translations stay.
+    ''' </summary>
     Private Sub RenameControl(ByVal Component As String, ByVal OldControl As String, ByVal NewControl As String) Implements IProjectInfo.RenameControl
         Dim Props As List(Of clsControlProperty) = GetComponent(Component, False)
         If Props IsNot Nothing Then
-            For Each p As clsControlProperty In Props
-                If p.mName.StartsWith(OldControl & ".", StringComparison.Ordinal) Then
-                    p.mName = NewControl & p.mName.Substring(OldControl.Length)
+            For Each p As clsControlProperty In Props.FindAll(Function(q) q.mName.StartsWith(OldControl & ".", StringComparison.Ordinal))
+                Dim NewName As String = NewControl & p.mName.Substring(OldControl.Length)
+                Props.RemoveAll(Function(q) q.mName = NewName)
+                p.mName = NewName
+                If p.mResourceName.StartsWith(OldControl & ".", StringComparison.Ordinal) Then
+                    p.mResourceName = NewControl & p.mResourceName.Substring(OldControl.Length)
                 End If
             Next
             Changed()

@@ -167,15 +167,15 @@ Public Class frmCleanup
 
   Private Sub Wiz_FinishButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Wiz.FinishButtonClick
     'code behavior when 'Finished' is clicked.  
-    Response = DialogResult.OK
-    ' Hide ends the modal ShowDialog without disposing the form, so ShowCleanupDialog can still
-    ' read mRemoved afterwards.
+    Me.DialogResult = DialogResult.OK
+    ' Setting DialogResult ends the modal ShowDialog without disposing the form, so
+    ' ShowCleanupDialog can still read mRemoved afterwards.
     Me.Hide()
   End Sub
   Private Sub Wiz_CancelButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles Wiz.CancelButtonClick
     'code behavior when 'cancel' is clicked.
-    Response = DialogResult.Cancel
-    ' Hidden in the same way as Finish, so mRemoved is still readable.
+    Me.DialogResult = DialogResult.Cancel
+    ' Ended in the same way as Finish, so mRemoved is still readable.
     Me.Hide()
   End Sub
 

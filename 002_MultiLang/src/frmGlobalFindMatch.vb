@@ -116,8 +116,9 @@ Partial Friend Class frmGlobalFindMatch
     Private Sub cmdNone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdNone.Click
         Try
             mGlobalStringID = -1
-            ' Hiding ends the modal ShowDialog call in FindMatch, which then returns
+            ' Setting DialogResult ends the modal ShowDialog call in FindMatch, which then returns
             ' mGlobalStringID.
+            Me.DialogResult = DialogResult.Cancel
             Me.Hide()
         Catch ex As Exception
             Dim cError As New frmError
@@ -131,6 +132,7 @@ Partial Friend Class frmGlobalFindMatch
             If dgvGlobal.CurrentRow IsNot Nothing Then
                 ' The Tag holds the global StringID stored when the row was built.
                 mGlobalStringID = CInt(dgvGlobal.CurrentRow.Tag)
+                Me.DialogResult = DialogResult.OK
                 Me.Hide()
             End If
         Catch ex As Exception

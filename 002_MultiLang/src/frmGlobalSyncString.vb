@@ -285,7 +285,8 @@ Friend Class frmGlobalSyncString
 
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
-        ' Hiding ends the modal ShowDialog call in SyncSingle.
+        ' Setting DialogResult ends the modal ShowDialog call in SyncSingle.
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 

@@ -69,9 +69,9 @@ Public Class ToolWindowScanTests
         Return Rows.FirstOrDefault(Function(r) r.OriginalText = Text)
     End Function
 
-    ''' <summary>Opens the Refresh menu (which picks the current project) and clicks one of its items.</summary>
-    Private Sub ClickRefreshItem(ByVal ItemName As String)
-        Invoke("tsbRefreshMenu_DropDownOpening", Nothing, EventArgs.Empty)
+    ''' <summary>Opens the Refresh (or another) menu, which picks the current project, and clicks one of its items.</summary>
+    Private Sub ClickRefreshItem(ByVal ItemName As String, Optional ByVal Menu As String = "tsbRefreshMenu")
+        Invoke(Menu & "_DropDownOpening", Nothing, EventArgs.Empty)
         Dim Item As ToolStripMenuItem = DirectCast(GetType(ctlToolWindow).GetField("_" & ItemName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem)
         Assert.True(Item.Enabled, ItemName)
         Item.PerformClick()
@@ -143,6 +143,38 @@ Public Class ToolWindowScanTests
 
         Assert.NotNull(FindRow(mProject.RootNodeControls, "Form1.vb", "Say hi"))
         Assert.NotNull(FindRow(mProject.RootNodeSource, "Form1.vb", "Greetings"))
+    End Sub
+
+    <Fact>
+    Public Sub CleanupRenameOfAMissingControlLeavesOneEntryWithItsTranslations()
+        mWindow.cboProjects.SelectedItem = mProject
+        Dim German As New MyCultureInfo(Globalization.CultureInfo.GetCultureInfo("de-DE"))
+        mProject.Languages.AddToPdb(German, mProject.TranslationStore)
+        mProject.StoreText(FindRow(mProject.RootNodeControls, "Form1.vb", "Say hello").StringId, German, "Sag hallo", ITranslation.enumTranslationStatus.tsEdited)
+        Dim Designer As String = Path.Combine(mDir, "WinFormsSample", "Form1.Designer.vb")
+        File.WriteAllText(Designer, File.ReadAllText(Designer).Replace("Button1", "btnHello"))
+        ClickRefreshItem("tsmiRescanControlsCurrentProject")
+
+        ' Tools > Clean up project database; its wizard is driven once it is shown.
+        Dim Idle As EventHandler = Sub()
+                                       Dim Wizard As frmCleanup = Application.OpenForms.OfType(Of frmCleanup)().FirstOrDefault()
+                                       If Wizard Is Nothing OrElse Not Wizard.Visible Then Return
+                                       RemoveHandler Application.Idle, Idle
+                                       Dim Buttons As List(Of Button) = Wizard.Wiz.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of Button)()).ToList()
+                                       Buttons.First(Function(b) b.Text = "Next >").PerformClick()
+                                       Buttons.First(Function(b) b.Text = "Next >").PerformClick()
+                                       Wizard.bsMissingControls.Position = Wizard.bsMissingControls.List.Cast(Of clsProjectAndComponent)().ToList().FindIndex(Function(m) m.ControlName = "Button1")
+                                       Wizard.bsExistingControls.Position = Wizard.bsExistingControls.IndexOf("btnHello")
+                                       Wizard.btControlRenamed.PerformClick()
+                                       Buttons.First(Function(b) b.Text = "Cancel").PerformClick()
+                                   End Sub
+        AddHandler Application.Idle, Idle
+        ClickRefreshItem("tsmiCleanUpProjectDatabase", "tsbToolsMenu")
+
+        Dim Props As List(Of IControlProperty) = mProject.ProjectInfo.PropertiesForComponent("Form1.vb").Where(Function(p) p.Name.EndsWith("Hello.Text") OrElse p.Name.StartsWith("Button1.")).ToList()
+        Assert.Equal("btnHello.Text", Props.Single().Name)
+        Assert.Equal("btnHello.Text", Props.Single().ResourceName)
+        Assert.Equal("Sag hallo", mProject.TranslationStore.TranslationForIDAndLang(Props.Single().StringID, "de-DE").Text)
     End Sub
 
 End Class
