@@ -168,7 +168,7 @@ Friend Class clsProject
             If Result <> DialogResult.OK Then Return Result
             ' The wizard took the place of the reopen dialog.
             MultipleProjectDialogShown = True
-            mLanguages.AddToPdb(New MyCultureInfo(ci), mTranslationStore)
+            AddOriginalLanguage(ci)
             SetSetting(OriginalLanguageAttribute, ci.Name)
             SaveSettings()
             mProjectInfo.SaveProperties()
@@ -177,11 +177,22 @@ Friend Class clsProject
             End If
         ElseIf OriginalLanguage Is Nothing Then
             Log("Original language {0} missing in the project database: added again", OriginalIetfTag)
-            mLanguages.AddToPdb(New MyCultureInfo(CultureInfo.GetCultureInfo(OriginalIetfTag)), mTranslationStore)
+            AddOriginalLanguage(CultureInfo.GetCultureInfo(OriginalIetfTag))
             Repaired = True
         End If
         Return DialogResult.OK
     End Function
+
+    ''' <summary>
+    ''' Adds the original language to the store with its translator support (as
+    ''' AddLanguageToProject and Languages.InitFromDatabase give it) and its global-database ids.
+    ''' </summary>
+    Private Sub AddOriginalLanguage(ByVal ci As CultureInfo)
+        Dim mci As New MyCultureInfo(ci)
+        mci.InitMicrosoftTranslatorSupport()
+        mci.InitGoogleTranslatorSupport()
+        mLanguages.AddToPdb(mci, mTranslationStore)
+    End Sub
 
     ''' <summary>
     ''' Writes the store and lets go of it; a solution-level store stays open for the other

@@ -169,6 +169,10 @@ Partial Public Class ctlToolWindow
             gdb = Nothing
             OpenGlobalDatabaseConnection()
             mGdbSettings = GlobalDbSettings()
+            ' The open projects' languages get their ids in the database now open.
+            For Each mci As MyCultureInfo In LanguagesOfActiveProjects()
+                mci.AddSpecificAndNeutralToGDB()
+            Next
         End If
 
         InvalidateGrids()

@@ -145,6 +145,26 @@ Public Class GlobalDatabaseTests
     End Sub
 
     <Fact>
+    Public Sub DatabaseChosenInTheSettingsWhileAProjectIsOpenTakesSaveAll()
+        ' No database at start (its message is closed); the project opens without one.
+        modGlobal.AddInSettings.GlobalDBSQLCompactFileName = ""
+        Dim Window As ctlToolWindow = OpenSample("A")
+        Assert.Null(modGlobal.gdb)
+        Dim Project As clsProject = Assert.Single(modGlobal.ActiveProjects)
+        Dim German As MyCultureInfo = Project.Languages.GetByIetfTag("de-DE")
+        Project.StoreText(StringIdOf(Project, "Say hello"), German, "Sag hallo", ITranslation.enumTranslationStatus.tsEdited)
+
+        ' Settings: the new file, OK (tsbProperties_Click applies it).
+        modGlobal.AddInSettings.GlobalDBSQLCompactFileName = mFile
+        GetType(ctlToolWindow).GetMethod("InitAccordingToSetupOptions", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Window, Nothing)
+        ClickToolsItem(Window, "tsmiSaveAllToGdbCurrentProject")
+        Assert.Equal(1, modGlobal.gdb.GeneralTexts_FillByNeutralIDAndText(German.GdbNeutralId, "Sag hallo"))
+        Window.TermAddInWindow()
+        Window.FindForm().Dispose()
+        Assert.Single(mDialogs)
+    End Sub
+
+    <Fact>
     Public Sub TextsMatchIgnoringCaseAndTrailingSpacesOnly()
         Dim Db As IGlobalDatabase = OpenDatabase()
         Dim English As IGdbLanguagesRow = Db.AddCultureInfoToGlobalDb(CultureInfo.GetCultureInfo("en"))

@@ -58,7 +58,8 @@ Public Class ToolWindowStartTests
     Private Sub mDialogTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mDialogTimer.Tick
         For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
             mDialogs.Add(F.GetType().Name & ": " & F.Text)
-            F.Close()
+            ' The new-project wizard is finished with its preset language.
+            If TypeOf F Is frmNewProjectWizard Then F.DialogResult = DialogResult.OK Else F.Close()
         Next
     End Sub
 
@@ -131,6 +132,55 @@ Public Class ToolWindowStartTests
         Assert.True(SourceTexts(0) > 0)
         Assert.Equal(SourceTexts(0), SourceTexts(1))
         Assert.Empty(mDialogs)
+    End Sub
+
+    <Fact>
+    Public Sub NewProjectsOriginalLanguageAndAddedOnesAreOfferedToBothTranslators()
+        Dim Server As New TranslatorServer.StandInServer(TranslatorServer.StandInServer.FreePort(), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "glossary.txt"))
+        Server.Start()
+        Global.MultiLang.My.MySettings.Default("MicrosoftTranslatorTokenUri") = Server.TokenUri
+        Global.MultiLang.My.MySettings.Default("MicrosoftTranslatorSoapUri") = Server.SoapUri
+        Global.MultiLang.My.MySettings.Default("GoogleTranslateBaseUri") = Server.GoogleBaseUri
+        MTAccess = Nothing
+        Dim Window As ctlToolWindow = StartWindow()
+        ' The translators' tests, as they end after the start.
+        MTIetfTags = TestMicrosoftTranslator()
+        MTStatus = enumMtStatus.mtAvailable
+        GTLanguages = TestGoogleTranslator()
+        GTStatus = enumMtStatus.mtAvailable
+        With modGlobal.AddInSettings
+            .UseMicrosoftTranslator = True
+            .UseGoogleTranslator = True
+            .GoogleApiKey = "key"
+            .DefaultOriginalLanguage = CultureInfo.GetCultureInfo("en-US")
+        End With
+        Try
+            ' A project new to the add-in: the wizard sets English; French and German follow.
+            Window.cboProjects.SelectedItem = ProjectInList(Window, "WinFormsSample")
+            Dim Project As clsProject = Assert.Single(modGlobal.ActiveProjects)
+            Assert.Equal("en-US", Project.OriginalIetfTag)
+            Dim Target As New Dictionary(Of enumOnlineTranslator, String) From {{enumOnlineTranslator.otMicrosoft, "fr-FR"}, {enumOnlineTranslator.otGoogle, "de-DE"}}
+            For Each Pair As KeyValuePair(Of enumOnlineTranslator, String) In Target
+                Invoke(Window, "AddLanguageToProject", Project, CultureInfo.GetCultureInfo(Pair.Value))
+                Invoke(Window, "OnlineTranslation", Project, Pair.Key, New List(Of MyCultureInfo) From {Project.Languages.GetByIetfTag(Pair.Value)})
+            Next
+            Dim Rows As New List(Of clsLanguageGridRow)
+            modNewGridsUtil.GetTranslatableNodes(Project.RootNodeControls.Nodes, Rows)
+            Dim SayHello As Integer = Rows.First(Function(r) r.OriginalText = "Say hello").StringId
+            Assert.Equal("[fr] Say hello", Project.TranslationStore.TranslationForIDAndLang(SayHello, "fr-FR").Text)
+            Assert.Equal("[de] Say hello", Project.TranslationStore.TranslationForIDAndLang(SayHello, "de-DE").Text)
+            Assert.Equal({"frmNewProjectWizard"}, mDialogs.Select(Function(d) d.Split(":"c)(0)).ToArray())
+        Finally
+            EndWindow(Window)
+            Server.Dispose()
+            MTAccess = Nothing
+            MTStatus = enumMtStatus.mtNotInitialised
+            GTStatus = enumMtStatus.mtNotInitialised
+        End Try
+    End Sub
+
+    Private Shared Sub Invoke(ByVal Window As ctlToolWindow, ByVal Name As String, ByVal ParamArray Args As Object())
+        GetType(ctlToolWindow).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Window, Args)
     End Sub
 
     <Fact>
