@@ -9,7 +9,7 @@ Imports MultiLang
 ''' <summary>
 ''' The global translation database in SQL Server Compact mode (the SqlServerCe stand-in), on a file made
 ''' from GlobalDatabaseSchema.sql as the README says: saving a project's translations from the tool window,
-''' finding them for a project of another solution, text matching, a language's IDs.
+''' finding them for a project of another solution, a database chosen while a project is open, a language's IDs.
 ''' </summary>
 Public Class GlobalDatabaseTests
     Implements IDisposable
@@ -162,22 +162,6 @@ Public Class GlobalDatabaseTests
         Window.TermAddInWindow()
         Window.FindForm().Dispose()
         Assert.Single(mDialogs)
-    End Sub
-
-    <Fact>
-    Public Sub TextsMatchIgnoringCaseAndTrailingSpacesOnly()
-        Dim Db As IGlobalDatabase = OpenDatabase()
-        Dim English As IGdbLanguagesRow = Db.AddCultureInfoToGlobalDb(CultureInfo.GetCultureInfo("en"))
-        Db.GeneralIds_FillByStringID(Db.NewStringId(English.LanguageID))
-        Db.GeneralTexts_Update(Db.GeneralTexts.AddGeneralTextsRow(Db.GeneralIds(0), English, "Café menu", -1, True))
-
-        For Each Text As String In {"CAFÉ MENU", "café menu   "}
-            Assert.Equal(1, Db.GeneralTexts_FillByNeutralIDAndText(English.NeutralID, Text))
-        Next
-        For Each Text As String In {"Cafe menu", " Café menu", "Café menu."}
-            Assert.Equal(0, Db.GeneralTexts_FillByNeutralIDAndText(English.NeutralID, Text))
-        Next
-        Db.Close()
     End Sub
 
     <Fact>

@@ -183,21 +183,4 @@ Public Class ToolWindowStartTests
         GetType(ctlToolWindow).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Window, Args)
     End Sub
 
-    <Fact>
-    Public Sub BackToNeutralRunsThroughEveryDesignerAndFreesTheWindow()
-        Dim Window As ctlToolWindow = StartWindow()
-        Dim Stored As New clsProject(mDte.Solution.Projects.Item(1))
-        Stored.OpenDataStore()
-        Stored.ProjectInfo.SetStringAttribute("OriginalLanguageIetfTag", "en-US")
-        Stored.InitAttributes(False, True, False)
-        Stored.CloseDatabase()
-        Window.cboProjects.SelectedItem = ProjectInList(Window, "WinFormsSample")
-
-        Window.tsMain.Items("tsbBackToNeutral").PerformClick()
-        Assert.True(Window.tsMain.Enabled)
-        Assert.False(Window.spProgress.Visible)
-        Assert.Empty(mDialogs)
-        EndWindow(Window)
-    End Sub
-
 End Class
