@@ -854,6 +854,9 @@ Friend Class clsResXUtil
                                 End Using
                             End If
 
+                            ' Mono's writer starts its file only with the first entry and throws in Generate
+                            ' without one; it is started here, so a file left without entries is written empty.
+                            If GetType(ResXResourceWriter).GetField("writer", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(resxWriter) Is Nothing Then GetType(ResXResourceWriter).GetMethod("InitWriter", BindingFlags.NonPublic Or BindingFlags.Instance)?.Invoke(resxWriter, Nothing)
                             resxWriter.Generate()
                             resxWriter.Close()
                             resxWriter = Nothing

@@ -69,13 +69,19 @@ Public Class ToolWindowGridTests
         Return Rows.First(Function(r) r.OriginalText = Text)
     End Function
 
-    Private Function Column(ByVal IetfTag As String) As Integer
-        Return mWindow.tgvSource.Columns.OfType(Of clsDgvLanguageTextColumn)().First(Function(c) c.LanguageIetfTag = IetfTag).Index
+    Private Function ResourceRow(ByVal Name As String) As clsLanguageGridRow
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(mProject.RootNodeResources.Nodes, Rows)
+        Return Rows.First(Function(r) r.Name = Name)
+    End Function
+
+    Private Function Column(ByVal IetfTag As String, Optional ByVal Grid As DataGridView = Nothing) As Integer
+        Return If(Grid, mWindow.tgvSource).Columns.OfType(Of clsDgvLanguageTextColumn)().First(Function(c) c.LanguageIetfTag = IetfTag).Index
     End Function
 
     ''' <summary>What the user types into the cell, as the grid hands it over when the edit ends.</summary>
-    Private Sub Type(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String, ByVal Text As String)
-        mWindow.tgv_CellValuePushed(mWindow.tgvSource, New DataGridViewCellValueEventArgs(Column(IetfTag), Row.VirtualIndex) With {.Value = Text})
+    Private Sub Type(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String, ByVal Text As String, Optional ByVal Grid As DataGridView = Nothing)
+        mWindow.tgv_CellValuePushed(If(Grid, mWindow.tgvSource), New DataGridViewCellValueEventArgs(Column(IetfTag, Grid), Row.VirtualIndex) With {.Value = Text})
     End Sub
 
     Private Function Shown(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String) As Object
@@ -206,6 +212,40 @@ Public Class ToolWindowGridTests
         modGlobal.SearchInfo.CaseSensitive = False
         modGlobal.SearchInfo.MatchFullString = True
         Assert.False(mWindow.SearchMatches(Hello))
+    End Sub
+
+    ''' <summary>Runs Work; dialogs of type T that open meanwhile get the user's Answer.</summary>
+    Private Sub Answering(Of T As Form)(ByVal Answer As Action(Of T), ByVal Work As Action)
+        Dim Tick As New Timer With {.Interval = 200}
+        AddHandler Tick.Tick, Sub()
+                                  For Each F As T In Application.OpenForms.OfType(Of T)().ToList()
+                                      Answer(F)
+                                  Next
+                              End Sub
+        Tick.Start()
+        Try
+            Work()
+        Finally
+            Tick.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClearedTranslationOfAResourceLeavesItsLanguageFile()
+        Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye")
+        Dim ResX As String = Path.Combine(mDir, "WinFormsSample", "Strings.de-DE.resx")
+        Type(Goodbye, "de-DE", "Auf Wiedersehen!", mWindow.tgvResources)
+        Invoke("StoreDirtyResources", New Object() {mProject, False})
+        Assert.Contains("Auf Wiedersehen!", File.ReadAllText(ResX))
+
+        ' The error dialog of a file that could not be written is closed.
+        Answering(Of frmError)(Sub(F) F.Close(), Sub()
+                                                    Type(Goodbye, "de-DE", "", mWindow.tgvResources)
+                                                    Invoke("StoreDirtyResources", New Object() {mProject, False})
+                                                End Sub)
+        Using Reader As New Resources.ResXResourceReader(ResX)
+            Assert.Empty(Reader.Cast(Of DictionaryEntry)())
+        End Using
     End Sub
 
 End Class
