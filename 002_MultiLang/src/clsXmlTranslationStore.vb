@@ -511,6 +511,10 @@ Friend Class XmlStoreStringID
     End Property
 End Class
 
+''' <summary>
+''' A translation of the XML store. ID and Text are public: Mono binds a list to the properties of
+''' its items' class (the string table of frmSelectDifferentString), not of ITranslation.
+''' </summary>
 Friend Class XmlStoreTranslation
     Implements ITranslation
 
@@ -526,7 +530,7 @@ Friend Class XmlStoreTranslation
         mStatus = Status
     End Sub
 
-    Private ReadOnly Property ID() As Integer Implements ITranslation.ID
+    Public ReadOnly Property ID() As Integer Implements ITranslation.ID
         Get
             Return mStringID.ID
         End Get
@@ -544,7 +548,7 @@ Friend Class XmlStoreTranslation
         End Get
     End Property
 
-    Private ReadOnly Property Text() As String Implements ITranslation.Text
+    Public ReadOnly Property Text() As String Implements ITranslation.Text
         Get
             Return mText
         End Get
