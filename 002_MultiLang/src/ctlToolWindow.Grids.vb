@@ -417,6 +417,19 @@ Partial Public Class ctlToolWindow
     End Sub
 
     ''' <summary>
+    ''' A command chosen from a menu abandons the edit that was open (a right click opens the
+    ''' cell's editor): its text is not stored afterwards, on a row the command may have changed.
+    ''' </summary>
+    Private Sub cmGrids_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles cmGrids.Closed, cmCheckBox.Closed, cmSunMoon.Closed
+        If e.CloseReason <> ToolStripDropDownCloseReason.ItemClicked Then Exit Sub
+        For Each Grid As TreeGridView In New TreeGridView() {tgvControls, tgvSource, tgvResources}
+            If Not Grid.IsCurrentCellInEditMode Then Continue For
+            mEditCancelled = True
+            Grid.EndEdit()
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A cell being edited shows the text a menu command just stored.
     ''' </summary>
     Private Sub RefreshEditor()

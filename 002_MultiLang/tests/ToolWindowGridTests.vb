@@ -248,4 +248,35 @@ Public Class ToolWindowGridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MenuCommandIsNotFollowedByTheEditOpenWhenTheMenuOpened()
+        Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye"), Welcome As clsLanguageGridRow = ResourceRow("Welcome")
+        Dim Grid As TreeGridViewVirtual.TreeGridView = mWindow.tgvResources
+        Using Frame As New Form With {.Size = New Drawing.Size(900, 600)}
+            mWindow.Dock = DockStyle.Fill
+            Frame.Controls.Add(mWindow)
+            Frame.Show()
+            mWindow.Tabber.SelectedIndex = 2
+            ' The right button makes the cell current, which opens its editor, and then the menu.
+            Grid.CurrentCell = Grid.Rows(Goodbye.VirtualIndex).Cells(Column("en-US", Grid))
+            Assert.True(Grid.IsCurrentCellInEditMode)
+            Dim Cell As Drawing.Rectangle = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Goodbye.VirtualIndex, False)
+            Invoke("tgv_MouseUp", New Object() {Grid, New MouseEventArgs(MouseButtons.Right, 1, Cell.X + 5, Cell.Y + 5, 0)})
+            Answering(Of frmSelectDifferentString)(Sub(F)
+                                                       F.dgvStrings.CurrentCell = F.dgvStrings.Rows.Cast(Of DataGridViewRow)().First(Function(r) DirectCast(r.DataBoundItem, ITranslation).ID = Welcome.StringId).Cells(0)
+                                                       F.btOK.PerformClick()
+                                                   End Sub, Sub() mWindow.cmiSelectDifferentStringID.PerformClick())
+            Assert.Equal(Welcome.StringId, Goodbye.StringId)
+            ' Leaving the cell; a usage dialog would ask to apply the old text to the string.
+            Dim Asked As Boolean = False
+            Answering(Of frmMultipleUsage2)(Sub(F)
+                                                Asked = True
+                                                F.btCancel.PerformClick()
+                                            End Sub, Sub() Grid.CurrentCell = Grid.Rows(Welcome.VirtualIndex).Cells(0))
+            Assert.False(Asked)
+            Assert.Equal("Welcome to the sample", mProject.TranslationStore.TranslationForIDAndLang(Welcome.StringId, "en-US").Text)
+            Frame.Controls.Remove(mWindow)
+        End Using
+    End Sub
+
 End Class
