@@ -857,6 +857,13 @@ Partial Public Class ctlToolWindow
             End If
             Dim Original As ITranslation = p.TranslationStore.TranslationForIDAndLang(NewId, p.OriginalIetfTag)
             If Original IsNot Nothing Then SetCurrentText(Node, Original.Text, False)
+            If Not TypeOf Node.AssociatedObject Is SourceNodeInfo OrElse Node.NodeType = enumNodeType.ntNamedResourceEnabled Then
+                ' The row's resource files take the texts of the new string ID in every language.
+                For Each mci As MyCultureInfo In p.Languages
+                    SetComponentDirty(Node, mci.IetfTag)
+                Next
+                StoreDirtyResources(p, True)
+            End If
             Node.InvalidateRow()
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
@@ -1621,9 +1628,41 @@ Partial Public Class ctlToolWindow
                     Str.QuickUpdateString(Escape(Text, Str.ProgrammingLanguage, Str.IsVerbatim), ptv, p.ProgrammingLanguage)
                     UpdateSourceCache(Row, Sub(ssr) ssr.OriginalText = Text)
                 End Sub)
+        ElseIf TypeOf Node.AssociatedObject Is ControlsNodeInfo Then
+            SetDesignerText(Node, Text)
         End If
         Node.OriginalText = Text
         Node.InvalidateRow()
+    End Sub
+
+    ''' <summary>
+    ''' The current text of a property of a form or control, where the InitializeComponent scan
+    ''' reads it: the string assigned in the designer code (Me.Button1.Text = "..." or
+    ''' Me.ToolTip1.SetToolTip(Me.Button1, "...")), else the entry of the form's resx file, which
+    ''' is written from the store's original texts.
+    ''' </summary>
+    Private Sub SetDesignerText(ByVal Node As clsLanguageGridRow, ByVal Text As String)
+        Dim p As clsProject = Node.MLProject
+        Dim foc As clsFormOrControl = p.FormsAndControls.FindByInternalName(Node.ComponentName)
+        If foc Is Nothing OrElse foc.DesignerPit Is Nothing Then Exit Sub
+        Dim Name As String = DirectCast(Node.AssociatedObject, ControlsNodeInfo).ResourceName
+        Dim Target As String = Name.Replace("$this.", "")
+        Dim Dot As Integer = Target.LastIndexOf("."c)
+        Dim Control As String = If(Dot < 0, "", "\." & Regex.Escape(Target.Substring(0, Dot)))
+        Dim Literal As New Regex("(?<=\b(?:Me|this)\." & Regex.Escape(Target) & "\s*=\s*|\.Set" & Regex.Escape(Target.Substring(Dot + 1)) & "\s*\(\s*(?:Me|this)" & Control & "\s*,\s*)" & Regex.Escape("""" & Escape(Node.OriginalText, p.ProgrammingLanguage, False) & """"))
+        Dim ResX As String = IO.Path.Combine(IO.Path.GetDirectoryName(foc.MainPit.FileNames(0)), IO.Path.GetFileNameWithoutExtension(foc.InternalName) & ".resx")
+        Using ptv As New TextViewWrapper(foc.DesignerPit)
+            Dim Code As String = ptv.FullText
+            If Literal.IsMatch(Code) Then
+                ptv.FullText = Literal.Replace(Code, ("""" & Escape(Text, p.ProgrammingLanguage, False) & """").Replace("$", "$$"), 1)
+                ptv.SaveConditional()
+            ElseIf IO.File.Exists(ResX) AndAlso ReadResxStrings(ResX, p).ContainsKey(Name) Then
+                p.ResXUtil.ExportToResxSingleCulture(ResX, foc.InternalName, "", False)
+            End If
+        End Using
+        ' The controls cache, read instead of the designers at the next start, keeps the text too.
+        Node.OriginalText = Text
+        If AddInSettings.CacheAdditionalInformation Then StoreControlsScanResults(p)
     End Sub
 
     ''' <summary>

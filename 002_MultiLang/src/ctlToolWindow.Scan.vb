@@ -719,6 +719,8 @@ Partial Public Class ctlToolWindow
                 If Not InProjectDB AndAlso MLProject.OriginalLanguageDefined AndAlso Text.Length > 0 Then
                     StringID = NewPropertyWithString(MLProject, CompName, Key, Key, Text, foc)
                     Selected = True
+                    ' The file is written again from the store, with the comment of the string ID.
+                    If Not String.IsNullOrEmpty(DataNode.Comment) AndAlso String.IsNullOrEmpty(MLProject.TranslationStore.GetStringID(StringID).Comment) Then MLProject.TranslationStore.SetComment(StringID, DataNode.Comment)
                 End If
                 Dim NodeType As enumNodeType = If(Selected AndAlso StringID <> -1, enumNodeType.ntAdditionalResourceEnabled, enumNodeType.ntAdditionalResourceDisabled)
                 Dim Node As New clsLanguageGridRow(NodeType, MLProject, Key, CompName)
@@ -887,6 +889,7 @@ Partial Public Class ctlToolWindow
         For Each foc As clsFormOrControl In Dirty
             Dim DirName As String = Path.GetDirectoryName(foc.MainPit.FileNames(0))
             Dim IsWindow As Boolean = foc.UiType = enumFormOrControl.Window
+            Dim OriginalDirty As Boolean = foc.DirtyLanguages.Contains(MLProject.OriginalIetfTag)
             For Each IetfTag As String In foc.DirtyLanguages.ToList()
                 Dim mci As MyCultureInfo = MLProject.Languages.GetByIetfTag(IetfTag)
                 If mci IsNot Nothing Then
@@ -911,8 +914,9 @@ Partial Public Class ctlToolWindow
                 foc.ClearDirtyLanguage(IetfTag)
                 If WithProgress Then IncrementProgressBar()
             Next
-            If foc.AnyDeletedResources AndAlso foc.UiType = enumFormOrControl.GlobalResourceFile Then
-                ' Resources deleted in the grid leave the neutral file too.
+            If (foc.AnyDeletedResources OrElse OriginalDirty) AndAlso foc.UiType = enumFormOrControl.GlobalResourceFile Then
+                ' Resources deleted in the grid leave the neutral file too; it takes new current texts
+                ' (the original language), as the scan reads them there.
                 MLProject.ResXUtil.ExportToResxSingleCulture(foc.MainFile.FullPath, foc.InternalName, "", False, foc.DeletedResources)
             End If
             foc.ClearDeletedResources()

@@ -249,6 +249,26 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub TextCopiedToTheCurrentTextGoesWhereTheScanReadsIt()
+        mWindow.tgvControls.ExpandAll()
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(mProject.RootNodeControls.Nodes, Rows)
+        Dim Button As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "Say hello"), Goodbye As clsLanguageGridRow = ResourceRow("Goodbye")
+        For Each Row As clsLanguageGridRow In {Button, Goodbye}
+            Dim Grid As TreeGridViewVirtual.TreeGridView = If(Row Is Button, mWindow.tgvControls, mWindow.tgvResources)
+            Type(Row, "de-DE", If(Row Is Button, "Sag ""hallo""", "Auf Wiedersehen!"), Grid)
+            mWindow.SetMouseClick(Grid, Row.VirtualIndex, Column("de-DE", Grid))
+            mWindow.cmiCopyToCurrentText.PerformClick()
+        Next
+        Assert.Contains("Me.Button1.Text = ""Sag """"hallo""""""", File.ReadAllText(Path.Combine(mDir, "WinFormsSample", "Form1.Designer.vb")))
+
+        Invoke("tsmiFullRescanCurrentProject_Click", New Object() {Nothing, EventArgs.Empty})
+        Assert.Equal("Sag ""hallo""", mProject.TranslationStore.TranslationForIDAndLang(Button.StringId, "en-US").Text)
+        Assert.Equal("Auf Wiedersehen!", ResourceRow("Goodbye").OriginalText)
+        Assert.Equal("Auf Wiedersehen!", mProject.TranslationStore.TranslationForIDAndLang(Goodbye.StringId, "en-US").Text)
+    End Sub
+
+    <Fact>
     Public Sub MenuCommandIsNotFollowedByTheEditOpenWhenTheMenuOpened()
         Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye"), Welcome As clsLanguageGridRow = ResourceRow("Welcome")
         Dim Grid As TreeGridViewVirtual.TreeGridView = mWindow.tgvResources
