@@ -903,7 +903,7 @@ Partial Public Class ctlToolWindow
                         FileName = Path.Combine(DirName, Path.GetFileNameWithoutExtension(foc.InternalName) & "." & mci.CultureInfo.Name & ".resx")
                     End If
                     Log("Exporting to " & FileName)
-                    If MLProject.ResXUtil.ExportToResxSingleCulture(FileName, foc.InternalName, IetfTag, False) Then
+                    If MLProject.ResXUtil.ExportToResxSingleCulture(FileName, foc.InternalName, IetfTag, False, foc.DeletedResources) Then
                         If MLProject.WebProject Then
                             MLProject.ResXUtil.AddResxToProjectItems(ResxPitArray, MLProject.Project.ProjectItems, False, FileName, False, foc.UiType <> enumFormOrControl.GlobalResourceFile)
                         Else
