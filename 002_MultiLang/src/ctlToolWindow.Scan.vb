@@ -278,6 +278,8 @@ Partial Public Class ctlToolWindow
             Dim ResourceName As String = Nothing
             Dim Selected, Hidden, InProjectDB As Boolean
             Node.StringId = GetStringID(MLProject, Component, Node.FullName, ResourceName, Selected, Hidden, InProjectDB, False, Node.OriginalText.Length = 0, False)
+            ' The project store, not the cache, tells whether the property is selected.
+            If InProjectDB Then Node.NodeType = If(Selected, NodeType Or enumNodeType.ntEnabledBit, NodeType And Not enumNodeType.ntEnabledBit)
             If Not String.IsNullOrEmpty(ResourceName) Then Info.ResourceName = ResourceName
             Node.IsHidden = Hidden
         ElseIf NodeType = enumNodeType.ntControl Then
