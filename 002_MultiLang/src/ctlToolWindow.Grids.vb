@@ -667,7 +667,9 @@ Partial Public Class ctlToolWindow
         cmiUseStatusTooltip.Checked = AddInSettings.TranslationStatusTooltips
         cmiLanguage.Enabled = MouseClickLang IsNot Nothing
 
-        cmiCopyToCurrentText.Enabled = InLanguage AndAlso Not IsOriginal AndAlso Translation IsNot Nothing
+        ' SetCurrentText writes the current text of code, resources and forms; that of ASP.NET pages
+        ' and XAML files stays where their scans read it.
+        cmiCopyToCurrentText.Enabled = InLanguage AndAlso Not IsOriginal AndAlso Translation IsNot Nothing AndAlso Not IsAsp(Node.NodeType) AndAlso Not TypeOf Node Is clsXamlNode
         cmiCopyFromCurrentText.Enabled = InLanguage AndAlso Not IsOriginal
         cmiCopyFromResourceString.Enabled = InLanguage AndAlso (IsControls(Node.NodeType) OrElse IsAsp(Node.NodeType) OrElse IsAdditionalResources(Node.NodeType) OrElse Node.NodeType = enumNodeType.ntNamedResourceEnabled)
         cmiRemoveTranslation.Enabled = Translation IsNot Nothing
