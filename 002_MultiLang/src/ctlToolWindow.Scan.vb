@@ -278,6 +278,8 @@ Partial Public Class ctlToolWindow
             Dim ResourceName As String = Nothing
             Dim Selected, Hidden, InProjectDB As Boolean
             Node.StringId = GetStringID(MLProject, Component, Node.FullName, ResourceName, Selected, Hidden, InProjectDB, False, Node.OriginalText.Length = 0, False)
+            ' The project store, not the cache, tells whether the property is selected.
+            If InProjectDB Then Node.NodeType = If(Selected, NodeType Or enumNodeType.ntEnabledBit, NodeType And Not enumNodeType.ntEnabledBit)
             If Not String.IsNullOrEmpty(ResourceName) Then Info.ResourceName = ResourceName
             Node.IsHidden = Hidden
         ElseIf NodeType = enumNodeType.ntControl Then
@@ -719,6 +721,8 @@ Partial Public Class ctlToolWindow
                 If Not InProjectDB AndAlso MLProject.OriginalLanguageDefined AndAlso Text.Length > 0 Then
                     StringID = NewPropertyWithString(MLProject, CompName, Key, Key, Text, foc)
                     Selected = True
+                    ' The file is written again from the store, with the comment of the string ID.
+                    If Not String.IsNullOrEmpty(DataNode.Comment) AndAlso String.IsNullOrEmpty(MLProject.TranslationStore.GetStringID(StringID).Comment) Then MLProject.TranslationStore.SetComment(StringID, DataNode.Comment)
                 End If
                 Dim NodeType As enumNodeType = If(Selected AndAlso StringID <> -1, enumNodeType.ntAdditionalResourceEnabled, enumNodeType.ntAdditionalResourceDisabled)
                 Dim Node As New clsLanguageGridRow(NodeType, MLProject, Key, CompName)
@@ -887,6 +891,7 @@ Partial Public Class ctlToolWindow
         For Each foc As clsFormOrControl In Dirty
             Dim DirName As String = Path.GetDirectoryName(foc.MainPit.FileNames(0))
             Dim IsWindow As Boolean = foc.UiType = enumFormOrControl.Window
+            Dim OriginalDirty As Boolean = foc.DirtyLanguages.Contains(MLProject.OriginalIetfTag)
             For Each IetfTag As String In foc.DirtyLanguages.ToList()
                 Dim mci As MyCultureInfo = MLProject.Languages.GetByIetfTag(IetfTag)
                 If mci IsNot Nothing Then
@@ -900,7 +905,7 @@ Partial Public Class ctlToolWindow
                         FileName = Path.Combine(DirName, Path.GetFileNameWithoutExtension(foc.InternalName) & "." & mci.CultureInfo.Name & ".resx")
                     End If
                     Log("Exporting to " & FileName)
-                    If MLProject.ResXUtil.ExportToResxSingleCulture(FileName, foc.InternalName, IetfTag, False) Then
+                    If MLProject.ResXUtil.ExportToResxSingleCulture(FileName, foc.InternalName, IetfTag, False, foc.DeletedResources) Then
                         If MLProject.WebProject Then
                             MLProject.ResXUtil.AddResxToProjectItems(ResxPitArray, MLProject.Project.ProjectItems, False, FileName, False, foc.UiType <> enumFormOrControl.GlobalResourceFile)
                         Else
@@ -911,8 +916,9 @@ Partial Public Class ctlToolWindow
                 foc.ClearDirtyLanguage(IetfTag)
                 If WithProgress Then IncrementProgressBar()
             Next
-            If foc.AnyDeletedResources AndAlso foc.UiType = enumFormOrControl.GlobalResourceFile Then
-                ' Resources deleted in the grid leave the neutral file too.
+            If (foc.AnyDeletedResources OrElse OriginalDirty) AndAlso foc.UiType = enumFormOrControl.GlobalResourceFile Then
+                ' Resources deleted in the grid leave the neutral file too; it takes new current texts
+                ' (the original language), as the scan reads them there.
                 MLProject.ResXUtil.ExportToResxSingleCulture(foc.MainFile.FullPath, foc.InternalName, "", False, foc.DeletedResources)
             End If
             foc.ClearDeletedResources()

@@ -69,13 +69,19 @@ Public Class ToolWindowGridTests
         Return Rows.First(Function(r) r.OriginalText = Text)
     End Function
 
-    Private Function Column(ByVal IetfTag As String) As Integer
-        Return mWindow.tgvSource.Columns.OfType(Of clsDgvLanguageTextColumn)().First(Function(c) c.LanguageIetfTag = IetfTag).Index
+    Private Function ResourceRow(ByVal Name As String) As clsLanguageGridRow
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(mProject.RootNodeResources.Nodes, Rows)
+        Return Rows.First(Function(r) r.Name = Name)
+    End Function
+
+    Private Function Column(ByVal IetfTag As String, Optional ByVal Grid As DataGridView = Nothing) As Integer
+        Return If(Grid, mWindow.tgvSource).Columns.OfType(Of clsDgvLanguageTextColumn)().First(Function(c) c.LanguageIetfTag = IetfTag).Index
     End Function
 
     ''' <summary>What the user types into the cell, as the grid hands it over when the edit ends.</summary>
-    Private Sub Type(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String, ByVal Text As String)
-        mWindow.tgv_CellValuePushed(mWindow.tgvSource, New DataGridViewCellValueEventArgs(Column(IetfTag), Row.VirtualIndex) With {.Value = Text})
+    Private Sub Type(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String, ByVal Text As String, Optional ByVal Grid As DataGridView = Nothing)
+        mWindow.tgv_CellValuePushed(If(Grid, mWindow.tgvSource), New DataGridViewCellValueEventArgs(Column(IetfTag, Grid), Row.VirtualIndex) With {.Value = Text})
     End Sub
 
     Private Function Shown(ByVal Row As clsLanguageGridRow, ByVal IetfTag As String) As Object
@@ -206,6 +212,91 @@ Public Class ToolWindowGridTests
         modGlobal.SearchInfo.CaseSensitive = False
         modGlobal.SearchInfo.MatchFullString = True
         Assert.False(mWindow.SearchMatches(Hello))
+    End Sub
+
+    ''' <summary>Runs Work; dialogs of type T that open meanwhile get the user's Answer.</summary>
+    Private Sub Answering(Of T As Form)(ByVal Answer As Action(Of T), ByVal Work As Action)
+        Dim Tick As New Timer With {.Interval = 200}
+        AddHandler Tick.Tick, Sub()
+                                  For Each F As T In Application.OpenForms.OfType(Of T)().ToList()
+                                      Answer(F)
+                                  Next
+                              End Sub
+        Tick.Start()
+        Try
+            Work()
+        Finally
+            Tick.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClearedTranslationOfAResourceLeavesItsLanguageFile()
+        Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye")
+        Dim ResX As String = Path.Combine(mDir, "WinFormsSample", "Strings.de-DE.resx")
+        Type(Goodbye, "de-DE", "Auf Wiedersehen!", mWindow.tgvResources)
+        Invoke("StoreDirtyResources", New Object() {mProject, False})
+        Assert.Contains("Auf Wiedersehen!", File.ReadAllText(ResX))
+
+        ' The error dialog of a file that could not be written is closed.
+        Answering(Of frmError)(Sub(F) F.Close(), Sub()
+                                                    Type(Goodbye, "de-DE", "", mWindow.tgvResources)
+                                                    Invoke("StoreDirtyResources", New Object() {mProject, False})
+                                                End Sub)
+        Using Reader As New Resources.ResXResourceReader(ResX)
+            Assert.Empty(Reader.Cast(Of DictionaryEntry)())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TextCopiedToTheCurrentTextGoesWhereTheScanReadsIt()
+        mWindow.tgvControls.ExpandAll()
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(mProject.RootNodeControls.Nodes, Rows)
+        Dim Button As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "Say hello"), Goodbye As clsLanguageGridRow = ResourceRow("Goodbye")
+        For Each Row As clsLanguageGridRow In {Button, Goodbye}
+            Dim Grid As TreeGridViewVirtual.TreeGridView = If(Row Is Button, mWindow.tgvControls, mWindow.tgvResources)
+            Type(Row, "de-DE", If(Row Is Button, "Sag ""hallo""", "Auf Wiedersehen!"), Grid)
+            mWindow.SetMouseClick(Grid, Row.VirtualIndex, Column("de-DE", Grid))
+            mWindow.cmiCopyToCurrentText.PerformClick()
+        Next
+        Assert.Contains("Me.Button1.Text = ""Sag """"hallo""""""", File.ReadAllText(Path.Combine(mDir, "WinFormsSample", "Form1.Designer.vb")))
+
+        Invoke("tsmiFullRescanCurrentProject_Click", New Object() {Nothing, EventArgs.Empty})
+        Assert.Equal("Sag ""hallo""", mProject.TranslationStore.TranslationForIDAndLang(Button.StringId, "en-US").Text)
+        Assert.Equal("Auf Wiedersehen!", ResourceRow("Goodbye").OriginalText)
+        Assert.Equal("Auf Wiedersehen!", mProject.TranslationStore.TranslationForIDAndLang(Goodbye.StringId, "en-US").Text)
+    End Sub
+
+    <Fact>
+    Public Sub MenuCommandIsNotFollowedByTheEditOpenWhenTheMenuOpened()
+        Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye"), Welcome As clsLanguageGridRow = ResourceRow("Welcome")
+        Dim Grid As TreeGridViewVirtual.TreeGridView = mWindow.tgvResources
+        Using Frame As New Form With {.Size = New Drawing.Size(900, 600)}
+            mWindow.Dock = DockStyle.Fill
+            Frame.Controls.Add(mWindow)
+            Frame.Show()
+            mWindow.Tabber.SelectedIndex = 2
+            ' The right button makes the cell current, which opens its editor, and then the menu.
+            Grid.CurrentCell = Grid.Rows(Goodbye.VirtualIndex).Cells(Column("en-US", Grid))
+            Assert.True(Grid.IsCurrentCellInEditMode)
+            Dim Cell As Drawing.Rectangle = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Goodbye.VirtualIndex, False)
+            Invoke("tgv_MouseUp", New Object() {Grid, New MouseEventArgs(MouseButtons.Right, 1, Cell.X + 5, Cell.Y + 5, 0)})
+            Answering(Of frmSelectDifferentString)(Sub(F)
+                                                       F.dgvStrings.CurrentCell = F.dgvStrings.Rows.Cast(Of DataGridViewRow)().First(Function(r) DirectCast(r.DataBoundItem, ITranslation).ID = Welcome.StringId).Cells(0)
+                                                       F.btOK.PerformClick()
+                                                   End Sub, Sub() mWindow.cmiSelectDifferentStringID.PerformClick())
+            Assert.Equal(Welcome.StringId, Goodbye.StringId)
+            ' Leaving the cell; a usage dialog would ask to apply the old text to the string.
+            Dim Asked As Boolean = False
+            Answering(Of frmMultipleUsage2)(Sub(F)
+                                                Asked = True
+                                                F.btCancel.PerformClick()
+                                            End Sub, Sub() Grid.CurrentCell = Grid.Rows(Welcome.VirtualIndex).Cells(0))
+            Assert.False(Asked)
+            Assert.Equal("Welcome to the sample", mProject.TranslationStore.TranslationForIDAndLang(Welcome.StringId, "en-US").Text)
+            Frame.Controls.Remove(mWindow)
+        End Using
     End Sub
 
 End Class
