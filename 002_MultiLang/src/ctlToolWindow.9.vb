@@ -33,12 +33,13 @@ Partial Public Class ctlToolWindow
 
         Dim Found As Boolean = False
         Dim IsNew As Boolean = False
+        Dim InProjectDB As Boolean = False
 
         Dim StringId As Integer = -1
         Dim FormName As String
 
         FormName = foc.InternalName
-        StringId = modDbUtil.GetStringID(foc.MLProject, FormName, FullName, ResName2, IsNew, Found, False, False, String.IsNullOrEmpty(Text), False)
+        StringId = modDbUtil.GetStringID(foc.MLProject, FormName, FullName, ResName2, IsNew, Found, InProjectDB, False, String.IsNullOrEmpty(Text), False)
 
         ' A property without a stored string id and without text has nothing to show.
         If StringId = -1 AndAlso String.IsNullOrEmpty(Text) Then Exit Sub
@@ -90,9 +91,10 @@ Partial Public Class ctlToolWindow
 
         Dim PropType As enumNodeType
 
-        ' Here a known string id with text is stored as a new property in the database. The node
-        ' is then treated as new, so it is created enabled.
-        If Not IsNew AndAlso foc.MLProject.OriginalLanguageDefined AndAlso Not String.IsNullOrEmpty(Text) Then
+        ' A property with text that the project database doesn't hold yet is stored there as a new
+        ' property. The node is then treated as new, so it is created enabled; a property the user
+        ' deselected stays disabled (IsNew receives GetStringID's Selected).
+        If Not InProjectDB AndAlso foc.MLProject.OriginalLanguageDefined AndAlso Not String.IsNullOrEmpty(Text) Then
             StringId = modDbUtil.NewPropertyWithString(foc.MLProject, FormName, FullName, ResName2, Text, foc)
             ' The string has been saved to the database.
             ' IsNew is set so the correct message will be created

@@ -114,6 +114,17 @@ Public Class ToolWindowScanTests
     End Sub
 
     <Fact>
+    Public Sub DeselectedPropertyStaysDeselectedAfterAControlsRescan()
+        mWindow.cboProjects.SelectedItem = mProject
+        mWindow.SelectOrDeselectNodes(New List(Of clsLanguageGridRow) From {FindRow(mProject.RootNodeControls, "Form1.vb", "Say hello")}, False)
+
+        ClickRefreshItem("tsmiRescanControlsCurrentProject")
+
+        Assert.False(FindRow(mProject.RootNodeControls, "Form1.vb", "Say hello").Enabled)
+        Assert.False(mProject.ProjectInfo.FindProperty("Form1.vb", "Button1.Text").Selected)
+    End Sub
+
+    <Fact>
     Public Sub ReopenedProjectRestoresControlsFromTheCacheWithoutScanning()
         mWindow.cboProjects.SelectedItem = mProject
         Dim Designer As String = Path.Combine(mDir, "WinFormsSample", "Form1.Designer.vb")
