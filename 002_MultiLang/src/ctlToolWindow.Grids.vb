@@ -138,9 +138,10 @@ Partial Public Class ctlToolWindow
     End Sub
 
     ''' <summary>
-    ''' Stores the text of one language cell. An empty text removes the translation; a text the
-    ''' user typed gets tsEdited (tsOriginalText in the original language), a text from the
-    ''' translation memory the status it came with. Returns False when nothing was stored.
+    ''' Stores the text of one language cell and writes the resource files it changed. An empty text
+    ''' removes the translation; a text the user typed gets tsEdited (tsOriginalText in the original
+    ''' language), a text from the translation memory the status it came with. Returns False when
+    ''' nothing was stored.
     ''' </summary>
     Friend Function StoreCellText(ByVal Node As clsLanguageGridRow, ByVal mci As MyCultureInfo, ByVal NewText As String, ByVal Status As ITranslation.enumTranslationStatus) As Boolean
         Dim p As clsProject = Node.MLProject
@@ -157,6 +158,8 @@ Partial Public Class ctlToolWindow
             If Existing IsNot Nothing AndAlso Existing.Text = NewText AndAlso Existing.Status = Status Then Return False
             UpdateLanguageString(Node, NewText, Status, mci, True, enumMultipleUsageBehaviour.MultipleUsageAsk, False, Cancelled)
         End If
+        ' The resource files of the rows take the text now, as after a menu command.
+        If Not Cancelled Then StoreDirtyResources(p, False)
         Return Not Cancelled
     End Function
 

@@ -235,14 +235,10 @@ Public Class ToolWindowGridTests
         Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye")
         Dim ResX As String = Path.Combine(mDir, "WinFormsSample", "Strings.de-DE.resx")
         Type(Goodbye, "de-DE", "Auf Wiedersehen!", mWindow.tgvResources)
-        Invoke("StoreDirtyResources", New Object() {mProject, False})
         Assert.Contains("Auf Wiedersehen!", File.ReadAllText(ResX))
 
         ' The error dialog of a file that could not be written is closed.
-        Answering(Of frmError)(Sub(F) F.Close(), Sub()
-                                                    Type(Goodbye, "de-DE", "", mWindow.tgvResources)
-                                                    Invoke("StoreDirtyResources", New Object() {mProject, False})
-                                                End Sub)
+        Answering(Of frmError)(Sub(F) F.Close(), Sub() Type(Goodbye, "de-DE", "", mWindow.tgvResources))
         Using Reader As New Resources.ResXResourceReader(ResX)
             Assert.Empty(Reader.Cast(Of DictionaryEntry)())
         End Using
