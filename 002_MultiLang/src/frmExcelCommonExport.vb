@@ -25,7 +25,7 @@ Friend Class frmExcelCommonExport
         ExcelFormats.Add(DefaultFormatMultiple)
 
 
-        cboFormat.DataSource = ExcelFormats
+        cboFormat.Items.AddRange(ExcelFormats.ToArray())
         cboFormat.DisplayMember = "Name"
         ' Setting SelectedItem raises SelectedValueChanged, which assigns ExcelFormat. ExcelFormat
         ' must be set before Export is clicked, or ExcelFormat.Name fails.

@@ -142,6 +142,91 @@ Public Class ToolWindowMenuTests
     End Sub
 
     <Fact>
+    Public Sub EachFormatOfTheExportDialogImportsBack()
+        ' The structured format fills a template whose sheets carry these code names.
+        Dim Excel As Object = CreateObject("Excel.Application")
+        Dim Template As Object = Excel.Workbooks.Add()
+        For Each CodeName As String In {"VBATexts", "VBASource", "VBAControls", "WelcomePage"}
+            If Template.Worksheets(1).CodeName <> "" Then Template.Worksheets.Add()
+            Template.Worksheets(1).CodeName = CodeName
+        Next
+        modGlobal.AddInSettings.ExcelTemplate = Path.Combine(mDir, "Template.xls")
+        Template.SaveAs(modGlobal.AddInSettings.ExcelTemplate)
+        ' The dialog offers the languages of the tool window's columns.
+        GetType(ctlToolWindow).GetMethod("InitLanguageColumns", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing})
+        Dim Id As Integer = ButtonRow().StringId
+        For Index As Integer = 0 To 3
+            mProject.StoreText(Id, mGerman, "Sag hallo " & Index, ITranslation.enumTranslationStatus.tsEdited)
+            Dim Workbook As String = Path.Combine(mDir, "Format" & Index & ".xls")
+            Dim Format As ifSpreadsheet = ExportThroughDialog(Index, Workbook)
+            ' The workbook is in the chosen format.
+            Dim Book As Object = Excel.Workbooks.Open(Workbook)
+            Assert.True(If(Format.MultipleWorksheet, Format.CheckWorkbookFormat(Book, Nothing), Format.CheckWorksheetFormat(Book.Worksheets(1))))
+            Book.Close(False)
+            ' The project's text changes; the import brings back the exported one.
+            mProject.StoreText(Id, mGerman, "Hallo sagen", ITranslation.enumTranslationStatus.tsEdited)
+            Assert.True(mWindow.ImportSpreadsheetFile(mProject, If(Index Mod 2 = 0, Workbook, mWindow.SaveAsOpenDocument(Workbook))))
+
+            Dim Imported As ITranslation = mProject.TranslationStore.TranslationForIDAndLang(Id, "de-DE")
+            Assert.Equal("Sag hallo " & Index, Imported.Text)
+            Assert.Equal(ITranslation.enumTranslationStatus.tsExcelImport, Imported.Status)
+        Next
+        Excel.Quit()
+    End Sub
+
+    ''' <summary>
+    ''' Runs the export dialog: checks the names in its format list, chooses the format at Index
+    ''' (the last one for all projects) with every option on and exports to Workbook; returns it.
+    ''' </summary>
+    Private Function ExportThroughDialog(ByVal Index As Integer, ByVal Workbook As String) As ifSpreadsheet
+        Dim Chosen As ifSpreadsheet = Nothing
+        Dim Shown As New List(Of String)
+        Dim Names As New List(Of String)
+        Dim Closer As New Timer With {.Interval = 300}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                        Dim Dialog As frmExcelCommonExport = TryCast(F, frmExcelCommonExport)
+                                        If Dialog Is Nothing Then
+                                            Shown.Add(F.GetType().Name)
+                                            F.Close()
+                                            Continue For
+                                        End If
+                                        Closer.Stop()
+                                        For Each Format As ifSpreadsheet In Dialog.cboFormat.Items
+                                            Try
+                                                Names.Add(Format.Name & "|" & Dialog.cboFormat.GetItemText(Format))
+                                            Catch ex As Exception
+                                                Names.Add(Format.Name & "|" & ex.Message)
+                                            End Try
+                                        Next
+                                        Dim Projects As RadioButton = If(Index < 3, Dialog.rbSingleProject, Dialog.rbAllProjects)
+                                        Projects.PerformClick()
+                                        Dialog.cboFormat.SelectedIndex = Index
+                                        Chosen = DirectCast(Dialog.cboFormat.SelectedItem, ifSpreadsheet)
+                                        Dialog.fnSpreadsheetFile.FileName = Workbook
+                                        Dialog.cbResourceFallback.Checked = True
+                                        Dialog.cbOnlyForStatus.Checked = True
+                                        Dialog.cbBackgroundColours.Checked = True
+                                        Dialog.cbEscapeSequences.Checked = True
+                                        Dialog.BeginInvoke(Sub()
+                                                               Closer.Start()
+                                                               Dialog.btExport.PerformClick()
+                                                           End Sub)
+                                    Next
+                                End Sub
+        Closer.Start()
+        Using Dialog As New frmExcelCommonExport
+            Assert.Equal(DialogResult.OK, Dialog.ShowExcelExport(mProject, False))
+        End Using
+        Closer.Dispose()
+        ' Every format shows its own name.
+        Assert.Equal(4, Names.Count)
+        Assert.All(Names, Sub(n) Assert.Equal(n.Split("|"c)(0), n.Split("|"c)(1)))
+        Assert.Empty(Shown)
+        Return Chosen
+    End Function
+
+    <Fact>
     Public Sub LanguageSelectionFormAndMlStringModuleAreAddedWithTheProjectsCultures()
         Dim Before As Boolean
         mProject.AddMlStringModule(Before)
