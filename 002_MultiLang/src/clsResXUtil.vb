@@ -454,6 +454,8 @@ Friend Class clsResXUtil
                         End If
 
                         Log("About to call ResourceWriter.Generate.")
+                        ' Mono's writer starts its file only with the first entry (see ExportLocalResxForWindowsForms).
+                        If GetType(ResXResourceWriter).GetField("writer", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(ResXWriter) Is Nothing Then GetType(ResXResourceWriter).GetMethod("InitWriter", BindingFlags.NonPublic Or BindingFlags.Instance)?.Invoke(ResXWriter, Nothing)
                         'Write the values to the file and close the resource writer.
                         ResXWriter.Generate()
                         ResXWriter.Close()

@@ -1084,10 +1084,13 @@ Partial Public Class ctlToolWindow
                 Using ptv As New TextViewWrapper(foc.MainPit, True)
                     If NewState AndAlso Not AssignStringId(Row) Then Continue For
                     DirectCast(Row.AssociatedObject, SubStringInfo).QuickInsertMlString(If(NewState, Row.StringId, -1), ptv, Row.MLProject.ProgrammingLanguage)
+                    If NewState Then Row.MLProject.AddMlStringModule(Nothing)
                     ptv.SaveConditional()
                 End Using
                 SetRowEnabled(Row, NewState)
             Next
+            ' C# files that get ml.ml_string calls need "using MultiLang;", added once their strings are done.
+            Dim UsingPits As New List(Of EnvDTE.ProjectItem)
             ForEachSourceNode(Rows.FindAll(Function(n) TypeOf n.AssociatedObject Is SourceNodeInfo), Nothing,
                 Sub(Row, Parser, ptv)
                     Dim p As clsProject = Row.MLProject
@@ -1105,6 +1108,8 @@ Partial Public Class ctlToolWindow
                             Row.NodeType = enumNodeType.ntNamedResourceEnabled
                         Else
                             Str.QuickInsertMlString(Row.StringId, ptv, p.ProgrammingLanguage)
+                            p.AddMlStringModule(Nothing)
+                            If p.ProgrammingLanguage = enumProgrammingLanguage.clCSharp AndAlso Not UsingPits.Contains(ptv.ProjectItem) Then UsingPits.Add(ptv.ProjectItem)
                         End If
                     ElseIf IsAttributes(Row.NodeType) Then
                         Str.QuickInsertAttribEncoding(-1, ptv)
@@ -1120,6 +1125,7 @@ Partial Public Class ctlToolWindow
                                            End Sub)
                     If ShowProgress Then IncrementProgressBar()
                 End Sub)
+            UsingPits.ForEach(AddressOf CheckForUsingMultiLang)
         Finally
             If ShowProgress Then ShowProjectsList()
         End Try

@@ -398,6 +398,8 @@ Partial Public Class ctlToolWindow
     Friend Sub AddRuntimeSupport(ByVal MLProject As clsProject, ByVal Items As List(Of Object))
         For Each Item As Object In Items
             If Not Item.Selected Then Continue For
+            ' The code written needs the MlString module (MlRuntime.LanguageChanged, ml_string).
+            MLProject.AddMlStringModule(Nothing)
             Dim foc As clsFormOrControl = Item.FormOrControl
             Dim Pit As ProjectItem = foc.UserCodePit
             Dim Status As String = Nothing

@@ -1019,6 +1019,7 @@ Friend Class frmAddLanguageSelect2
               ' These run after every branch above, once the form files have been added.
               UpdateConditionInSelectLanguageForm(mMLProject)
 
+              mMLProject.AddMlStringModule(Nothing)
               mMLProject.GenerateSupportedCulturesList()
               Hit.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))              'NOTE: VALID new 31
 

@@ -160,6 +160,17 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub SelectedStringsGetTheProjectItsMlStringModuleOnce()
+        mWindow.ToggleSelected(mWindow.tgvSource, SourceRow("Hello "))
+        mWindow.ToggleSelected(mWindow.tgvSource, SourceRow("Greeting"))
+
+        Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
+        Assert.Equal({Path.Combine(Dir, "MlString.vb")}, Directory.GetFiles(Dir, "MlString*"))
+        Assert.Single(File.ReadAllLines(Path.Combine(Dir, "WinFormsSample.vbproj")), Function(l) l.Contains("MlString"))
+        Assert.Contains("SupportedCultures As String() = {""en-US"", ""de-DE""}", File.ReadAllText(Path.Combine(Dir, "MlString.vb")))
+    End Sub
+
+    <Fact>
     Public Sub HiddenLineGetsTheMlHideCommentAndShowingRemovesIt()
         Dim Goodbye As clsLanguageGridRow = SourceRow("Goodbye")
         mWindow.ToggleHidden(mWindow.tgvSource, Goodbye)

@@ -183,8 +183,6 @@ Public Class ToolWindowMenuTests
 
     <Fact>
     Public Sub LanguageSelectionFormAndMlStringModuleAreAddedWithTheProjectsCultures()
-        Dim Before As Boolean
-        mProject.AddMlStringModule(Before)
         ' The menu's dialog is run with Add Now; message boxes it may show are closed.
         Dim Shown As New List(Of String)
         Dim Closer As New Timer With {.Interval = 300}
@@ -209,7 +207,6 @@ Public Class ToolWindowMenuTests
         DirectCast(GetType(ctlToolWindow).GetField("_tsmiAddLanguageSelectionFormOrControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
         Closer.Dispose()
 
-        Assert.False(Before)
         Assert.Equal({"frmAddLanguageSelect2"}, Shown)
         Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
         Dim Module1 As String = File.ReadAllText(Path.Combine(Dir, "MlString.vb"))

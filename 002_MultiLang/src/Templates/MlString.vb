@@ -4,6 +4,7 @@ Imports System.Threading
 ' Added to the project by the Multi-Language Add-In. ml_string returns the text of a string ID in
 ' the current UI language from the project's resource file MultiLang (entries named _<ID>), else
 ' the text given. The add-in rewrites the SupportedCultures and RootNamespace lines.
+' MlRuntime.LanguageChanged tells the forms (ml_UpdateControls) that the UI language has changed.
 Public Module MLString
 
   Public SupportedCultures As String() = {}
@@ -25,3 +26,14 @@ Public Module MLString
   End Function
 
 End Module
+
+Namespace MlRuntime
+  Public Class MlRuntime
+    ''' <summary>Raised after the UI language has changed; forms then call their ml_UpdateControls.</summary>
+    Public Shared Event LanguageChanged()
+
+    Public Shared Sub OnLanguageChanged()
+      RaiseEvent LanguageChanged()
+    End Sub
+  End Class
+End Namespace

@@ -55,20 +55,3 @@ namespace MultiLang
     }
   }
 }
-
-// The add-in switches this block off when the project references the MLRuntime library instead.
-#if true
-namespace MlRuntime
-{
-  public static class MlRuntime
-  {
-    /// <summary>Raised after the UI language has changed; forms then call their ml_UpdateControls.</summary>
-    public static event Action LanguageChanged;
-
-    public static void OnLanguageChanged()
-    {
-      if (LanguageChanged != null) LanguageChanged();
-    }
-  }
-}
-#endif

@@ -50,17 +50,3 @@ Public Class SelectLanguage
   End Sub
 
 End Class
-
-' The add-in switches this block off when the project references the MLRuntime library instead.
-#if true then
-Namespace MlRuntime
-  Public Class MlRuntime
-    ''' <summary>Raised after the UI language has changed; forms then call their ml_UpdateControls.</summary>
-    Public Shared Event LanguageChanged()
-
-    Public Shared Sub OnLanguageChanged()
-      RaiseEvent LanguageChanged()
-    End Sub
-  End Class
-End Namespace
-#End If
