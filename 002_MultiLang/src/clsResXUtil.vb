@@ -454,8 +454,7 @@ Friend Class clsResXUtil
                         End If
 
                         Log("About to call ResourceWriter.Generate.")
-                        ' Mono's writer starts its file only with the first entry (see ExportLocalResxForWindowsForms).
-                        If GetType(ResXResourceWriter).GetField("writer", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(ResXWriter) Is Nothing Then GetType(ResXResourceWriter).GetMethod("InitWriter", BindingFlags.NonPublic Or BindingFlags.Instance)?.Invoke(ResXWriter, Nothing)
+                        StartWriter(ResXWriter)
                         'Write the values to the file and close the resource writer.
                         ResXWriter.Generate()
                         ResXWriter.Close()
@@ -856,9 +855,7 @@ Friend Class clsResXUtil
                                 End Using
                             End If
 
-                            ' Mono's writer starts its file only with the first entry and throws in Generate
-                            ' without one; it is started here, so a file left without entries is written empty.
-                            If GetType(ResXResourceWriter).GetField("writer", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(resxWriter) Is Nothing Then GetType(ResXResourceWriter).GetMethod("InitWriter", BindingFlags.NonPublic Or BindingFlags.Instance)?.Invoke(resxWriter, Nothing)
+                            StartWriter(resxWriter)
                             resxWriter.Generate()
                             resxWriter.Close()
                             resxWriter = Nothing
@@ -1374,5 +1371,13 @@ Friend Class clsResXUtil
             End Try
         End If
     End Function
+
+    ''' <summary>
+    ''' Mono's writer starts its file only with the first entry and throws in Generate without one;
+    ''' it is started here, so that a file left without entries is written empty (as .NET does).
+    ''' </summary>
+    Private Shared Sub StartWriter(ByVal Writer As ResXResourceWriter)
+        If GetType(ResXResourceWriter).GetField("writer", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(Writer) Is Nothing Then GetType(ResXResourceWriter).GetMethod("InitWriter", BindingFlags.NonPublic Or BindingFlags.Instance)?.Invoke(Writer, Nothing)
+    End Sub
 
 End Class 'clsResXUtil
