@@ -351,7 +351,6 @@ Partial Class ctlToolWindow
         Me.HelpProvider1.SetHelpNavigator(Me.cboProjects, System.Windows.Forms.HelpNavigator.Topic)
         Me.HelpProvider1.SetHelpString(Me.cboProjects, "")
         Me.cboProjects.IntegralHeight = False
-        Me.cboProjects.ItemHeight = 13
         Me.cboProjects.Location = New System.Drawing.Point(3, 11)
         Me.cboProjects.MaxDropDownItems = 100
         Me.cboProjects.Name = "cboProjects"
