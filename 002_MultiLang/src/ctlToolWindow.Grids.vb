@@ -319,7 +319,11 @@ Partial Public Class ctlToolWindow
 
     Private Sub tgv_RowPrePaint(ByVal sender As Object, ByVal e As DataGridViewRowPrePaintEventArgs) _
         Handles tgvControls.RowPrePaint, tgvSource.RowPrePaint, tgvResources.RowPrePaint
-        Dim Node As clsLanguageGridRow = TryCast(GetVirtualNode(DirectCast(sender, DataGridView), e.RowIndex), clsLanguageGridRow)
+        Dim Grid As DataGridView = DirectCast(sender, DataGridView)
+        ' Mono sizes no rows by DisplayedCells and draws no text line lower than its font: a row is
+        ' fitted to its cells, with room below the last line, as it is shown.
+        If Grid.AutoSizeRowsMode <> DataGridViewAutoSizeRowsMode.None Then Grid.Rows(e.RowIndex).Height = Grid.Rows(e.RowIndex).GetPreferredHeight(e.RowIndex, DataGridViewAutoSizeRowMode.AllCells, True) + 6
+        Dim Node As clsLanguageGridRow = TryCast(GetVirtualNode(Grid, e.RowIndex), clsLanguageGridRow)
         If Node Is Nothing OrElse Node.MLProject Is Nothing Then Exit Sub
         Try
             ' The help texts of the hide and name cells depend on the row's state.

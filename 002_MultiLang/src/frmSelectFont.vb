@@ -81,8 +81,9 @@ Friend Class frmSelectFont
         End With
 
         dgvFonts.AutoGenerateColumns = False
-        ' Binding raises RowsAdded, which reads mFontSize, mSampleText and mFontName, so all three
-        ' must be set before this line.
+        ' Binding raises RowsAdded (under Mono not at all: Shown hands it all rows), which reads
+        ' mFontSize, mSampleText and mFontName, so all three must be set before these lines.
+        AddHandler Shown, Sub() dgvFonts_RowsAdded(dgvFonts, New DataGridViewRowsAddedEventArgs(0, dgvFonts.RowCount))
         dgvFonts.DataSource = collect.Families
 
         SelectFont = ShowDialog()
@@ -130,6 +131,8 @@ Friend Class frmSelectFont
                 If f.IsStyleAvailable(FontStyle.Regular) Then
                     With row.Cells(colExample.Index)
                         .Style.Font = New Font(f, mFontSize)
+                        ' Mono draws no text in a cell lower than its font.
+                        row.Height = Math.Max(dgvFonts.RowTemplate.Height, .Style.Font.Height + 6)
                     End With
                 End If
             Next
@@ -190,6 +193,7 @@ Friend Class frmSelectFont
                 If f.IsStyleAvailable(FontStyle.Regular) Then
                     With row.Cells(colExample.Index)
                         .Style.Font = New Font(f, mFontSize)
+                        row.Height = Math.Max(dgvFonts.RowTemplate.Height, .Style.Font.Height + 6)
                         .Value = mSampleText
                     End With
                 End If
