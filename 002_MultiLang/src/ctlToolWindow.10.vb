@@ -46,6 +46,10 @@ Partial Public Class ctlToolWindow
 				tgvSource.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
 				tgvControls.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
 				tgvResources.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+				' Mono sizes Fill columns only in a layout pass.
+				tgvSource.PerformLayout()
+				tgvControls.PerformLayout()
+				tgvResources.PerformLayout()
 			End If
 
 		Catch ex As Exception
