@@ -370,22 +370,39 @@ Partial Public Class ctlToolWindow
 
     Private Sub tgv_CellToolTipTextNeeded(ByVal sender As Object, ByVal e As DataGridViewCellToolTipTextNeededEventArgs) _
         Handles tgvControls.CellToolTipTextNeeded, tgvSource.CellToolTipTextNeeded, tgvResources.CellToolTipTextNeeded
-        If Not AddInSettings.TranslationStatusTooltips OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
+        Dim Status As String = StatusToolTip(DirectCast(sender, DataGridView), e.RowIndex, e.ColumnIndex)
+        If Status IsNot Nothing Then e.ToolTipText = Status
+    End Sub
+
+    ''' <summary>
+    ''' A grid that shows no cell tooltips of its own (Mono's, which also raise no CellToolTipTextNeeded)
+    ''' gets the status shown by the tool window's tooltip as the mouse enters a cell.
+    ''' </summary>
+    Private Sub tgv_CellMouseEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) _
+        Handles tgvControls.CellMouseEnter, tgvSource.CellMouseEnter, tgvResources.CellMouseEnter
         Dim Grid As DataGridView = DirectCast(sender, DataGridView)
-        Dim Column As clsDgvLanguageTextColumn = TryCast(Grid.Columns(e.ColumnIndex), clsDgvLanguageTextColumn)
-        Dim Node As clsLanguageGridRow = TryCast(GetVirtualNode(Grid, e.RowIndex), clsLanguageGridRow)
-        If Column Is Nothing OrElse Node Is Nothing OrElse Not IsEnabled(Node.NodeType) Then Exit Sub
+        If Grid.ShowCellToolTips Then Exit Sub
+        Dim Status As String = StatusToolTip(Grid, e.RowIndex, e.ColumnIndex)
+        If Status Is Nothing Then
+            TT.Hide(Grid)
+        Else
+            TT.Show(Status, Grid, Grid.PointToClient(MousePosition) + New Size(12, 20), TT.AutoPopDelay)
+        End If
+    End Sub
+
+    ''' <summary>The translation status of a language cell, when status tooltips are on; otherwise Nothing.</summary>
+    Private Function StatusToolTip(ByVal Grid As DataGridView, ByVal RowIndex As Integer, ByVal ColumnIndex As Integer) As String
+        If Not AddInSettings.TranslationStatusTooltips OrElse RowIndex < 0 OrElse ColumnIndex < 0 Then Return Nothing
+        Dim Column As clsDgvLanguageTextColumn = TryCast(Grid.Columns(ColumnIndex), clsDgvLanguageTextColumn)
+        Dim Node As clsLanguageGridRow = TryCast(GetVirtualNode(Grid, RowIndex), clsLanguageGridRow)
+        If Column Is Nothing OrElse Node Is Nothing OrElse Not IsEnabled(Node.NodeType) Then Return Nothing
         Dim Translation As ITranslation = Nothing
         Dim IsFallback As Boolean
         Dim Text As String = CellTranslation(Node, Column.LanguageIetfTag, Translation, IsFallback)
-        If IsFallback Then
-            e.ToolTipText = ml_string(1399, "Fallback text")
-        ElseIf Translation Is Nothing Then
-            If Text Is Nothing Then e.ToolTipText = ml_string(1497, "Missing translation")
-        Else
-            e.ToolTipText = StatusName(Translation.Status)
-        End If
-    End Sub
+        If IsFallback Then Return ml_string(1399, "Fallback text")
+        If Translation Is Nothing Then Return If(Text Is Nothing, ml_string(1497, "Missing translation"), Nothing)
+        Return StatusName(Translation.Status)
+    End Function
 
     Private Function StatusName(ByVal Status As ITranslation.enumTranslationStatus) As String
         Select Case Status
