@@ -1,5 +1,8 @@
+Imports System.Drawing
+Imports System.Drawing.Text
 Imports System.IO
 Imports MultiLang
+Imports Images = MultiLang.My.Resources.ImageResources
 
 ''' <summary>
 ''' frmProjectProperties: the dialog edits the project's flags through its bindings; OK keeps the
@@ -43,6 +46,42 @@ Public Class FormsTests
         Assert.Equal(If(PressOK, Not Rescan, Rescan), p.AlwaysRescanSource)
         Assert.Equal(If(PressOK, "NOLOC", Hide), p.MlHideCommentString)
         p.CloseDatabase()
+    End Sub
+
+    Private Shared Function Pixels(ByVal Image As Icon) As String
+        Using Picture As Bitmap = Image.ToBitmap()
+            Return String.Join(",", From y In Enumerable.Range(0, Picture.Height) From x In Enumerable.Range(0, Picture.Width) Select Picture.GetPixel(x, y).ToArgb())
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CheckedAndSelectedPlaceholdersDifferFromUncheckedOnes()
+        Assert.NotEqual(Pixels(Images.UnChecked), Pixels(Images.Checked))
+        Assert.NotEqual(Pixels(Images.RadioButtonUnchecked), Pixels(Images.RadioButtonChecked))
+        Assert.NotEqual(Pixels(Images.UncheckedDisabled), Pixels(Images.CheckedLeftArrow))
+        Assert.NotEqual(Pixels(Images.RedCrossSmall), Pixels(Images.CheckMarkSmall))
+        Using frm As New frmUnusedStringIDs
+            Assert.NotEqual(Pixels(frm.colSelected.ImageUnchecked), Pixels(frm.colSelected.ImageChecked))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectFontShowsExamplesAndOkKeepsTheSavedFont()
+        Dim Saved As String = New InstalledFontCollection().Families.Last(Function(f) f.IsStyleAvailable(FontStyle.Regular)).Name
+        Dim FontName As String = Saved, FontSize As Integer = 12
+        Dim Example As Object = Nothing, RowHeight As Integer
+        Using dlg As New frmSelectFont
+            AddHandler dlg.Shown, Sub() dlg.BeginInvoke(Sub()
+                                                             Example = dlg.dgvFonts.CurrentRow.Cells(dlg.colExample.Index).Value
+                                                             RowHeight = dlg.dgvFonts.CurrentRow.Height
+                                                             dlg.btOK.PerformClick()
+                                                         End Sub)
+            Assert.Equal(DialogResult.OK, dlg.SelectFont("German", FontName, FontSize, "Hallo", "Deutsch"))
+        End Using
+        Assert.Equal(Saved, FontName)
+        Assert.Equal("Hallo", Example)
+        ' Mono draws no text in a cell lower than its font.
+        Assert.True(RowHeight >= New Font(Saved, 12).Height + 5)
     End Sub
 
 End Class

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
@@ -206,6 +207,42 @@ Public Class ToolWindowGridTests
         modGlobal.SearchInfo.CaseSensitive = False
         modGlobal.SearchInfo.MatchFullString = True
         Assert.False(mWindow.SearchMatches(Hello))
+    End Sub
+
+    <Fact>
+    Public Sub ProjectListItemsAreHigherThanTheirFont()
+        ' Mono draws no text in a list item lower than its font.
+        Assert.True(mWindow.cboProjects.ItemHeight > mWindow.cboProjects.Font.Height)
+    End Sub
+
+    <Fact>
+    Public Sub WrappedRowsInALargerFontGrowToShowEveryLine()
+        modGlobal.AddInSettings.WrapText = True
+        mWindow.EnableDisableWordWrap()
+        Dim German As clsDgvLanguageTextColumn = DirectCast(mWindow.tgvSource.Columns(Column("de-DE")), clsDgvLanguageTextColumn)
+        German.Font = New Font(FontFamily.GenericSansSerif, 12)
+        Dim Hello As clsLanguageGridRow = SourceRow("Hello ")
+        mWindow.SelectOrDeselectNodes(New List(Of clsLanguageGridRow) From {Hello}, True)
+        Type(Hello, "de-DE", "Hallo" & vbCrLf & "Welt")
+        mWindow.tgvSource.Size = New Size(800, 600)
+        Using Picture As New Bitmap(800, 600)
+            mWindow.tgvSource.DrawToBitmap(Picture, New Rectangle(0, 0, 800, 600))
+        End Using
+        ' Mono draws a line only with room of five pixels beyond the font's height.
+        Assert.True(mWindow.tgvSource.Rows(Hello.VirtualIndex).Height >= 2 * German.Font.Height + 5)
+        Assert.True(mWindow.tgvSource.Rows(SourceRow("Goodbye").VirtualIndex).Height >= German.Font.Height + 5)
+    End Sub
+
+    <Fact>
+    Public Sub ColumnsFillTheGridAgainWhenFreeSizingIsSwitchedOff()
+        Dim Grid As DataGridView = mWindow.tgvSource
+        Dim FreeSizing As ToolStripButton = DirectCast(GetType(ctlToolWindow).GetProperty("tsbColumnSizeMode", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripButton)
+        Grid.Size = New Size(800, 600)
+        FreeSizing.PerformClick()
+        Assert.Equal(250, Grid.Columns(1).Width)
+        FreeSizing.PerformClick()
+        ' Fill shares the width out again: the name and the last language column are as wide.
+        Assert.Equal(Grid.Columns(1).Width, Grid.Columns(Grid.ColumnCount - 1).Width)
     End Sub
 
 End Class
