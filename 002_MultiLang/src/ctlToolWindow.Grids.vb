@@ -320,9 +320,15 @@ Partial Public Class ctlToolWindow
     Private Sub tgv_RowPrePaint(ByVal sender As Object, ByVal e As DataGridViewRowPrePaintEventArgs) _
         Handles tgvControls.RowPrePaint, tgvSource.RowPrePaint, tgvResources.RowPrePaint
         Dim Grid As DataGridView = DirectCast(sender, DataGridView)
-        ' Mono sizes no rows by DisplayedCells and draws no text line lower than its font: a row is
-        ' fitted to its cells, with room below the last line, as it is shown.
-        If Grid.AutoSizeRowsMode <> DataGridViewAutoSizeRowsMode.None Then Grid.Rows(e.RowIndex).Height = Grid.Rows(e.RowIndex).GetPreferredHeight(e.RowIndex, DataGridViewAutoSizeRowMode.AllCells, True) + 6
+        ' Mono sizes no rows by DisplayedCells and draws no text line lower than its font: as a row is
+        ' shown, it is fitted to its cells (without word wrap: made room for a line in the largest font),
+        ' with room below the last line.
+        Dim Row As DataGridViewRow = Grid.Rows(e.RowIndex)
+        If Grid.AutoSizeRowsMode <> DataGridViewAutoSizeRowsMode.None Then
+            Row.Height = Row.GetPreferredHeight(e.RowIndex, DataGridViewAutoSizeRowMode.AllCells, True) + 6
+        Else
+            Row.Height = Math.Max(Row.Height, Grid.Columns.Cast(Of DataGridViewColumn)().Max(Function(c) If(c.DefaultCellStyle.Font, Grid.Font).Height) + 6)
+        End If
         Dim Node As clsLanguageGridRow = TryCast(GetVirtualNode(Grid, e.RowIndex), clsLanguageGridRow)
         If Node Is Nothing OrElse Node.MLProject Is Nothing Then Exit Sub
         Try

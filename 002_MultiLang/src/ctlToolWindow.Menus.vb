@@ -132,6 +132,7 @@ Partial Public Class ctlToolWindow
                     If Column.LanguageIetfTag = Tag Then Column.Font = NewFont
                 Next
             Next
+            InvalidateGrids()
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try

@@ -216,7 +216,7 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
-    Public Sub WrappedRowsInALargerFontGrowToShowEveryLine()
+    Public Sub RowsInALargerFontHaveRoomForEveryLineTheyShow()
         modGlobal.AddInSettings.WrapText = True
         mWindow.EnableDisableWordWrap()
         Dim German As clsDgvLanguageTextColumn = DirectCast(mWindow.tgvSource.Columns(Column("de-DE")), clsDgvLanguageTextColumn)
@@ -230,6 +230,13 @@ Public Class ToolWindowGridTests
         End Using
         ' Mono draws a line only with room of five pixels beyond the font's height.
         Assert.True(mWindow.tgvSource.Rows(Hello.VirtualIndex).Height >= 2 * German.Font.Height + 5)
+        Assert.True(mWindow.tgvSource.Rows(SourceRow("Goodbye").VirtualIndex).Height >= German.Font.Height + 5)
+        ' Without word wrap the rows keep room for one line in the font.
+        modGlobal.AddInSettings.WrapText = False
+        mWindow.EnableDisableWordWrap()
+        Using Picture As New Bitmap(800, 600)
+            mWindow.tgvSource.DrawToBitmap(Picture, New Rectangle(0, 0, 800, 600))
+        End Using
         Assert.True(mWindow.tgvSource.Rows(SourceRow("Goodbye").VirtualIndex).Height >= German.Font.Height + 5)
     End Sub
 
