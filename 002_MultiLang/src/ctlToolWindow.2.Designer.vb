@@ -334,7 +334,6 @@ Partial Class ctlToolWindow
         Me.HelpProvider1.SetHelpKeyword(Me.cboLangauges, "The_Toolbar.htm")
         Me.HelpProvider1.SetHelpNavigator(Me.cboLangauges, System.Windows.Forms.HelpNavigator.Topic)
         Me.HelpProvider1.SetHelpString(Me.cboLangauges, "")
-        Me.cboLangauges.ItemHeight = 13
         Me.cboLangauges.Location = New System.Drawing.Point(433, 14)
         Me.cboLangauges.Name = "cboLangauges"
         Me.HelpProvider1.SetShowHelp(Me.cboLangauges, True)

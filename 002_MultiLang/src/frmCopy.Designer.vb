@@ -90,7 +90,6 @@ Partial Class frmCopy
         Me.cbFromLanguage.FormattingEnabled = True
         Me.HelpProvider1.SetHelpKeyword(Me.cbFromLanguage, "")
         Me.HelpProvider1.SetHelpString(Me.cbFromLanguage, "")
-        Me.cbFromLanguage.ItemHeight = 13
         Me.cbFromLanguage.Location = New System.Drawing.Point(27, 66)
         Me.cbFromLanguage.Name = "cbFromLanguage"
         Me.HelpProvider1.SetShowHelp(Me.cbFromLanguage, False)
@@ -175,7 +174,6 @@ Partial Class frmCopy
         Me.cbToLanguage.FormattingEnabled = True
         Me.HelpProvider1.SetHelpKeyword(Me.cbToLanguage, "")
         Me.HelpProvider1.SetHelpString(Me.cbToLanguage, "")
-        Me.cbToLanguage.ItemHeight = 13
         Me.cbToLanguage.Location = New System.Drawing.Point(27, 87)
         Me.cbToLanguage.Name = "cbToLanguage"
         Me.HelpProvider1.SetShowHelp(Me.cbToLanguage, False)

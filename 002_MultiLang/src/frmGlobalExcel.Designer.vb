@@ -288,7 +288,6 @@ Partial Class frmGlobalExcel
         Me.cboWorksheet.AccessibleName = ""
         Me.HelpProvider1.SetHelpKeyword(Me.cboWorksheet, "")
         Me.HelpProvider1.SetHelpString(Me.cboWorksheet, "")
-        Me.cboWorksheet.ItemHeight = 13
         Me.cboWorksheet.Location = New System.Drawing.Point(0, 83)
         Me.cboWorksheet.Name = "cboWorksheet"
         Me.HelpProvider1.SetShowHelp(Me.cboWorksheet, False)

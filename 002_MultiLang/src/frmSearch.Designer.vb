@@ -112,7 +112,6 @@ Partial Friend Class frmSearch
         Me.cboSearchText.FormattingEnabled = True
         Me.HelpProvider1.SetHelpKeyword(Me.cboSearchText, "")
         Me.HelpProvider1.SetHelpString(Me.cboSearchText, "")
-        Me.cboSearchText.ItemHeight = 13
         Me.cboSearchText.Location = New System.Drawing.Point(7, 55)
         Me.cboSearchText.Name = "cboSearchText"
         Me.HelpProvider1.SetShowHelp(Me.cboSearchText, False)
@@ -253,7 +252,6 @@ Partial Friend Class frmSearch
         Me.cboLanguages.FormattingEnabled = True
         Me.HelpProvider1.SetHelpKeyword(Me.cboLanguages, "")
         Me.HelpProvider1.SetHelpString(Me.cboLanguages, "")
-        Me.cboLanguages.ItemHeight = 13
         Me.cboLanguages.Location = New System.Drawing.Point(7, 98)
         Me.cboLanguages.Name = "cboLanguages"
         Me.HelpProvider1.SetShowHelp(Me.cboLanguages, False)
