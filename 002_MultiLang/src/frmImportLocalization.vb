@@ -334,6 +334,7 @@ Friend Class frmImportLocalization
                             txw.Save()
                             txw.Dispose()
                             txw = Nothing
+                            If mMLProject.ProgrammingLanguage = enumProgrammingLanguage.clCSharp Then CheckForUsingMultiLang(LastPit)
                         End If
 
                         LastPit = pit
@@ -394,6 +395,9 @@ Friend Class frmImportLocalization
                 txw.Save()
                 txw.Dispose()
                 txw = Nothing
+                ' The ml_string calls written need the MlString module, C# files "using MultiLang;".
+                If mMLProject.ProgrammingLanguage = enumProgrammingLanguage.clCSharp Then CheckForUsingMultiLang(LastPit)
+                mMLProject.AddMlStringModule(Nothing)
             End If
 
             'Find any other culture resx files and import those resources

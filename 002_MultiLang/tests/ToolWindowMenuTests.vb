@@ -301,6 +301,8 @@ Public Class ToolWindowMenuTests
         Dim Call1 As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(Dir, "Form1.vb")), "ml_string\((\d+),""Goodbye!""\)")
         Assert.True(Call1.Success)
         Assert.Equal("Auf Wiedersehen!", mProject.TranslationStore.TranslationForIDAndLang(CInt(Call1.Groups(1).Value), "de-DE").Text)
+        ' The calls compile: the project has its MlString module.
+        Assert.NotNull(mProject.GetPit("MlString.vb"))
     End Sub
 
 End Class
