@@ -652,7 +652,8 @@ Partial Public Class ctlToolWindow
                 If dlg.ShowExcelExport(MenuCommandProject, IsLicensed) <> DialogResult.OK Then Exit Sub
                 FileName = dlg.fnSpreadsheetFile.FileName
             End Using
-            SaveAsOpenDocument(FileName)
+            ' The structured format without a template writes no workbook (and has said so).
+            If File.Exists(FileName) Then SaveAsOpenDocument(FileName)
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
