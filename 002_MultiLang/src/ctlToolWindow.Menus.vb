@@ -647,13 +647,14 @@ Partial Public Class ctlToolWindow
     Private Sub tsmiOpenDocumentExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiOpenDocumentExport.Click
         Try
             Dim FileName As String
+            Dim Started As Date = Date.Now
             Using dlg As New frmExcelCommonExport
                 dlg.Text = tsmiOpenDocumentExport.Text
                 If dlg.ShowExcelExport(MenuCommandProject, IsLicensed) <> DialogResult.OK Then Exit Sub
                 FileName = dlg.fnSpreadsheetFile.FileName
             End Using
-            ' The structured format without a template writes no workbook (and has said so).
-            If File.Exists(FileName) Then SaveAsOpenDocument(FileName)
+            ' The structured format without a template writes no workbook (and has said so); an older one isn't converted.
+            If File.Exists(FileName) AndAlso File.GetLastWriteTime(FileName) >= Started Then SaveAsOpenDocument(FileName)
         Catch ex As Exception
             ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
