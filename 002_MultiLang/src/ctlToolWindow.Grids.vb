@@ -433,6 +433,9 @@ Partial Public Class ctlToolWindow
     Private Sub tgv_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) _
         Handles tgvControls.EditingControlShowing, tgvSource.EditingControlShowing, tgvResources.EditingControlShowing
         LangEdit = TryCast(e.Control, DataGridViewTextBoxEditingControl)
+        ' As on .NET, the editor of a wrapping cell is multi-line, so Shift+Enter types a line break
+        ' (Enter still ends the edit); Mono's text cell leaves it single-line.
+        If LangEdit IsNot Nothing Then LangEdit.Multiline = e.CellStyle.WrapMode = DataGridViewTriState.True
         mEditCancelled = False
         ' A right click on the cell being edited opens the grid menu, not the text box's own.
         e.Control.ContextMenu = Nothing

@@ -339,6 +339,34 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub CellEditorOfAWrappingGridIsMultiLine()
+        modGlobal.AddInSettings.WrapText = True
+        mWindow.EnableDisableWordWrap()
+        Dim Grid As TreeGridViewVirtual.TreeGridView = mWindow.tgvResources
+        Using Frame As New Form
+            Frame.Controls.Add(mWindow)
+            Frame.Show()
+            mWindow.Tabber.SelectedIndex = 2
+            Grid.CurrentCell = Grid.Rows(ResourceRow("Welcome").VirtualIndex).Cells(Column("de-DE", Grid))
+            ' Only a multi-line editor takes the line break of Shift+Enter, as on .NET.
+            Assert.True(DirectCast(Grid.EditingControl, TextBox).Multiline)
+            Frame.Controls.Remove(mWindow)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectedAndHiddenRowsShowOtherMarksThanPlainOnes()
+        Dim Shown = Function(Picture As Image) String.Join(",", From y In Enumerable.Range(0, 16) From x In Enumerable.Range(0, 16) Select DirectCast(Picture, Bitmap).GetPixel(x, y).ToArgb())
+        Dim Greeting As clsLanguageGridRow = SourceRow("Greeting")
+        Dim Plain As String = Shown(mWindow.tgvSource.ImageList.Images(Greeting.ImageIndex))
+        mWindow.ToggleSelected(mWindow.tgvSource, Greeting)
+        Assert.NotEqual(Plain, Shown(mWindow.tgvSource.ImageList.Images(Greeting.ImageIndex)))
+        ' The hide column: shown, hidden and in a hidden block.
+        Dim Hide As clsDgvSunMoonStarsColumn = mWindow.tgvSource.Columns.OfType(Of clsDgvSunMoonStarsColumn)().First()
+        Assert.Equal(3, {Hide.ImageSun, Hide.ImageMoon, Hide.ImageStars}.Select(Function(i) Shown(i.ToBitmap())).Distinct().Count())
+    End Sub
+
+    <Fact>
     Public Sub ColumnsFillTheGridAgainWhenFreeSizingIsSwitchedOff()
         Dim Grid As DataGridView = mWindow.tgvSource
         Dim FreeSizing As ToolStripButton = DirectCast(GetType(ctlToolWindow).GetProperty("tsbColumnSizeMode", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripButton)
