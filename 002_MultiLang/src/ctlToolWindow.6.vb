@@ -787,6 +787,7 @@ Partial Public Class ctlToolWindow
             Dim line As New clsLanguageGridRow(NodeType, cf.MLProject, NodeTextStr, ModuleName, SourceInfo)
             ln.Nodes.Add(line)
             line.IsHidden = SavedSourceIsHidden
+            line.IsHiddenBlock = Not ssr.IsIsHiddenBlockNull AndAlso ssr.IsHiddenBlock
             line.OriginalText = SavedSourceText
             line.StringId = SavedSourceID
             line.IsVerbatim = SavedSourceIsVerbatim

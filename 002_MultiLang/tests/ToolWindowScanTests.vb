@@ -143,6 +143,20 @@ Public Class ToolWindowScanTests
     End Sub
 
     <Fact>
+    Public Sub SourceRestoredFromTheCacheKeepsItsHiddenBlock()
+        Dim Code As String = Path.Combine(mDir, "WinFormsSample", "Form1.vb")
+        File.WriteAllText(Code, File.ReadAllText(Code).Replace("        Close()", "        ' MLHIDEON" & vbCrLf & "        Text = ""Internal tag""" & vbCrLf & "        ' MLHIDEOFF" & vbCrLf & "        Close()"))
+        mWindow.cboProjects.SelectedItem = mProject
+        mWindow.cboProjects.SelectedIndex = 0
+        mProject.AlwaysRescanSource = False
+        modGlobal.oOutputPane = modGlobal.oDte.ToolWindows.OutputWindow.OutputWindowPanes.Add("Multi-Language Add-In")
+
+        mWindow.cboProjects.SelectedItem = mProject
+
+        Assert.True(FindRow(mProject.RootNodeSource, "Form1.vb", "Internal tag").IsHiddenBlock)
+    End Sub
+
+    <Fact>
     Public Sub RescanCurrentComponentReadsControlsAndCodeOfTheActiveDocument()
         mWindow.cboProjects.SelectedItem = mProject
         Dim Folder As String = Path.Combine(mDir, "WinFormsSample")
