@@ -48,10 +48,14 @@ Public Class FormsTests
         p.CloseDatabase()
     End Sub
 
-    Private Shared Function Pixels(ByVal Image As Icon) As String
+    Friend Shared Function Pixels(ByVal Image As Icon) As String
         Using Picture As Bitmap = Image.ToBitmap()
-            Return String.Join(",", From y In Enumerable.Range(0, Picture.Height) From x In Enumerable.Range(0, Picture.Width) Select Picture.GetPixel(x, y).ToArgb())
+            Return Pixels(Picture)
         End Using
+    End Function
+
+    Friend Shared Function Pixels(ByVal Picture As Bitmap) As String
+        Return String.Join(",", From y In Enumerable.Range(0, Picture.Height) From x In Enumerable.Range(0, Picture.Width) Select Picture.GetPixel(x, y).ToArgb())
     End Function
 
     <Fact>

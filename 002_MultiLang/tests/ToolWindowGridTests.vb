@@ -356,14 +356,13 @@ Public Class ToolWindowGridTests
 
     <Fact>
     Public Sub SelectedAndHiddenRowsShowOtherMarksThanPlainOnes()
-        Dim Shown = Function(Picture As Image) String.Join(",", From y In Enumerable.Range(0, 16) From x In Enumerable.Range(0, 16) Select DirectCast(Picture, Bitmap).GetPixel(x, y).ToArgb())
         Dim Greeting As clsLanguageGridRow = SourceRow("Greeting")
-        Dim Plain As String = Shown(mWindow.tgvSource.ImageList.Images(Greeting.ImageIndex))
+        Dim Plain As String = FormsTests.Pixels(DirectCast(mWindow.tgvSource.ImageList.Images(Greeting.ImageIndex), Bitmap))
         mWindow.ToggleSelected(mWindow.tgvSource, Greeting)
-        Assert.NotEqual(Plain, Shown(mWindow.tgvSource.ImageList.Images(Greeting.ImageIndex)))
+        Assert.NotEqual(Plain, FormsTests.Pixels(DirectCast(mWindow.tgvSource.ImageList.Images(Greeting.ImageIndex), Bitmap)))
         ' The hide column: shown, hidden and in a hidden block.
         Dim Hide As clsDgvSunMoonStarsColumn = mWindow.tgvSource.Columns.OfType(Of clsDgvSunMoonStarsColumn)().First()
-        Assert.Equal(3, {Hide.ImageSun, Hide.ImageMoon, Hide.ImageStars}.Select(Function(i) Shown(i.ToBitmap())).Distinct().Count())
+        Assert.Equal(3, {Hide.ImageSun, Hide.ImageMoon, Hide.ImageStars}.Select(Function(i) FormsTests.Pixels(i)).Distinct().Count())
     End Sub
 
     <Fact>
