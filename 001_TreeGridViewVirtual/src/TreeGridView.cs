@@ -284,6 +284,8 @@ namespace TreeGridViewVirtual
 		{
 			get
 			{
+				if (CurrentRow == null)
+					return null;
 				return GetNodeForVirtualIndex(CurrentRow.Index);
 			}
 		}
