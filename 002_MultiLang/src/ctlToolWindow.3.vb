@@ -1,4 +1,0 @@
-Partial Public Class ctlToolWindow
-    Inherits System.Windows.Forms.UserControl
-
-End Class
