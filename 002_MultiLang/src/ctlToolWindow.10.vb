@@ -470,10 +470,10 @@ Partial Public Class ctlToolWindow
 	cmiSMFilterRegEx.Click,
 	tsmiFilterUsingRegularExpressions.Click
 
-		Dim M As Boolean
+		Dim CaseSensitive As Boolean
 		Dim Action As enumFilterAction
 		Dim PreserveFiltersOfOtherProjects As Boolean
-		Dim UseRegEx As Boolean
+		Dim Prompted As Boolean
 		Dim SearchIn As enumSearchOption
 
 		Dim Text As String = Nothing
@@ -489,7 +489,7 @@ Partial Public Class ctlToolWindow
 
 			dlg = New frmHideByRegEx
 			Try
-				Result = dlg.ShowFilterDialog(Text, Action, M, UseRegEx, SearchIn)
+				Result = dlg.ShowFilterDialog(Text, Action, CaseSensitive, Prompted, SearchIn)
 			Finally
 				If dlg IsNot Nothing Then dlg.Dispose()
 			End Try
@@ -497,7 +497,7 @@ Partial Public Class ctlToolWindow
 			If Result = System.Windows.Forms.DialogResult.OK Then
 				' The dialog is already disposed here. Only the values it returned into the locals
 				' are used.
-				FilterInSourceCode(Text, Action, M, UseRegEx, SearchIn)
+				FilterInSourceCode(Text, Action, CaseSensitive, Prompted, SearchIn)
 			End If
 
 		Catch ex As Exception
