@@ -642,22 +642,22 @@ Partial Public Class ctlToolWindow
     ByVal e As EventArgs) _
     Handles tsmiMicrosoftTranslatorAllProjects.Click
 
-        Dim srlz As MyCultureInfoCollection
+        Dim MergedLanguages As MyCultureInfoCollection
         Dim Result As DialogResult = DialogResult.Cancel
 
         Try
 
             ' Languages of all active projects are merged by IETF tag. For a tag shared by several
             ' projects, the first project's Selected value is used.
-            srlz = New MyCultureInfoCollection
+            MergedLanguages = New MyCultureInfoCollection
 
             'get all languages that are selected in any active project
             'and merge them into one collection
             For Each p As clsProject In ActiveProjects
                 For Each mci As MyCultureInfo In p.Languages
                     'if the tag does not already exist, then add it
-                    If Not srlz.ExistsByIetfTag(mci.IetfTag) Then
-                        Dim mci2 As MyCultureInfo = srlz.AddIetfTag(mci.IetfTag)
+                    If Not MergedLanguages.ExistsByIetfTag(mci.IetfTag) Then
+                        Dim mci2 As MyCultureInfo = MergedLanguages.AddIetfTag(mci.IetfTag)
                         ' Translator support is set up on the merged copy only. The projects' own
                         ' MyCultureInfo objects are not touched until the choices are copied back
                         ' below.
@@ -668,7 +668,7 @@ Partial Public Class ctlToolWindow
             Next
 
             Using dlg As New frmMicrosoftTranslator
-                Result = dlg.GetOnlineTranslationLanguages(srlz, enumOnlineTranslator.otMicrosoft)
+                Result = dlg.GetOnlineTranslationLanguages(MergedLanguages, enumOnlineTranslator.otMicrosoft)
             End Using
 
             If Result = System.Windows.Forms.DialogResult.OK Then
@@ -678,10 +678,10 @@ Partial Public Class ctlToolWindow
                         p.TranslationStore.BulkUpdate = True
                         p.ProjectInfo.BulkUpdate = True
                         For Each MCI As MyCultureInfo In p.Languages
-                            ' Every project language was added to srlz above, so GetByIetfTag
+                            ' Every project language was added to MergedLanguages above, so GetByIetfTag
                             ' always finds the tag here. This copies the dialog's selection back
                             ' to each project.
-                            MCI.Selected = srlz.GetByIetfTag(MCI.IetfTag).Selected
+                            MCI.Selected = MergedLanguages.GetByIetfTag(MCI.IetfTag).Selected
                         Next
                         MicrosoftTranslator(p)
                         StoreDirtyResources(p, True)
@@ -705,20 +705,20 @@ Partial Public Class ctlToolWindow
     ByVal e As EventArgs) _
     Handles tsmiGoogleTranslatorAllProjects.Click
 
-        Dim srlz As MyCultureInfoCollection
+        Dim MergedLanguages As MyCultureInfoCollection
         Dim Result As DialogResult = DialogResult.Cancel
 
         Try
 
-            srlz = New MyCultureInfoCollection
+            MergedLanguages = New MyCultureInfoCollection
 
             'get all languages that are selected in any active project
             'and merge them into one collection
             For Each p As clsProject In ActiveProjects
                 For Each mci As MyCultureInfo In p.Languages
                     'if the tag does not already exist, then add it
-                    If Not srlz.ExistsByIetfTag(mci.IetfTag) Then
-                        Dim mci2 As MyCultureInfo = srlz.AddIetfTag(mci.IetfTag)
+                    If Not MergedLanguages.ExistsByIetfTag(mci.IetfTag) Then
+                        Dim mci2 As MyCultureInfo = MergedLanguages.AddIetfTag(mci.IetfTag)
                         ' Same merge as for Microsoft, but set up for Google translation.
                         mci2.InitGoogleTranslatorSupport()
                         mci2.Selected = mci.Selected
@@ -729,7 +729,7 @@ Partial Public Class ctlToolWindow
             ' The same dialog class serves both translators. enumOnlineTranslator selects the
             ' Google behaviour.
             Using dlg As New frmMicrosoftTranslator
-                Result = dlg.GetOnlineTranslationLanguages(srlz, enumOnlineTranslator.otGoogle)
+                Result = dlg.GetOnlineTranslationLanguages(MergedLanguages, enumOnlineTranslator.otGoogle)
             End Using
 
             If Result = System.Windows.Forms.DialogResult.OK Then
@@ -739,9 +739,9 @@ Partial Public Class ctlToolWindow
                         p.TranslationStore.BulkUpdate = True
                         p.ProjectInfo.BulkUpdate = True
                         For Each MCI As MyCultureInfo In p.Languages
-                            ' Every project language was added to srlz above, so the lookup always
+                            ' Every project language was added to MergedLanguages above, so the lookup always
                             ' succeeds.
-                            MCI.Selected = srlz.GetByIetfTag(MCI.IetfTag).Selected
+                            MCI.Selected = MergedLanguages.GetByIetfTag(MCI.IetfTag).Selected
                         Next
                         GoogleTranslator(p)
                         StoreDirtyResources(p, True)
