@@ -661,9 +661,9 @@ Partial Public Class ctlToolWindow
                                     If gdb.GeneralTexts.Count = 0 Then
 
                                         gdb.GeneralTexts_FillByStringIDAndLanguageID(StId, FoundGnLanguageId)
-                                        ' DoC2A is True only when the global string has no text at
+                                        ' PreferredTranslation is True only when the global string has no text at
                                         ' all yet in this language.
-                                        Dim DoC2A As Boolean = gdb.GeneralTexts.Count = 0
+                                        Dim PreferredTranslation As Boolean = gdb.GeneralTexts.Count = 0
 
                                         gdb.GeneralIds_FillByStringID(StId)
                                         ' Without a GeneralIds row for StId, this translation is
@@ -671,7 +671,7 @@ Partial Public Class ctlToolWindow
                                         If gdb.GeneralIds.Count > 0 Then
                                             Dim idR As IGdbGeneralIdsRow = gdb.GeneralIds(0)
                                             Dim lngR As IGdbLanguagesRow = gdb.Languages.FindByIetfTag(t2.IetfTag)
-                                            Dim textR As IGdbGeneralTextsRow = gdb.GeneralTexts.AddGeneralTextsRow(idR, lngR, textText, i, DoC2A)
+                                            Dim textR As IGdbGeneralTextsRow = gdb.GeneralTexts.AddGeneralTextsRow(idR, lngR, textText, i, PreferredTranslation)
                                             If i < 0 Then textR.SetAcceleratorPositionNull()
                                             gdb.GeneralTexts_Update(textR)
                                             ' The word index is keyed by the highest TextID, which

@@ -701,18 +701,18 @@ Partial Friend Class frmGlobalExcel
                                     End If
                                     ' If this exact text is already stored for this string and
                                     ' language, only the accelerator position is updated.
-                                    ' Otherwise a new text row is added, marked NeedsReview only
+                                    ' Otherwise a new text row is added, marked as the preferred translation only
                                     ' when the string had no text at all in this language.
                                     gdb.GeneralTexts_FillByStringIDAndLanguageIDAndText(NewStringID, Lang.LanguageID, CellText)
                                     If gdb.GeneralTexts.Count = 0 Then
                                         gdb.GeneralTexts_FillByStringIDAndLanguageID(NewStringID, Lang.LanguageID)
-                                        Dim NeedsReview As Boolean
+                                        Dim PreferredTranslation As Boolean
                                         If gdb.GeneralTexts.Count = 0 Then
-                                            NeedsReview = True
+                                            PreferredTranslation = True
                                         Else
-                                            NeedsReview = False
+                                            PreferredTranslation = False
                                         End If
-                                        genericTextRow = gdb.GeneralTexts.AddGeneralTextsRow(generalIdRow, Lang, CellText, AccPos, NeedsReview)
+                                        genericTextRow = gdb.GeneralTexts.AddGeneralTextsRow(generalIdRow, Lang, CellText, AccPos, PreferredTranslation)
                                         If AccPos < 0 Then
                                             genericTextRow.SetAcceleratorPositionNull()
                                         End If
