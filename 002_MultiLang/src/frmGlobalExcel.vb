@@ -656,7 +656,7 @@ Partial Friend Class frmGlobalExcel
 
                 For r As Integer = 2 To NumRows
                     Dim mayNeedFullLoad As Integer = 0
-                    Dim NumTextsBefore As Int32 = -1
+                    Dim KeyLanguageID As Int32 = -1
                     Dim Cell1 As Object = UsedRange.Cells(r, 1)
                     sName = Cell1.Text
                     ' The key text of a row is always read from column 1, in that column's
@@ -669,8 +669,8 @@ Partial Friend Class frmGlobalExcel
                         '
                         ' Get stringID of this general text
                         '
-                        NumTextsBefore = LangForGeneralText.LanguageID
-                        gdb.GeneralTexts_FillByLanguageIDAndText(NumTextsBefore, sName)
+                        KeyLanguageID = LangForGeneralText.LanguageID
+                        gdb.GeneralTexts_FillByLanguageIDAndText(KeyLanguageID, sName)
                         ' If the text already exists in that language, its StringID is reused.
                         ' Otherwise a new ID is made and GeneralIds is reloaded so that
                         ' FindByStringID below finds it.
@@ -678,7 +678,7 @@ Partial Friend Class frmGlobalExcel
                             NewStringID = gdb.GeneralTexts(0).StringID
                             mayNeedFullLoad = 1 'True
                         Else
-                            NewStringID = gdb.NewStringId(NumTextsBefore)
+                            NewStringID = gdb.NewStringId(KeyLanguageID)
                             gdb.GeneralIds_Fill()
                         End If
                         Dim generalIdRow As IGdbGeneralIdsRow = gdb.GeneralIds.FindByStringID(NewStringID)
