@@ -210,7 +210,7 @@ Partial Public Class ctlToolWindow
         OrElse foctyp = enumFormOrControl.Control OrElse foctyp = enumFormOrControl.DerivedControl OrElse foctyp = enumFormOrControl.ProdigeDrawingPicture Then
 
             'Try to open the resources file of the form or control
-            Dim resurs As CodeClass = CType(ceFormClass, CodeClass)
+            Dim FormClass As CodeClass = CType(ceFormClass, CodeClass)
             Dim rs As ResourceSet = Nothing
             Dim resXPath As String
             Dim fn As String
@@ -229,16 +229,16 @@ Partial Public Class ctlToolWindow
                 ' the form's folder. ResourceSet loads every entry in its constructor, so the
                 ' reader is closed right away while rs stays usable. When the file is missing, rs
                 ' stays Nothing, and each resource lookup below then warns and leaves its loop.
-                Dim am As System.Resources.ResXResourceReader = New System.Resources.ResXResourceReader(resXFileName, mlp.TypeResolver)
+                Dim ResxReader As System.Resources.ResXResourceReader = New System.Resources.ResXResourceReader(resXFileName, mlp.TypeResolver)
 
                 Try
-                    If am IsNot Nothing Then
-                        am.BasePath = resXPath
-                        rs = New ResourceSet(am)
+                    If ResxReader IsNot Nothing Then
+                        ResxReader.BasePath = resXPath
+                        rs = New ResourceSet(ResxReader)
                     End If
                 Finally
-                    If am IsNot Nothing Then
-                        am.Close()
+                    If ResxReader IsNot Nothing Then
+                        ResxReader.Close()
                     End If
                 End Try
             End If
@@ -271,12 +271,12 @@ Partial Public Class ctlToolWindow
                 SetComponentNodeImageControls(lgrParentCtrl, sRootName)
                 lgrParentCtrl.Collapse()
                 lgrParentCtrl.AssociatedObject = cnd
-                lgrParentCtrl.SortKey = resurs.Name
+                lgrParentCtrl.SortKey = FormClass.Name
 
                 'Insert control node
                 cnd = New ControlsNodeInfo
                 With cnd
-                    .SimpleName = resurs.Name
+                    .SimpleName = FormClass.Name
                     .ArrayIndexOrCount = -1
                     ' "$this" is the resx name prefix of the root's own entries.
                     .ResourceName = "$this"
@@ -286,12 +286,12 @@ Partial Public Class ctlToolWindow
                 New clsLanguageGridRow( _
                     enumNodeType.ntControl, _
                     mlp, _
-                    resurs.Name, _
+                    FormClass.Name, _
                     sCtrlName, _
                     cnd _
                 )
                 ' The "A" prefix sorts the root control before its children, which get "B".
-                lgrBase.SortKey = "A" & resurs.Name
+                lgrBase.SortKey = "A" & FormClass.Name
 
                 'Append to parent
                 lgrParentCtrl.Nodes.Add(lgrBase)
@@ -423,9 +423,9 @@ Partial Public Class ctlToolWindow
                         ' A single part is a property of the root. Example: "Text" on Form1 gives
                         ' "$this.Text" and "Form1.Text".
                         If aProps.Length = 1 Then
-                            sCtrlName2Insert = resurs.Name
+                            sCtrlName2Insert = FormClass.Name
                             sFullCtlControl = "$this." & sProp2
-                            sFullCtlNameConstant = resurs.Name & "." & sProp2
+                            sFullCtlNameConstant = FormClass.Name & "." & sProp2
                             sFullCtlNameConstant2Insert = sFullCtlControl
                             bUseParent = True
                         Else
@@ -439,7 +439,7 @@ Partial Public Class ctlToolWindow
                             ' the class. If enumerating the members throws, the assignment is
                             ' accepted anyway.
                             Try
-                                For Each c1 As CodeElement In resurs.Children
+                                For Each c1 As CodeElement In FormClass.Children
                                     If c1.Kind = vsCMElement.vsCMElementVariable _
                                     AndAlso c1.Name = sCtrlName2Insert Then
                                         bUseParent = True
@@ -553,7 +553,7 @@ Partial Public Class ctlToolWindow
                     ' "ToolTip1.SetToolTip(Button1,?)".
                     If sCtrl.Length = 0 Then
                         sFullCtlControl = "$this." & sProp
-                        sCtrl = resurs.Name
+                        sCtrl = FormClass.Name
                         sFullCtlCodeExtender = sExtender & ".Set" & sProp & "($this,?)"
                     Else
                         sFullCtlControl = sCtrl & "." & sProp
@@ -651,9 +651,9 @@ Partial Public Class ctlToolWindow
                     iPropUB = aProps.GetUpperBound(0)
                     sProp2 = aProps(iPropUB)
                     If aProps.Length = 1 Then
-                        sCtrlName2Insert = resurs.Name
+                        sCtrlName2Insert = FormClass.Name
                         sFullCtlControl = "$this." & sProp2
-                        sCtrlNameConst2Insert = resurs.Name & "." & sProp2
+                        sCtrlNameConst2Insert = FormClass.Name & "." & sProp2
                         sFullCtlNameConstant = sFullCtlControl
                     Else
                         sCtrlName2Insert = aProps(0)
@@ -816,8 +816,8 @@ Partial Public Class ctlToolWindow
                                 If bIsDefaultLanguage Then
                                     ' An empty ctrl means the entries belong to the root, so the
                                     ' class name is used as the control.
-                                    sControlOrEmpty = resurs.Name
-                                    sFullCtlNameConst = resurs.Name & "." & sProp2
+                                    sControlOrEmpty = FormClass.Name
+                                    sFullCtlNameConst = FormClass.Name & "." & sProp2
                                 Else
                                     sFullCtlNameConst = sText
                                 End If
