@@ -804,8 +804,8 @@ Partial Public Class ctlToolWindow
             ln = Nothing
         Else
             Dim AreAllNodesHidden As Boolean = True
-            For Each LNF As clsLanguageGridRow In ln.Nodes
-                If LNF.IsHidden = False Then
+            For Each ChildNode As clsLanguageGridRow In ln.Nodes
+                If ChildNode.IsHidden = False Then
                     AreAllNodesHidden = False
                     Exit For
                 End If

@@ -948,8 +948,8 @@ Friend Class frmAddLanguageSelect2
                     Dim PitH As ProjectItem
                     Dim PitResx As ProjectItem
                     Dim Files As Object
-                    Dim ims As Object
-                    Dim ml As Object
+                    Dim HeaderFile As Object
+                    Dim VcProject As Object
                     Dim ns As String
                     Pit = AddFromTemplate(mMLProject.Project.ProjectItems, LSTemplate)
                     PitH = AddFromTemplate(mMLProject.Project.ProjectItems, LSTemplate_h)
@@ -958,11 +958,11 @@ Friend Class frmAddLanguageSelect2
 
                     ' Project.Object is used late bound, so Files, FileType and RootNamespace are
                     ' resolved only at run time.
-                    ml = mMLProject.Project.Object
-                    Files = ml.Files
-                    ims = Files.Item(LSCompName_h)
-                    ims.FileType = 3 'file type 3 is embedded resource, same as in items collection
-                    ns = ml.RootNamespace
+                    VcProject = mMLProject.Project.Object
+                    Files = VcProject.Files
+                    HeaderFile = Files.Item(LSCompName_h)
+                    HeaderFile.FileType = 3 'file type 3 is embedded resource, same as in items collection
+                    ns = VcProject.RootNamespace
 
                     ' The .cpp and .h templates use MultiLang as their namespace. It is replaced
                     ' in both files by the project's RootNamespace.

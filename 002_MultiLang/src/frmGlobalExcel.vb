@@ -771,7 +771,7 @@ Partial Friend Class frmGlobalExcel
         Dim strStringToAdd As String
         Dim LanguageID As Int32
         Dim Language As String
-        Dim IfbLang As IGdbLanguagesRow
+        Dim LanguageRow As IGdbLanguagesRow
         Dim ExportSuccess As Boolean = False
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -851,8 +851,8 @@ Partial Friend Class frmGlobalExcel
                         Language = lang.Language
                         IetfTag = lang.IetfTag
 
-                        IfbLang = gdb.Languages.FindByIetfTag(IetfTag)
-                        LanguageID = IfbLang.LanguageID
+                        LanguageRow = gdb.Languages.FindByIetfTag(IetfTag)
+                        LanguageID = LanguageRow.LanguageID
 
                         spProgress.Text = Language
                         modGlobal.Log("Start global export: " & Language)
