@@ -450,7 +450,7 @@ Partial Public Class ctlToolWindow
                                 ' FullName is filled in by this call and then used for both the
                                 ' replacement text and the row.
                                 MLProject.GetOrFabricateResourceName(StId, row.OriginalText, FullName)
-                                Dim ReplacementString As String = CStr(MLProject.OuterTestForNamedResources(FullName))
+                                Dim ReplacementString As String = MLProject.OuterTestForNamedResources(FullName)
                                 row.FullName = FullName
                                 p.Item(NInfo.IndexOnLine).QuickInsertOuterString(ReplacementString, ptv)
                                 ' The source-scan cache row is updated only when additional

@@ -207,7 +207,7 @@ Friend Class frmGlobalSyncString
         If gdb.GeneralTexts.Count > 0 Then
             ' The first text returned becomes the main global text of the language row. Further
             ' texts become child alternative rows below.
-            TextRow = DirectCast(gdb.GeneralTexts(0), IGdbGeneralTextsRow)
+            TextRow = gdb.GeneralTexts(0)
             LangIsInGdb = True
             GlobalText = TextRow.LanguageText
             Node.GlobalText = GlobalText
@@ -216,7 +216,7 @@ Friend Class frmGlobalSyncString
             If TextRow.IsAcceleratorPositionNull Then
                 GlobalAccelPos = -1
             Else
-                GlobalAccelPos = CInt(TextRow.AcceleratorPosition)
+                GlobalAccelPos = TextRow.AcceleratorPosition
             End If
             Node.GlobalAccelPos = GlobalAccelPos
         End If
@@ -244,7 +244,7 @@ Friend Class frmGlobalSyncString
         End If
 
         For index = 1 To gdb.GeneralTexts.Count - 1
-            TextRow = DirectCast(gdb.GeneralTexts(index), IGdbGeneralTextsRow)
+            TextRow = gdb.GeneralTexts(index)
             'Adds Languages to the Listview
             AlternativeNode = New clsGlobalSyncGridRow()
 
@@ -262,7 +262,7 @@ Friend Class frmGlobalSyncString
             If TextRow.IsAcceleratorPositionNull Then
                 AlternativeNode.GlobalAccelPos = -1
             Else
-                AlternativeNode.GlobalAccelPos = CInt(TextRow.AcceleratorPosition)
+                AlternativeNode.GlobalAccelPos = TextRow.AcceleratorPosition
             End If
 
             ' An alternative equal to the project text is marked same, and the language row
