@@ -227,8 +227,7 @@ Partial Public Class ctlToolWindow
         For Each ProjItem As EnvDTE.ProjectItem In Folder.ProjectItems
             If Not ProjItem.SubProject Is Nothing Then
                 If TypeOf (ProjItem.SubProject) Is EnvDTE.Project Then
-                    Dim MLProject As EnvDTE.Project = ProjItem.SubProject
-                    AddProject(MLProject)
+                    AddProject(ProjItem.SubProject)
                 End If
             End If
         Next
