@@ -176,7 +176,7 @@ Partial Public Class ctlToolWindow
                 If LanguageAdded Then ReinitAfterAddingLanguage(MenuCommandProject, True)
                 SourceScanOnly(MenuCommandProject)
                 ' Index 1 is the source tab (tgvSource).
-                Me.Tabber.SelectedIndex = 1
+                Me.Tabber.SelectedIndex = CInt(enumTabNumbers.tnSource)
             End If
         Catch ex As Exception : ShowErrorAndCleanUp(ex, "Unhandled error", True)
         End Try
@@ -387,11 +387,11 @@ Partial Public Class ctlToolWindow
         ' Each tab index maps to one grid. Only the grid on the selected tab picks up the current
         ' mUIEnabled state.
         Select Case Tabber.SelectedIndex
-            Case 0
+            Case enumTabNumbers.tnControls
                 Me.tgvControls.Enabled = mUIEnabled
-            Case 1
+            Case enumTabNumbers.tnSource
                 Me.tgvSource.Enabled = mUIEnabled
-            Case 2
+            Case enumTabNumbers.tnResources
                 Me.tgvResources.Enabled = mUIEnabled
             Case Else
                 ' do nothing

@@ -382,7 +382,7 @@ Partial Public Class ctlToolWindow
             ' -------------------------- Scan the controls ---------------
             If MLProject.WebProject Then
                 ' Web selected controls scan 
-                Me.Tabber.SelectedIndex = 0     '=controls tab
+                Me.Tabber.SelectedIndex = CInt(enumTabNumbers.tnControls)     '=controls tab
                 InitProgressBar(MLProject.FormsAndControls.WithDesignerSelectedCount, String.Format(MLString.ml_string(1637, "Scanning HTML: {0}"), MLProject.ProjectName))
 
                 If AddInSettings.CacheAdditionalInformation Then
@@ -504,7 +504,7 @@ Partial Public Class ctlToolWindow
     Private Sub FromDbSourceCode(ByVal MLProject As clsProject)
 
         Log("FromDbSourceCode")
-        Me.Tabber.SelectedIndex = 1
+        Me.Tabber.SelectedIndex = CInt(enumTabNumbers.tnSource)
 
 
         Dim cf As clsFile
@@ -545,7 +545,7 @@ Partial Public Class ctlToolWindow
         Dim cf As clsFile
         Dim CurrentProgress As Integer = 0
 
-        Me.Tabber.SelectedIndex = 1
+        Me.Tabber.SelectedIndex = CInt(enumTabNumbers.tnSource)
 
         ' GetCodeFiles
         Dim SCFileList As List(Of clsFile) = New List(Of clsFile)
@@ -611,7 +611,7 @@ Partial Public Class ctlToolWindow
         Dim cf As clsFile
 
         Log("ScanSourceCode")
-        Me.Tabber.SelectedIndex = 1
+        Me.Tabber.SelectedIndex = CInt(enumTabNumbers.tnSource)
 
         MLProject.GetFunctionsInSourceFiles()
 

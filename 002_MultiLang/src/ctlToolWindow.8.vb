@@ -233,11 +233,11 @@ Partial Public Class ctlToolWindow
         ' Only the grid on the selected tab is toggled. Grids on other tabs keep their current
         ' state.
         Select Case Tabber.SelectedIndex
-            Case 0
+            Case enumTabNumbers.tnControls
                 tgvControls.Enabled = mUIEnabled
-            Case 1
+            Case enumTabNumbers.tnSource
                 tgvSource.Enabled = mUIEnabled
-            Case 2
+            Case enumTabNumbers.tnResources
                 tgvResources.Enabled = mUIEnabled
         End Select
 

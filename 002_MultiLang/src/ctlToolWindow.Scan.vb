@@ -173,7 +173,7 @@ Partial Public Class ctlToolWindow
 
     ''' <summary>Start of a controls scan: its tab, the expand state to keep, the XAML ids.</summary>
     Private Sub ActionPreScanProperties(ByVal MLProject As clsProject)
-        Tabber.SelectedIndex = 0
+        Tabber.SelectedIndex = CInt(enumTabNumbers.tnControls)
         mControlsExpandStatus = New Dictionary(Of String, Boolean)
         If MLProject.RootNodeControls.Nodes.Count > 0 Then
             CollectExpandStatus(MLProject.RootNodeControls.Nodes, mControlsExpandStatus)
@@ -223,7 +223,7 @@ Partial Public Class ctlToolWindow
     ''' <summary>The controls tree of the last scan, from the cache; no designer is opened.</summary>
     Private Sub FromDbControls(ByVal MLProject As clsProject)
         Log("FromDbControls")
-        Tabber.SelectedIndex = 0
+        Tabber.SelectedIndex = CInt(enumTabNumbers.tnControls)
         Dim Rows() As DataRow = MLProject.GetControlsScanResults().Select("", "ControlsScanID")
         InitProgressBar(Rows.Length, String.Format(ml_string(245, "Scanning Controls: {0}"), MLProject.ProjectName))
 
@@ -352,7 +352,7 @@ Partial Public Class ctlToolWindow
     Private Sub ScanHtml(ByVal MLProject As clsProject)
         Log("ScanHtml()")
         oDte.ExecuteCommand("File.SaveAll", "")
-        Tabber.SelectedIndex = 0
+        Tabber.SelectedIndex = CInt(enumTabNumbers.tnControls)
         InitProgressBar(MLProject.FormsAndControls.WithDesignerCount, String.Format(ml_string(1637, "Scanning HTML: {0}"), MLProject.ProjectName))
         Try
             MLProject.TranslationStore.BulkUpdate = True
@@ -647,7 +647,7 @@ Partial Public Class ctlToolWindow
         Dim ComponentNode As clsLanguageGridRow
         ' The main file of a resource file is no code.
         If Not cf.CodeFile Then Return Nothing
-        Tabber.SelectedIndex = 1
+        Tabber.SelectedIndex = CInt(enumTabNumbers.tnSource)
         InitProgressBar(10, String.Format(ml_string(238, "Scanning Source Code: {0}"), cf.InternalName))
         If MLProject.FunctionsInSourceFiles IsNot Nothing Then MLProject.FunctionsInSourceFiles(cf.FullPath.ToLower) = CreateFunctionNameMap(cf.Pit)
         Try
@@ -1027,7 +1027,7 @@ Partial Public Class ctlToolWindow
         CompareToResXMode = False
         EnableUserInterface(False, True)
         ShowProgressBar()
-        Tabber.SelectedIndex = 2
+        Tabber.SelectedIndex = CInt(enumTabNumbers.tnResources)
         MLProject.InitialiseFormsAndControls()
         MLProject.CreateNamespaceResourceMap()
         ScanAdditionalResourceFiles(MLProject)
