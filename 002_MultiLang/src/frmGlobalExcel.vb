@@ -325,7 +325,7 @@ Partial Friend Class frmGlobalExcel
         End Select
 
         ' This relies on stepDirection being 0, the first step.
-        btBack.Enabled = CurrentStep > 0
+        btBack.Enabled = CurrentStep > enumSteps.stepFirst
 
         Select Case CurrentStep
             Case enumSteps.stepDirection

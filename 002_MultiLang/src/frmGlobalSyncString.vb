@@ -924,7 +924,7 @@ Friend Class frmGlobalSyncString
                     If e.Button = MouseButtons.Right Then
                         cmiAddAsAlternativeTranslation.Enabled = IsAlternativePossible(MouseClickRow)
                         cmPopup.Show(tgvAlternatives, e.Location)
-                    ElseIf hti.ColumnIndex = 2 Then ' If clicked on the Action column, someone wants to toggle the action
+                    ElseIf hti.ColumnIndex = enumColumns.colAction Then ' If clicked on the Action column, someone wants to toggle the action
                         CycleAction(MouseClickRow)
                     End If
                 End If

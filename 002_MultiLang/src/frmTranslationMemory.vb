@@ -424,7 +424,7 @@ Partial Class frmTranslationMemory
 
     Private Sub tgvTranslations_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles tgvTranslations.CellValidated
         Try
-            If mGridInitialised AndAlso e.ColumnIndex = 1 Then
+            If mGridInitialised AndAlso e.ColumnIndex = enumTranslationColumns.tcNewText Then
                 tgvTranslations.InvalidateCell(e.ColumnIndex, e.RowIndex)
             End If
 
