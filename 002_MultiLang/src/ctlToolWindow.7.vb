@@ -42,7 +42,7 @@ Partial Public Class ctlToolWindow
         Dim AddingNode As Boolean      'True if the property is provided by an extender
         Dim AddedNode As Boolean       'True if we added (or could add) a child node
         Dim ResourceError As Boolean   'True if the original value could not be read
-        Dim l As Integer               'String ID
+        Dim StringID As Integer        'String ID
         Dim pName As String
 
         oProj = foc.MLProject
@@ -116,8 +116,8 @@ Partial Public Class ctlToolWindow
                                 ' The first lookup uses only the control and property name, with
                                 ' pName Nothing. Its text in the original language is compared
                                 ' with the value in code below.
-                                l = GetStringID(oProj, ControlFullName, PropControlName, pName, AddedNode, IsHidden, StringExists, False, False, False)
-                                ValueFromCtlStr = GetLangTextForCtrl(oProj.TranslationStore, l, oProj.OriginalIetfTag)       'translated value of string ID
+                                StringID = GetStringID(oProj, ControlFullName, PropControlName, pName, AddedNode, IsHidden, StringExists, False, False, False)
+                                ValueFromCtlStr = GetLangTextForCtrl(oProj.TranslationStore, StringID, oProj.OriginalIetfTag)       'translated value of string ID
                                 ValueInCode = CType(p.GetValue(Ctrl), String)   'value of string property in code
                                 ' The Not Nothing test comes first so AndAlso never reads Length
                                 ' on Nothing. The second lookup runs only when the code value
@@ -125,7 +125,7 @@ Partial Public Class ctlToolWindow
                                 ' holds that text, and it becomes the node's ResourceName.
                                 If Not ValueInCode Is Nothing AndAlso ValueInCode.Length > 0 AndAlso ValueInCode <> ValueFromCtlStr Then
                                     PropShortNameDot = ValueInCode
-                                    l = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, False, True)
+                                    StringID = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, False, True)
                                 End If
                                 ' ResourceError is shared across all properties, so this path
                                 ' clears it too. Otherwise an earlier failure would leave this
@@ -149,12 +149,12 @@ Partial Public Class ctlToolWindow
                                     ValueFromCtlStr = ml_string(247, "Error")
                                     ResourceError = True
                                 End Try
-                                l = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, String.IsNullOrEmpty(ValueFromCtlStr), False)
+                                StringID = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, String.IsNullOrEmpty(ValueFromCtlStr), False)
                             End If
                             ' -1 is treated as no string ID. A node is added when there is an ID
                             ' or a non-empty value, so an empty property with no stored string
                             ' adds nothing.
-                            If l <> -1 OrElse Not String.IsNullOrEmpty(ValueFromCtlStr) Then
+                            If StringID <> -1 OrElse Not String.IsNullOrEmpty(ValueFromCtlStr) Then
                                 'Add a node for the string property 
                                 Dim pgr As New clsLanguageGridRow(enumNodeType.ntSimpleProperty, foc.MLProject, DisplayName, ControlFullName, Nothing)
                                 ParentNode.Nodes.Add(pgr)
@@ -206,10 +206,10 @@ Partial Public Class ctlToolWindow
                                         ' original language is defined and the value is non-empty.
                                         ' Setting AddedNode here gives the node an enabled type
                                         ' below.
-                                        l = NewPropertyWithString(oProj, ControlFullName, PropControlName, PropShortNameDot, ValueFromCtlStr, foc)
+                                        StringID = NewPropertyWithString(oProj, ControlFullName, PropControlName, PropShortNameDot, ValueFromCtlStr, foc)
                                         AddedNode = True
                                     End If
-                                    pgr.StringId = l
+                                    pgr.StringId = StringID
                                 End If
                                 ' The node type is extender-provided or simple. Either is enabled
                                 ' when AddedNode is True and disabled otherwise.
@@ -273,17 +273,17 @@ Partial Public Class ctlToolWindow
 
                                             If Info.ScanResourceNames Then
                                                 pName = Nothing
-                                                l = GetStringID(oProj, ControlFullName, PropControlName, pName, AddedNode, IsHidden, StringExists, False, False, False)
-                                                ValueFromCtlStr = GetLangTextForCtrl(oProj.TranslationStore, l, oProj.OriginalIetfTag)
+                                                StringID = GetStringID(oProj, ControlFullName, PropControlName, pName, AddedNode, IsHidden, StringExists, False, False, False)
+                                                ValueFromCtlStr = GetLangTextForCtrl(oProj.TranslationStore, StringID, oProj.OriginalIetfTag)
                                                 ValueInCode = a(i)
                                                 If Not ValueInCode Is Nothing AndAlso ValueInCode.Length > 0 AndAlso ValueInCode <> ValueFromCtlStr Then
                                                     PropShortNameDot = ValueInCode
-                                                    l = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, False, True)
+                                                    StringID = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, False, True)
                                                 End If
                                             Else
                                                 'Get original value from the array.
                                                 ValueFromCtlStr = a(i)
-                                                l = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, String.IsNullOrEmpty(ValueFromCtlStr), False)
+                                                StringID = GetStringID(oProj, ControlFullName, PropControlName, PropShortNameDot, AddedNode, IsHidden, StringExists, False, String.IsNullOrEmpty(ValueFromCtlStr), False)
                                             End If
 
                                             'Add a node for the string array element
@@ -312,10 +312,10 @@ Partial Public Class ctlToolWindow
                                             ' ResourceError case because the value comes straight
                                             ' from the array.
                                             If (Not StringExists) AndAlso oProj.OriginalLanguageDefined AndAlso (Not String.IsNullOrEmpty(ValueFromCtlStr)) Then
-                                                l = NewPropertyWithString(oProj, ControlFullName, PropControlName, PropShortNameDot, ValueFromCtlStr, foc)
+                                                StringID = NewPropertyWithString(oProj, ControlFullName, PropControlName, PropShortNameDot, ValueFromCtlStr, foc)
                                                 AddedNode = True
                                             End If
-                                            pgrElem.StringId = l
+                                            pgrElem.StringId = StringID
                                             If AddedNode Then
                                                 pgrElem.NodeType = enumNodeType.ntStringArrayElement
                                             Else
@@ -446,9 +446,9 @@ Partial Public Class ctlToolWindow
                                                 End If
                                                 PropCompilerNameDot = CompilerNameDot & lcSuffix
 
-                                                l = GetStringID(oProj, ControlFullName, lcControlCollectionNameIndex, PropShortNameDot, AddedNode, IsHidden, StringExists, False, String.IsNullOrEmpty(ValueFromCtlStr), False)
+                                                StringID = GetStringID(oProj, ControlFullName, lcControlCollectionNameIndex, PropShortNameDot, AddedNode, IsHidden, StringExists, False, String.IsNullOrEmpty(ValueFromCtlStr), False)
 
-                                                If l <> -1 OrElse Not String.IsNullOrEmpty(ValueFromCtlStr) Then
+                                                If StringID <> -1 OrElse Not String.IsNullOrEmpty(ValueFromCtlStr) Then
                                                     'Add a node for the string property
                                                     Dim pgr As New clsLanguageGridRow(enumNodeType.ntStringArrayElement, foc.MLProject, lcControlCollectionNameIndex, ControlFullName, Nothing)
                                                     ' String items go directly under ParentNode, one row
@@ -471,10 +471,10 @@ Partial Public Class ctlToolWindow
                                                     pgr.OriginalText = ValueFromCtlStr
                                                     'Add the item to the database if necessary
                                                     If (Not StringExists) AndAlso oProj.OriginalLanguageDefined AndAlso (Not String.IsNullOrEmpty(ValueFromCtlStr)) Then
-                                                        l = NewPropertyWithString(oProj, ControlFullName, lcControlCollectionNameIndex, PropShortNameDot, ValueFromCtlStr, foc)
+                                                        StringID = NewPropertyWithString(oProj, ControlFullName, lcControlCollectionNameIndex, PropShortNameDot, ValueFromCtlStr, foc)
                                                         AddedNode = True
                                                     End If
-                                                    pgr.StringId = l
+                                                    pgr.StringId = StringID
                                                     If AddedNode Then
                                                         pgr.NodeType = enumNodeType.ntStringArrayElement
                                                     Else
