@@ -325,7 +325,7 @@ Partial Friend Class frmGlobalExcel
         End Select
 
         ' This relies on stepDirection being 0, the first step.
-        btBack.Enabled = CurrentStep > 0
+        btBack.Enabled = CurrentStep > enumSteps.stepFirst
 
         Select Case CurrentStep
             Case enumSteps.stepDirection
@@ -656,7 +656,7 @@ Partial Friend Class frmGlobalExcel
 
                 For r As Integer = 2 To NumRows
                     Dim mayNeedFullLoad As Integer = 0
-                    Dim NumTextsBefore As Int32 = -1
+                    Dim KeyLanguageID As Int32 = -1
                     Dim Cell1 As Object = UsedRange.Cells(r, 1)
                     sName = Cell1.Text
                     ' The key text of a row is always read from column 1, in that column's
@@ -669,8 +669,8 @@ Partial Friend Class frmGlobalExcel
                         '
                         ' Get stringID of this general text
                         '
-                        NumTextsBefore = LangForGeneralText.LanguageID
-                        gdb.GeneralTexts_FillByLanguageIDAndText(NumTextsBefore, sName)
+                        KeyLanguageID = LangForGeneralText.LanguageID
+                        gdb.GeneralTexts_FillByLanguageIDAndText(KeyLanguageID, sName)
                         ' If the text already exists in that language, its StringID is reused.
                         ' Otherwise a new ID is made and GeneralIds is reloaded so that
                         ' FindByStringID below finds it.
@@ -678,7 +678,7 @@ Partial Friend Class frmGlobalExcel
                             NewStringID = gdb.GeneralTexts(0).StringID
                             mayNeedFullLoad = 1 'True
                         Else
-                            NewStringID = gdb.NewStringId(NumTextsBefore)
+                            NewStringID = gdb.NewStringId(KeyLanguageID)
                             gdb.GeneralIds_Fill()
                         End If
                         Dim generalIdRow As IGdbGeneralIdsRow = gdb.GeneralIds.FindByStringID(NewStringID)
@@ -701,18 +701,18 @@ Partial Friend Class frmGlobalExcel
                                     End If
                                     ' If this exact text is already stored for this string and
                                     ' language, only the accelerator position is updated.
-                                    ' Otherwise a new text row is added, marked NeedsReview only
+                                    ' Otherwise a new text row is added, marked as the preferred translation only
                                     ' when the string had no text at all in this language.
                                     gdb.GeneralTexts_FillByStringIDAndLanguageIDAndText(NewStringID, Lang.LanguageID, CellText)
                                     If gdb.GeneralTexts.Count = 0 Then
                                         gdb.GeneralTexts_FillByStringIDAndLanguageID(NewStringID, Lang.LanguageID)
-                                        Dim NeedsReview As Boolean
+                                        Dim PreferredTranslation As Boolean
                                         If gdb.GeneralTexts.Count = 0 Then
-                                            NeedsReview = True
+                                            PreferredTranslation = True
                                         Else
-                                            NeedsReview = False
+                                            PreferredTranslation = False
                                         End If
-                                        genericTextRow = gdb.GeneralTexts.AddGeneralTextsRow(generalIdRow, Lang, CellText, AccPos, NeedsReview)
+                                        genericTextRow = gdb.GeneralTexts.AddGeneralTextsRow(generalIdRow, Lang, CellText, AccPos, PreferredTranslation)
                                         If AccPos < 0 Then
                                             genericTextRow.SetAcceleratorPositionNull()
                                         End If
@@ -771,7 +771,7 @@ Partial Friend Class frmGlobalExcel
         Dim strStringToAdd As String
         Dim LanguageID As Int32
         Dim Language As String
-        Dim IfbLang As IGdbLanguagesRow
+        Dim LanguageRow As IGdbLanguagesRow
         Dim ExportSuccess As Boolean = False
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -851,8 +851,8 @@ Partial Friend Class frmGlobalExcel
                         Language = lang.Language
                         IetfTag = lang.IetfTag
 
-                        IfbLang = gdb.Languages.FindByIetfTag(IetfTag)
-                        LanguageID = IfbLang.LanguageID
+                        LanguageRow = gdb.Languages.FindByIetfTag(IetfTag)
+                        LanguageID = LanguageRow.LanguageID
 
                         spProgress.Text = Language
                         modGlobal.Log("Start global export: " & Language)
