@@ -202,7 +202,7 @@ Module modOnlineTranslation
                     If (Existing Is Nothing OrElse String.IsNullOrEmpty(Existing.Text)) _
                        AndAlso OriginalText IsNot Nothing AndAlso Not String.IsNullOrEmpty(OriginalText.Text) Then
 
-                        ' Bug 68: the translators cut & at the end of a text, so it is removed first.
+                        ' The translators cut & at the end of a text, so it is removed first.
                         Dim Text As String = PreProcessOnlineTranslation(MLProject, OriginalText.Text.Replace("&", ""))
                         If IsMicrosoft Then
                             Text = MicrosoftTranslatorCall(Client, Function(c) c.Translate("", Text, FromTag, ToTag, "text/plain", "general"))
