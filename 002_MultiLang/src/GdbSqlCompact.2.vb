@@ -146,9 +146,9 @@ Partial Public Class GdbSqlCompact
     Private Function IGlobalDatabase_Languages_Fill() As Integer Implements IGlobalDatabase.Languages_Fill
         Return AdapterLanguages.Fill(Languages)
     End Function
-    Private Function IGlobalDatabase_Languages_Update(elrogue As IGdbLanguagesRow) As Integer Implements IGlobalDatabase.Languages_Update
+    Private Function IGlobalDatabase_Languages_Update(LangRow As IGdbLanguagesRow) As Integer Implements IGlobalDatabase.Languages_Update
         ' The cast fails unless the row comes from this dataset's LanguagesRow type.
-        Return AdapterLanguages.Update(CType(elrogue, LanguagesRow))
+        Return AdapterLanguages.Update(CType(LangRow, LanguagesRow))
     End Function
 
     'GeneralTexts

@@ -101,10 +101,10 @@ Partial Public Class GlobalDatabase
         Return mAdapterLanguages.Fill(Languages)
     End Function
 
-    Private Function IGlobalDatabase_Languages_Update(ByVal elrogue As IGdbLanguagesRow) As Integer Implements IGlobalDatabase.Languages_Update
+    Private Function IGlobalDatabase_Languages_Update(ByVal LangRow As IGdbLanguagesRow) As Integer Implements IGlobalDatabase.Languages_Update
         ' The row must be a LanguagesRow of this dataset, otherwise DirectCast throws
         ' InvalidCastException.
-        Return mAdapterLanguages.Update(DirectCast(elrogue, LanguagesRow))
+        Return mAdapterLanguages.Update(DirectCast(LangRow, LanguagesRow))
     End Function
 
     Private Function IGlobalDatabase_GeneralTexts_Fill() As Integer Implements IGlobalDatabase.GeneralTexts_Fill
