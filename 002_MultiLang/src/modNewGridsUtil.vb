@@ -1430,25 +1430,25 @@ Module modNewGridsUtil
     Friend Sub RemoveRogues2(ByVal MLProject As clsProject, ByVal Nodes As TreeGridViewVirtual.TreeGridNodeCollection)
         Dim RoguesGallery As New Generic.List(Of clsLanguageGridRow)
         Dim RealRoguesGallery As New Generic.List(Of clsLanguageGridRow)
-        Dim SkidoosGallery As New Generic.List(Of clsLanguageGridRow)
+        Dim SidekicksGallery As New Generic.List(Of clsLanguageGridRow)
         FindTheRogues(Nodes, RoguesGallery)
-        FindTheSidekicks(Nodes, RoguesGallery, RealRoguesGallery, SkidoosGallery)
+        FindTheSidekicks(Nodes, RoguesGallery, RealRoguesGallery, SidekicksGallery)
         ' With ComponentsAtTopLevel set, the matched child-object rows are removed and their
         ' control rows stay. Otherwise the control rows are removed and the child-object rows
         ' stay. Unmatched rows of either kind are never removed.
         If AddInSettings.ComponentsAtTopLevel Then
-            For Each MLSkidoo As clsLanguageGridRow In RealRoguesGallery
+            For Each lgrRow As clsLanguageGridRow In RealRoguesGallery
                 Dim lgrSidekick, lgrParent As clsLanguageGridRow
-                lgrSidekick = MLSkidoo
+                lgrSidekick = lgrRow
                 ' Each row is removed from its own parent's collection, so rows at any depth can
                 ' be removed.
                 lgrParent = lgrSidekick.Parent
                 lgrParent.Nodes.Remove(lgrSidekick)
             Next
         Else
-            For Each MLSkidoo As clsLanguageGridRow In SkidoosGallery
+            For Each lgrRow As clsLanguageGridRow In SidekicksGallery
                 Dim lgrSidekick, lgrParent As clsLanguageGridRow
-                lgrSidekick = MLSkidoo
+                lgrSidekick = lgrRow
                 lgrParent = lgrSidekick.Parent
                 lgrParent.Nodes.Remove(lgrSidekick)
             Next
