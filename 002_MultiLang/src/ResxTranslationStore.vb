@@ -58,7 +58,7 @@ Friend Class ResxTranslationStore
                     If linkText(0) = "_"c Then
                         ' The rest of the key must be a decimal integer, e.g. "_42" gives 42.
                         ' Otherwise Integer.Parse throws and loading stops.
-                        Dim sID As Integer = CInt(Integer.Parse(linkText.Substring(1)))
+                        Dim sID As Integer = Integer.Parse(linkText.Substring(1))
                         Dim theResxDataNode As ResXDataNode = CType(de.Value, ResXDataNode)
                         If Not (theResxDataNode Is Nothing) Then
                             Dim ID As ResxStringID = New ResxStringID(sID, theResxDataNode.Comment)
@@ -90,7 +90,7 @@ Friend Class ResxTranslationStore
                     For Each de In LanguageResxStream
                         Dim linkText As String = CType(de.Key, String)
                         If linkText(0) = "_"c Then
-                            Dim sID As Integer = CInt(Integer.Parse(linkText.Substring(1)))
+                            Dim sID As Integer = Integer.Parse(linkText.Substring(1))
                             Dim theResxDataNode As ResXDataNode = CType(de.Value, ResXDataNode)
                             If Not (theResxDataNode Is Nothing) Then
                                 ' An ID that appears only in a language file is still registered,
