@@ -159,8 +159,7 @@ Partial Public Class GlobalDatabase
 
     Private Function IGlobalDatabase_GeneralTexts_GetCountForStringIDAndLanguageID(ByVal LanguageID As Integer, ByVal StringID As Integer) As Integer Implements IGlobalDatabase.GeneralTexts_GetCountForStringIDAndLanguageID
         ' LanguageID comes before StringID here, in the same order as the adapter method.
-        Dim val = mAdapterGeneralTexts.GetCountForStringIDAndLanguageID(LanguageID, StringID)
-        Return val
+        Return mAdapterGeneralTexts.GetCountForStringIDAndLanguageID(LanguageID, StringID)
     End Function
 
     Private Function IGlobalDatabase_GeneralTexts_Update(ByVal TextRow As IGdbGeneralTextsRow) As Integer Implements IGlobalDatabase.GeneralTexts_Update
@@ -176,8 +175,7 @@ Partial Public Class GlobalDatabase
     End Function
 
     Private Function IGlobalDatabase_GeneralTexts_GetMaxTextID() As Integer Implements IGlobalDatabase.GeneralTexts_GetMaxTextID
-        Dim val = mAdapterGeneralTexts.GetMaxTextID()
-        Return val
+        Return mAdapterGeneralTexts.GetMaxTextID()
     End Function
 
     Private Function IGlobalDatabase_GeneralTextsNeutral_FillByStringID(ByVal StringID As Integer) As Integer Implements IGlobalDatabase.GeneralTextsNeutral_FillByStringID

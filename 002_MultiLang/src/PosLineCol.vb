@@ -27,8 +27,7 @@ Public Structure PosLineCol
         ' Offset and column move by the same amount and the line stays the same, which fits only
         ' shifts within one line. For example, (100, 3, 7) shifted by 5 gives (105, 3, 12); a
         ' negative increment accounts for removed text.
-        Dim test As PosLineCol = New PosLineCol(AbsoluteOffset + Increment, Line, Column + Increment)
-        Return test
+        Return New PosLineCol(AbsoluteOffset + Increment, Line, Column + Increment)
 
     End Function
 
