@@ -284,7 +284,7 @@ Public Class ToolWindowGridTests
             mWindow.Dock = DockStyle.Fill
             Frame.Controls.Add(mWindow)
             Frame.Show()
-            mWindow.Tabber.SelectedIndex = 2
+            mWindow.Tabber.SelectedIndex = enumTabNumbers.tnResources
             ' The right button makes the cell current, which opens its editor, and then the menu.
             Grid.CurrentCell = Grid.Rows(Goodbye.VirtualIndex).Cells(Column("en-US", Grid))
             Assert.True(Grid.IsCurrentCellInEditMode)
@@ -346,7 +346,7 @@ Public Class ToolWindowGridTests
         Using Frame As New Form
             Frame.Controls.Add(mWindow)
             Frame.Show()
-            mWindow.Tabber.SelectedIndex = 2
+            mWindow.Tabber.SelectedIndex = enumTabNumbers.tnResources
             Grid.CurrentCell = Grid.Rows(ResourceRow("Welcome").VirtualIndex).Cells(Column("de-DE", Grid))
             ' Only a multi-line editor takes the line break of Shift+Enter, as on .NET.
             Assert.True(DirectCast(Grid.EditingControl, TextBox).Multiline)
