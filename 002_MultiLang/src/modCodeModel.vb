@@ -948,8 +948,8 @@ Module modCodeModel
       Case "{B5E9BD34-6D3E-4B5D-925E-8A43B79820B4}", _
            "{B5E9BD32-6D3E-4B5D-925E-8A43B79820B4}" 'C#, C++
         'We need to move ep down to after the opening curly brace which indicates the start of the sub.
-        epInsert.FindPattern("{", 0)
-        ' A find option of 0 means plain text, so this moves to the first "{" after the function's
+        epInsert.FindPattern("{", vsFindOptions.vsFindOptionsNone)
+        ' vsFindOptionsNone means plain text, so this moves to the first "{" after the function's
         ' start point. CharRight then steps past it.
         epInsert.CharRight(1)
         ' LineCharOffset is 1-based, so this counts the characters from the edit point to the end

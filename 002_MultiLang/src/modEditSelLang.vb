@@ -93,7 +93,7 @@ Module modEditSelLang
                 Dim Ep1 As EditPoint = Nothing
                 ' Only the first "#if" from the start of the file is examined, and tsp is left at
                 ' that match.
-                If tsp.FindPattern("#if", 0, _
+                If tsp.FindPattern("#if", vsFindOptions.vsFindOptionsNone, _
                                 Ep1, dummy) Then
                     Dim required As String
                     required = ""
