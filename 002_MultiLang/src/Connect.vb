@@ -93,7 +93,7 @@ Public Class Connect
                 Next
 
                 If Not lblnCommandAlreadyExists Then
-                    lreqCommand = oDte.Commands.AddNamedCommand(oAddIn, "MultiLang", "Multi-Language Add-In", MLString.ml_string(219, "Activates the Multi-Language Add-In"), False, 1, Nothing, CInt(vsCommandStatus.vsCommandStatusSupported + vsCommandStatus.vsCommandStatusEnabled))
+                    lreqCommand = oDte.Commands.AddNamedCommand(oAddIn, "MultiLang", "Multi-Language Add-In", MLString.ml_string(219, "Activates the Multi-Language Add-In"), False, 1, Nothing, vsCommandStatus.vsCommandStatusSupported + vsCommandStatus.vsCommandStatusEnabled)
                 End If
 
                 lclsCommandBars = CType(oDte2.CommandBars, CommandBars)

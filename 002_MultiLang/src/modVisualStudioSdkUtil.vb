@@ -63,7 +63,7 @@ Module modVisualStudioSdkUtil
                 Dim hr As Integer = rdt.FindAndLockDocument(0, FullPathOfFile, hier, itemId, ptr, cookie)
 
                 If hr = VSConstants.S_OK Then
-                    rdt.SaveDocuments(CType(0, UInteger), hier, itemId, cookie)
+                    rdt.SaveDocuments(0, hier, itemId, cookie)
                     rdt.UnlockDocument(36UI, cookie)
                 End If
             End If
