@@ -225,10 +225,10 @@ Friend Class TextViewWrapper
             ' Documents that were open at the start are left for the user to save.
             If mWasOpen OrElse mWnd Is Nothing Then
             Else
-                Dim ep As Document
-                ep = mWnd.Document
-                ep.Save(ep.FullName)
-                ep = Nothing
+                Dim Doc As Document
+                Doc = mWnd.Document
+                Doc.Save(Doc.FullName)
+                Doc = Nothing
             End If
         End If
     End Sub
@@ -239,10 +239,10 @@ Friend Class TextViewWrapper
     Public Sub Save()
         If mExceptionOccured = False Then
             If mWnd IsNot Nothing Then
-                Dim ep As Document
-                ep = mWnd.Document
-                ep.Save(ep.FullName)
-                ep = Nothing
+                Dim Doc As Document
+                Doc = mWnd.Document
+                Doc.Save(Doc.FullName)
+                Doc = Nothing
             End If
         End If
     End Sub

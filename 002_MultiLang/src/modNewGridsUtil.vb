@@ -745,12 +745,12 @@ Module modNewGridsUtil
     Friend Sub GetNonHiddenNonEnabledAttributeNodes(ByVal Nodes As TreeGridViewVirtual.TreeGridNodeCollection _
         , ByVal FoundNodes As Generic.List(Of clsLanguageGridRow), ByVal PropName As String)
         Dim lgrNode As clsLanguageGridRow
-        Dim CNI As HtmlStringInfo
+        Dim HSI As HtmlStringInfo
         For Each lgrNode In Nodes
             If Not lgrNode.IsHidden AndAlso Not lgrNode.IsHiddenBlock AndAlso IsTranslatableDisabled(lgrNode.NodeType) Then
                 ' The same pattern, using HtmlStringInfo and matching on AttributeName.
-                CNI = TryCast(lgrNode.AssociatedObject, HtmlStringInfo)
-                If CNI IsNot Nothing AndAlso CNI.AttributeName = PropName Then
+                HSI = TryCast(lgrNode.AssociatedObject, HtmlStringInfo)
+                If HSI IsNot Nothing AndAlso HSI.AttributeName = PropName Then
                     FoundNodes.Add(lgrNode)
                 End If
             End If
@@ -767,11 +767,11 @@ Module modNewGridsUtil
     ''' <remarks></remarks>
     Friend Sub GetEnabledAttributeNodes(ByVal Nodes As TreeGridViewVirtual.TreeGridNodeCollection, ByVal FoundNodes As Generic.List(Of clsLanguageGridRow), ByVal PropName As String)
         Dim lgrNode As clsLanguageGridRow
-        Dim CNI As HtmlStringInfo
+        Dim HSI As HtmlStringInfo
         For Each lgrNode In Nodes
             If IsEnabled(lgrNode.NodeType) Then
-                CNI = TryCast(lgrNode.AssociatedObject, HtmlStringInfo)
-                If CNI IsNot Nothing AndAlso CNI.AttributeName = PropName Then
+                HSI = TryCast(lgrNode.AssociatedObject, HtmlStringInfo)
+                If HSI IsNot Nothing AndAlso HSI.AttributeName = PropName Then
                     FoundNodes.Add(lgrNode)
                 End If
             End If
@@ -788,11 +788,11 @@ Module modNewGridsUtil
     ''' <remarks></remarks>
     Friend Sub GetHiddenAttributeNodes(ByVal Nodes As TreeGridViewVirtual.TreeGridNodeCollection, ByVal FoundNodes As Generic.List(Of clsLanguageGridRow), ByVal PropName As String)
         Dim lgrNode As clsLanguageGridRow
-        Dim CNI As HtmlStringInfo
+        Dim HSI As HtmlStringInfo
         For Each lgrNode In Nodes
             If lgrNode.IsHidden AndAlso IsTranslatable(lgrNode.NodeType) Then
-                CNI = TryCast(lgrNode.AssociatedObject, HtmlStringInfo)
-                If CNI IsNot Nothing AndAlso CNI.AttributeName = PropName Then
+                HSI = TryCast(lgrNode.AssociatedObject, HtmlStringInfo)
+                If HSI IsNot Nothing AndAlso HSI.AttributeName = PropName Then
                     FoundNodes.Add(lgrNode)
                 End If
             End If
