@@ -638,9 +638,9 @@ Module modCodeModel
         ' Check if we already have a Page_Load().
         FuncEl = FindMemberFunction(ClassEl, "Page_Load")
       Else
-        ' Detect the type of the project we are in.
-        Dim ProjTypeUUID As String = Pit.FileCodeModel.Language
-        Select Case ProjTypeUUID
+        ' Detect the language of the file's code model.
+        Dim ProjCodeModelLanguage As String = Pit.FileCodeModel.Language
+        Select Case ProjCodeModelLanguage
 
           Case "{B5E9BD33-6D3E-4B5D-925E-8A43B79820B4}" 'VB
             ' Check if we already have a New() method.
@@ -799,11 +799,11 @@ Module modCodeModel
         FuncEl = FindMemberFunction(ClassEl, "Page_Load")
       Else
         ' Detect the type of the project we are in.
-        Dim ProjCodeModelLanguage As String = ProjectKind(ViewWrapper.ProjectItem)
+        Dim ProjTypeUUID As String = ProjectKind(ViewWrapper.ProjectItem)
         ' Unlike AddCallToUpdateControlsProjectItem, the entry method is chosen by project kind,
         ' not by code-model language. A project kind not listed leaves FuncEl Nothing, and the
         ' result is "Not found".
-        Select Case ProjCodeModelLanguage
+        Select Case ProjTypeUUID
 
           Case "{E24C65DC-7377-472B-9ABA-BC803B73C61A}" 'Website
             FuncEl = FindMemberFunction(ClassEl, "Page_Load")
