@@ -383,7 +383,7 @@ Friend Class ResxLanguage
     Private mIetfTag As String
     Private mLCID As Integer
     Private mName As String
-    Private mSortKey As Integer
+    Private mColumnNumber As Integer
     Private mCI As CultureInfo
 
     Public Sub New(ci As CultureInfo)
@@ -396,7 +396,7 @@ Friend Class ResxLanguage
         ' show different names.
         mName = ci.DisplayName
         ' Column number starts at 0 until set through ColumnNumber.
-        mSortKey = 0
+        mColumnNumber = 0
     End Sub
 
 
@@ -420,10 +420,10 @@ Friend Class ResxLanguage
 
     Private Property ColumnNumber As Integer Implements ILanguage.ColumnNumber
         Get
-            Return mSortKey
+            Return mColumnNumber
         End Get
         Set(value As Integer)
-            mSortKey = value
+            mColumnNumber = value
         End Set
     End Property
 End Class
