@@ -101,10 +101,10 @@ Partial Public Class GlobalDatabase
         Return mAdapterLanguages.Fill(Languages)
     End Function
 
-    Private Function IGlobalDatabase_Languages_Update(ByVal elrogue As IGdbLanguagesRow) As Integer Implements IGlobalDatabase.Languages_Update
+    Private Function IGlobalDatabase_Languages_Update(ByVal LangRow As IGdbLanguagesRow) As Integer Implements IGlobalDatabase.Languages_Update
         ' The row must be a LanguagesRow of this dataset, otherwise DirectCast throws
         ' InvalidCastException.
-        Return mAdapterLanguages.Update(DirectCast(elrogue, LanguagesRow))
+        Return mAdapterLanguages.Update(DirectCast(LangRow, LanguagesRow))
     End Function
 
     Private Function IGlobalDatabase_GeneralTexts_Fill() As Integer Implements IGlobalDatabase.GeneralTexts_Fill
@@ -159,8 +159,7 @@ Partial Public Class GlobalDatabase
 
     Private Function IGlobalDatabase_GeneralTexts_GetCountForStringIDAndLanguageID(ByVal LanguageID As Integer, ByVal StringID As Integer) As Integer Implements IGlobalDatabase.GeneralTexts_GetCountForStringIDAndLanguageID
         ' LanguageID comes before StringID here, in the same order as the adapter method.
-        Dim val = mAdapterGeneralTexts.GetCountForStringIDAndLanguageID(LanguageID, StringID)
-        Return val
+        Return mAdapterGeneralTexts.GetCountForStringIDAndLanguageID(LanguageID, StringID)
     End Function
 
     Private Function IGlobalDatabase_GeneralTexts_Update(ByVal TextRow As IGdbGeneralTextsRow) As Integer Implements IGlobalDatabase.GeneralTexts_Update
@@ -176,8 +175,7 @@ Partial Public Class GlobalDatabase
     End Function
 
     Private Function IGlobalDatabase_GeneralTexts_GetMaxTextID() As Integer Implements IGlobalDatabase.GeneralTexts_GetMaxTextID
-        Dim val = mAdapterGeneralTexts.GetMaxTextID()
-        Return val
+        Return mAdapterGeneralTexts.GetMaxTextID()
     End Function
 
     Private Function IGlobalDatabase_GeneralTextsNeutral_FillByStringID(ByVal StringID As Integer) As Integer Implements IGlobalDatabase.GeneralTextsNeutral_FillByStringID
