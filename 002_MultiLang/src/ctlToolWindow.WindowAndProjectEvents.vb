@@ -356,7 +356,6 @@ Partial Public Class ctlToolWindow
                     MLProject.Selected = True
                 Next
 
-                ' Bug 1346
                 ' The modal stops the form from updating and this would cause a blank display problem 
                 ' when retaining focus using SetActiveWindow in some dont know what circumstance.
                 ' This should retain the focus.
@@ -408,10 +407,9 @@ Partial Public Class ctlToolWindow
 
                 ' Új listára váltást csak az előzmény nélküli project váltásra alkalmaazom
                 If bNewListRequired Then
-                    ' BUG1418 Solution is no longer refreshed (vagy csak egy project volt nyitva)
+                    ' Solution is no longer refreshed (vagy csak egy project volt nyitva)
                     CloseAllProjects()
 
-                    ' BUG 1457 Next if added
                     If cboProjects.SelectedItem IsNot Nothing AndAlso _
                         cboProjects.SelectedItem IsNot NoProject Then
                         ProjectInit(cboProjects.SelectedItem, False)
@@ -457,7 +455,6 @@ Partial Public Class ctlToolWindow
 
                 ActiveProjects.Add(MLProject)
 
-                ' Bug 1519
                 ShowOrHideResourceTab()
 
                 If MLProject.WebProject Then
@@ -495,7 +492,7 @@ Partial Public Class ctlToolWindow
                 ' Controls only or resources only replacement (do have them only one module)
                 DoubleScan(MLProject, RescanSrc, RescanCtrls, False, FormExceedsMaxLength)
 
-                ' Stage 2, DoubleScan deals with BUG1338
+                ' Stage 2
                 If (bSkipCreateResources = False) AndAlso MLProject.UseNamedResources AndAlso MLProject.UsesJavaScript Then
                     Dim ModGeneratedBefore As Boolean = False
                     MLProject.AddMlStringModule(ModGeneratedBefore)

@@ -453,7 +453,7 @@ Partial Class frmTranslationMemory
                 Dim TextToTranslate As String
                 TextToTranslate = If(mOriginalEdited, txtOriginalText.Text, mOriginalText)
 
-                ' Bug 68: Microsoft cuts & at end of text so workaround by removing before translation.
+                ' Microsoft cuts & at end of text so workaround by removing before translation.
                 TextToTranslate = TextToTranslate.Replace("&", "")
 
                 ' Do this after possible update of mOriginalText from txtOriginalText !!!
@@ -551,7 +551,7 @@ Partial Class frmTranslationMemory
                 Dim TextToTranslate As String
                 TextToTranslate = If(mOriginalEdited, txtOriginalText.Text, mOriginalText)
 
-                ' Bug 68: Google cuts & at end of text so workaround by removing before translation.
+                ' Google cuts & at end of text so workaround by removing before translation.
                 TextToTranslate = TextToTranslate.Replace("&", "")
 
                 ' Do this after possible update of mOriginalText from txtOriginalText !!!
