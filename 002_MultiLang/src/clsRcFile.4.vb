@@ -354,7 +354,7 @@ Partial Friend Class clsRcFile
                                     "ACCELERATORS", "RCDATA", "TOOLBAR"
 
                                     If BrcOpen = 0 Then
-                                        'BUG 655 - testing that brcOpen = 0; we're only starting here if there is not
+                                        ' testing that brcOpen = 0; we're only starting here if there is not
                                         ' a previous language declaration
 
                                         LastResourceId = SearchResult(0).Value
@@ -381,7 +381,7 @@ Partial Friend Class clsRcFile
                                 Case "BITMAP", "CURSOR", "FONT", "HTML", _
                                      "ICON", "MESSAGETABLE", "RT_RIBBON_XML", "28", _
                                      "CODE"
-                                    If BrcOpen = 0 Then ' BUG 655 - code templates we get "LANG" statement from rc file not from templateblocks
+                                    If BrcOpen = 0 Then ' code templates we get "LANG" statement from rc file not from templateblocks
                                         ' single line templates
                                         LastResourceId = SearchResult(0).Value
                                         LastOpening = SearchResult(1).Value
@@ -612,7 +612,7 @@ Partial Friend Class clsRcFile
         ' The old text comes through the same fallback chain, so new text that equals the neutral
         ' or original fallback is not stored for IetfTag.
         If Not Saved OrElse CleanedText <> OldString Then
-            'BUG669 - have to separate the word IMPORTED from VERIFIED/REJECTED
+            'have to separate the word IMPORTED from VERIFIED/REJECTED
             If IetfTag = OriginalIetfTag Then
                 AtsResult = mMLProject.StoreText(StringID, mci, CleanedText, ITranslation.enumTranslationStatus.tsOriginalText)
             Else

@@ -273,7 +273,7 @@ Friend Class clsResXUtil
                 ' For Windows Store apps the file goes into a subfolder named by the original tag,
                 ' with build action None and no code generator.
                 If mMlProject.WindowsStoreApp Then
-                    ' we have no resx file in this case (see mantis#4107)
+                    ' we have no resx file in this case
                     Dim ResXDirectory As String = mMlProject.GlobalResxDirectory
                     Dim ResXFilePath As String = mMlProject.GlobalResxDirectory & "\" & mMlProject.OriginalIetfTag
                     Dim ResXFileName As String = mMlProject.FileForNamedResources
@@ -629,7 +629,6 @@ Friend Class clsResXUtil
             If IetfTag.Length = 0 Then
                 ' It's not a good idea to use treeviewlanguage behave as neutral translation.
                 ' Now we will use OriginalIetfTag instead even if IetfTag is empty.
-                ' See mantis issues 4032 and 4089
                 Treeviewlanguage = mMlProject.OriginalIetfTag
             Else
                 Treeviewlanguage = IetfTag
@@ -690,7 +689,6 @@ Friend Class clsResXUtil
                                     ' For unselected strings they do represent attribute and value of data element in multilang.db stringprop table.
 
                                     ' Now about exporting unselected properties in order to have this data in sync between multilang.db and RESX
-                                    ' see last comments in mantis issue 3691
 
                                     If Prop.Selected Then
 
@@ -864,7 +862,7 @@ Friend Class clsResXUtil
                                 frm.ShowError(ex, "Error exporting to ResX file")
                             End Using
                             ' close the writer in case of exceptions to make sure
-                            ' the written ressource is consistent (see mantis issue 3912)
+                            ' the written ressource is consistent
                             If Not resxWriter Is Nothing Then
                                 resxWriter.Close()
                                 resxWriter = Nothing
