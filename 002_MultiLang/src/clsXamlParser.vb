@@ -158,7 +158,7 @@ Friend Class clsXamlParser
     ''' some xmlns declaration already has that value. Returns True only when one is added.
     ''' </summary>
     Private Function AddMultiLangNamespaceInternal(ByVal MLProject As clsProject) As Boolean
-        Dim MnLa As Boolean = False
+        Dim NamespaceAdded As Boolean = False
         Dim rtnStr As String = MLProject.RootNamespace
         If rtnStr IsNot Nothing Then
             Dim Val = String.Format("clr-namespace:{0}.ml_resources", rtnStr)
@@ -175,10 +175,10 @@ Friend Class clsXamlParser
             If Not FoundAtt Then
                 ' The xmlns namespace makes the attribute a namespace declaration.
                 RootNode.SetAttributeValue(xd.Root.GetNamespaceOfPrefix("xmlns") + "ml", Val)
-                MnLa = True
+                NamespaceAdded = True
             End If
         End If
-        Return MnLa
+        Return NamespaceAdded
     End Function
 
     Public Sub RemoveMultiLangNamespace(ByVal foc As clsFormOrControl)
@@ -1504,8 +1504,8 @@ Friend Class clsXamlParser
             ' If the translation store knows N, that id is adopted and recorded as selected.
             If (FoundStringID = -1) AndAlso (DetectedStringID <> -1) Then
 
-                Dim xxx = mFoc.MLProject.TranslationStore.GetStringID(DetectedStringID)
-                If xxx IsNot Nothing Then
+                Dim StoredStringID = mFoc.MLProject.TranslationStore.GetStringID(DetectedStringID)
+                If StoredStringID IsNot Nothing Then
                     FoundStringID = DetectedStringID
                     AlreadySelected = True
                     IsMl = False
