@@ -1251,7 +1251,7 @@ Friend Class clsStandardExcel
 
         Dim ExlR As Object = Nothing              'Range object
 
-        Dim pwch As IStringID
+        Dim StringIdObject As IStringID
         Dim ExlCol As Integer              'Current column in worksheet
         Dim Location As String           'Code reference
         Dim Language As MyCultureInfo        'Language code
@@ -1293,10 +1293,10 @@ Friend Class clsStandardExcel
                     End If
 
                     Log("Property {0} at line number {1}", Node.FullName, Line)
-                    pwch = MLProject.TranslationStore.GetStringID(Node.StringId)
+                    StringIdObject = MLProject.TranslationStore.GetStringID(Node.StringId)
                     With ExlSheet
                         .Cells(Line, enumWorksheetColumns.wcLocation) = Location
-                        If pwch IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = pwch.Comment
+                        If StringIdObject IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = StringIdObject.Comment
                         .Cells(Line, enumWorksheetColumns.wcStringId) = Node.StringId
                         ExlR = .Cells(Line, enumWorksheetColumns.wcLocation)
                     End With
@@ -1442,7 +1442,7 @@ Friend Class clsStandardExcel
 
         Dim ExlR As Object = Nothing              'Range object
 
-        Dim pwch As IStringID
+        Dim StringIdObject As IStringID
         Dim ExlCol As Integer              'Current column in worksheet
         Dim Location As String           'Code reference
         Dim Language As MyCultureInfo        'Language code
@@ -1471,7 +1471,7 @@ Friend Class clsStandardExcel
 
                 If Not OnlySelectedStatus OrElse mUntranslatedIds.Contains(Node.StringId) Then
 
-                    pwch = MLProject.TranslationStore.GetStringID(Node.StringId)
+                    StringIdObject = MLProject.TranslationStore.GetStringID(Node.StringId)
 
                     SourceInf = CType(Node.AssociatedObject, SourceNodeInfo)
 
@@ -1490,7 +1490,7 @@ Friend Class clsStandardExcel
 
                     With ExlSheet
                         .Cells(Line, enumWorksheetColumns.wcLocation) = Location
-                        If pwch IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = pwch.Comment
+                        If StringIdObject IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = StringIdObject.Comment
                         .Cells(Line, enumWorksheetColumns.wcStringId) = Node.StringId
                         ExlR = .Cells(Line, enumWorksheetColumns.wcLocation)
                     End With
@@ -1625,7 +1625,7 @@ Friend Class clsStandardExcel
 
         Dim ExlR As Object = Nothing              'Range object
 
-        Dim pwch As IStringID
+        Dim StringIdObject As IStringID
         Dim ExlCol As Integer              'Current column in worksheet
         Dim Language As MyCultureInfo        'Language code
         Dim Translation As ITranslation
@@ -1652,13 +1652,13 @@ Friend Class clsStandardExcel
                 If Not OnlySelectedStatus OrElse mUntranslatedIds.Contains(Node.StringId) Then
 
                     Log("Resource {0} at line number {1}", Node.FullName, Line)
-                    pwch = MLProject.TranslationStore.GetStringID(Node.StringId)
+                    StringIdObject = MLProject.TranslationStore.GetStringID(Node.StringId)
 
                     With ExlSheet
                         ' "Resource" is the keyword the import uses to send relinking to
                         ' UpdateStringIdForResource.
                         .Cells(Line, enumWorksheetColumns.wcLocation) = String.Format("{0}, Resource {1}", Node.ComponentName, Node.FullName)
-                        If pwch IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = pwch.Comment
+                        If StringIdObject IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = StringIdObject.Comment
                         .Cells(Line, enumWorksheetColumns.wcStringId) = Node.StringId
                         ExlR = .Cells(Line, enumWorksheetColumns.wcLocation)
                     End With
