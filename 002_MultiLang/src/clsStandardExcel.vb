@@ -91,7 +91,7 @@ Friend Class clsStandardExcel
         LastRowCount = LastRow(Sheet)
 
         'Language columns start at column 5 (E)
-        For ExlCol = 5 To LastColumnCount
+        For ExlCol = enumWorksheetColumns.wcFirstLanguage To LastColumnCount
 
             IetfTag = Sheet.Cells(1, ExlCol).Text
 
@@ -124,7 +124,7 @@ Friend Class clsStandardExcel
             ' reject the sheet.
             For ExlRow = 2 To LastRowCount
 
-                StrIdText = Sheet.Cells(ExlRow, 3).Text
+                StrIdText = Sheet.Cells(ExlRow, enumWorksheetColumns.wcStringId).Text
 
                 If StrIdText.Trim.Length > 0 Then
 
@@ -163,7 +163,7 @@ Friend Class clsStandardExcel
         LastColumnCount = LastColumn(Sheet)
 
         'Language columns start at column 5 (E)
-        For ExlCol = 5 To LastColumnCount
+        For ExlCol = enumWorksheetColumns.wcFirstLanguage To LastColumnCount
 
             IetfTag = Sheet.Cells(1, ExlCol).Text
 
@@ -1212,7 +1212,7 @@ Friend Class clsStandardExcel
         ' Selected languages take consecutive columns from E in project order. Example: three
         ' selected languages go to E, F and G. Import finds them again by the tag written in row
         ' 1, not by position.
-        ExlCol = 5
+        ExlCol = enumWorksheetColumns.wcFirstLanguage
         For Each Language In MLProject.Languages
             If Language.Selected Then
                 Log("Language {0},{1},{2} Excel Column {3}", Language.VisibleName, Language.CultureInfo.LCID, Language.IetfTag, ExlCol)
@@ -1830,8 +1830,8 @@ Friend Class clsStandardExcel
 
 
     ''' <summary>
-    ''' Column numbers shared by export and import. wcFirstLanguage must stay equal to the literal 5
-    ''' used in the header loops and in WriteColumnHeaders.
+    ''' Column numbers shared by export and import. The language columns start at wcFirstLanguage
+    ''' in the header loops and in WriteColumnHeaders.
     ''' </summary>
     Private Enum enumWorksheetColumns
 

@@ -40,8 +40,8 @@ Friend Class clsStructuredExcel
     End Property
 
     ''' <summary>
-    ''' Fixed columns shared by export and import. Language columns start at csNextColumn, which the
-    ''' export routines hard-code as DestColumn = 6.
+    ''' Fixed columns shared by export and import. Language columns start at csNextColumn, where the
+    ''' export routines start DestColumn.
     ''' </summary>
     Private Enum enumControlsWorksheetColumns
         csType = 1
@@ -596,7 +596,7 @@ Friend Class clsStructuredExcel
         ' Exports selected languages. Those selected upper left in the language grid.
         lstSelect = New List(Of typeSelectedLanguage)
         ' Starts at this column.
-        DestColumn = 6
+        DestColumn = enumControlsWorksheetColumns.csNextColumn
 
         ' Then add the languages
         For Each Language In MLProject.Languages
@@ -864,7 +864,7 @@ Friend Class clsStructuredExcel
         ' Exports selected languages. Those selected upper left in the language grid.
         lstSelect = New List(Of typeSelectedLanguage)
         ' Starts at this column.
-        DestColumn = 6
+        DestColumn = enumSourceWorksheetColumns.csNextColumn
 
         ' Then add the languages
         For Each Language In MLProject.Languages
