@@ -63,7 +63,7 @@ Friend Class clsProjectItemArray
       Dim IsPhysicalFile As Boolean = False
       ' An item whose Kind cannot be read is treated as not a physical file and is not added.
       Try
-        If Pit.Kind = "{6BB5F8EE-4483-11D3-8BCF-00C04F8EC28C}" Then
+        If Pit.Kind = EnvDTE.Constants.vsProjectItemKindPhysicalFile Then
           IsPhysicalFile = True
         End If
       Catch ex As Exception

@@ -215,7 +215,7 @@ Friend Class clsRcUtil
         If Proj.Kind.ToUpper = "{8BC9CEB8-8B4A-11D0-8D11-00A0C91BC942}" AndAlso _
                 String.Compare(Proj.Name, ProjectName, True) = 0 Then
             FoundProj = Proj
-        ElseIf Proj.Kind.ToUpper = "{66A26720-8FB5-11D2-AA7E-00C04F688DDE}" Then
+        ElseIf Proj.Kind.ToUpper = EnvDTE80.ProjectKinds.vsProjectKindSolutionFolder Then
             'Is probably Folder so search folders in this project
             FoundProj = FindSatelliteDllProjectInFolder(Proj, ProjectName)
         End If

@@ -18,7 +18,7 @@ Partial Friend Class clsResourceCultures
     Private Sub FindCulturesRecursive(ByVal Pits As ProjectItems)
         For Each pit As ProjectItem In Pits
             ' Physical-file item kind. Folders fail this test but are still searched below.
-            If pit.Kind = "{6BB5F8EE-4483-11D3-8BCF-00C04F8EC28C}" Then
+            If pit.Kind = EnvDTE.Constants.vsProjectItemKindPhysicalFile Then
                 Dim rm As Match = mRegExResFile.Match(pit.Name)
                 If rm.Success Then
                     Dim strCulture As String = rm.Groups(1).ToString()

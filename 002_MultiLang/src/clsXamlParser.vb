@@ -1609,7 +1609,7 @@ Friend Class clsXamlParser
 
         ' When the item is open in this view, the editor buffer is replaced and saved, so the
         ' open window and the file keep the same text.
-        IsOpen = Pit.IsOpen("{7651A703-06E5-11D1-8EBD-00A0C90F26EA}")
+        IsOpen = Pit.IsOpen(EnvDTE.Constants.vsViewKindTextView)
         Enc = GetEncoding(Pit.FileNames(0))
         Dim xws As New XmlWriterSettings
         ' No XML declaration is written, and the output is re-indented.
