@@ -1286,8 +1286,7 @@ Friend Class clsResXUtil
                 ' The data entries are searched only when the metadata has no such entry.
                 If Not FoundLocalizable Then
                     'Fix up when Localizable not correctly exported
-                    For Each entry As DictionaryEntry In resxEnum
-                        Dim Prop As DictionaryEntry = CType(entry, DictionaryEntry)
+                    For Each Prop As DictionaryEntry In resxEnum
                         Dim strName As String = Prop.Key.ToString()
 
                         If MatchesNoCase(strName, "$this.Localizable") Then
