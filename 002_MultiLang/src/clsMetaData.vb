@@ -246,10 +246,9 @@ Public Class clsMetaData
                         mMetaDataScopes.Add(Scope.Name, Scope)
 
                         For Each xmlns As MetaDataUtilLib.XmlnsAttribute In Scope.XmlnsAttributes
-                            Dim xmlns1 As Object = xmlns
                             Dim Item1 = New clsClrNamespace2(xmlns.ClrNamespace, Scope)
                             mXmlClrMap2.Add(xmlns.XmlNamespace, Item1)
-                            Log(String.Format("XAML meta data: XmlnsDefinitionAttribute {0} {1}", xmlns1.XmlNamespace, xmlns1.ClrNamespace))
+                            Log(String.Format("XAML meta data: XmlnsDefinitionAttribute {0} {1}", xmlns.XmlNamespace, xmlns.ClrNamespace))
                         Next
                     End If
                 End If
