@@ -182,7 +182,7 @@ Friend Class clsRcUtil
             CurrentMaxStringID = mRcFiles(0).MinStringID
 
             'Ensure min string Id is set for each rc file
-            If CurrentMaxStringID = 65536 Then
+            If CurrentMaxStringID = clsRcFile.UNDEFINED_STRING_ID Then
                 CurrentMaxStringID = 128
                 mRcFiles(0).MinStringID = CurrentMaxStringID
             End If
@@ -190,7 +190,7 @@ Friend Class clsRcUtil
             For RcIndex = 0 To mRcFiles.Count - 2
                 NextMinStringID = mRcFiles(RcIndex + 1).MinStringID
 
-                If NextMinStringID = 65536 Then
+                If NextMinStringID = clsRcFile.UNDEFINED_STRING_ID Then
                     ' An unset file starts 4096 above the previous file's start. For example, 128
                     ' gives 4224, already a multiple of 16, so the previous file ends at 4223.
                     NextMinStringID = CurrentMaxStringID + 4096
