@@ -19,7 +19,7 @@ Partial Friend Class clsRcFile
         ' resources are then added for each language. A Nothing ci handles every language block,
         ' while a given ci writes only that language.
         Dim Writer As System.IO.StreamWriter
-        Dim bOK As Boolean
+        Dim bFileIsReadOnly As Boolean
         Dim Reader As System.IO.StreamReader
         Dim RcLanguage As String
         Dim RcSubLanguage As String
@@ -55,8 +55,8 @@ Partial Friend Class clsRcFile
         End If
 
         ' A True result ends the export before the file is closed, backed up or rewritten.
-        bOK = CheckOutAndCheckReadOnly(RcFileName)
-        If bOK Then
+        bFileIsReadOnly = CheckOutAndCheckReadOnly(RcFileName)
+        If bFileIsReadOnly Then
             Exit Sub
         End If
 
@@ -121,7 +121,7 @@ Partial Friend Class clsRcFile
                 Dim bForce As Boolean
                 Dim specifiedIdList As System.Collections.Generic.List(Of Integer)
                 Dim excludeCompIDList As System.Collections.Generic.List(Of Integer)
-                Dim lastBrace As Integer
+                Dim nextBlockIndex As Integer
                 Dim blockIndex As Integer
 
                 bForce = False
@@ -155,8 +155,8 @@ Partial Friend Class clsRcFile
                     iLineNo = iLineNo + 1
 
                     'Check for a change of block
-                    lastBrace = blockIndex + 1
-                    If lastBrace < mBlockList.Count AndAlso iLineNo >= mBlockList(lastBrace).Line Then
+                    nextBlockIndex = blockIndex + 1
+                    If nextBlockIndex < mBlockList.Count AndAlso iLineNo >= mBlockList(nextBlockIndex).Line Then
                         ' ciCurrent still refers to the block being left, so the insert is written
                         ' just before the first line of the next block.
                         If HasContent(RcLanguage) AndAlso mInsertionPoint.ContainsKey(RcLanguage) AndAlso blockIndex = mInsertionPoint(RcLanguage) Then
@@ -166,7 +166,7 @@ Partial Friend Class clsRcFile
                             End If
                         End If
 
-                        blockIndex = lastBrace
+                        blockIndex = nextBlockIndex
 
                         ' Cultures are compared by reference, so only a different CultureInfo
                         ' object from mBlockList counts as a change.

@@ -241,7 +241,7 @@ Partial Friend Class clsRcFile
         Dim LineText As String
         Dim fr As StreamReader = Nothing
         Dim ex As Exception
-        Dim myCount As Integer
+        Dim nextBlock As Integer
         Dim linesSeen As Integer = 0
         Dim currentBlock As Integer = 0
         Dim LastOpening As String
@@ -276,12 +276,12 @@ Partial Friend Class clsRcFile
                 LineText = fr.ReadLine
 
                 linesSeen += 1
-                myCount = currentBlock + 1
+                nextBlock = currentBlock + 1
 
                 ' mBlockList must be ordered by Line. At most one block boundary is crossed per
-                ' line, and since myCount starts at 1, block 0 never sets the language.
-                If (myCount < mBlockList.Count) AndAlso linesSeen >= mBlockList(myCount).Line Then
-                    currentBlock = myCount
+                ' line, and since nextBlock starts at 1, block 0 never sets the language.
+                If (nextBlock < mBlockList.Count) AndAlso linesSeen >= mBlockList(nextBlock).Line Then
+                    currentBlock = nextBlock
                     ' This compares references, so two distinct objects for the same culture only
                     ' cause a reassignment of the same value.
                     If mBlockList(currentBlock).ci IsNot lh_LangCi Then ' is languange id different ?
