@@ -318,7 +318,7 @@ Partial Friend Class clsRcFile
         Dim Tokens As MatchCollection
         Dim LineContinued As String = Nothing
         Dim SelPath As String = Nothing
-        Dim LineNumber As Integer = 0
+        Dim PopupNumber As Integer = 0
 
         ' The template is split on CRLF only, so a bare LF stays inside a line.
         TemplateLines = System.Text.RegularExpressions.Regex.Split(Template, vbCrLf)
@@ -387,9 +387,9 @@ Partial Friend Class clsRcFile
                             ' ID_FILE_OPEN in the second popup of the first top-level popup gives
                             ' "1.2.ID_FILE_OPEN".
                             SelPath = Tokens(2).Value
-                            For Each LineNumber In LevelStack
-                                SelPath = LineNumber.ToString & "." & SelPath
-                            Next LineNumber
+                            For Each PopupNumber In LevelStack
+                                SelPath = PopupNumber.ToString & "." & SelPath
+                            Next PopupNumber
                             Translated = GetQuotedText(ParentID, SelPath, IetfTag, NeutralIetfTag, OriginalIetfTag, TextQ)
                             If (Translated) Then
                                 Line = Line.Replace(Tokens(1).Value, TextQ)
@@ -408,9 +408,9 @@ Partial Friend Class clsRcFile
                             ' The stack is read top first and each number is prepended, so the key
                             ' is outermost first. Example: "Popup.1.2" is the second popup inside
                             ' the first.
-                            For Each LineNumber In LevelStack
-                                SelPath = "." & LineNumber.ToString & SelPath
-                            Next LineNumber
+                            For Each PopupNumber In LevelStack
+                                SelPath = "." & PopupNumber.ToString & SelPath
+                            Next PopupNumber
                             SelPath = "Popup" & SelPath
                             Translated = GetQuotedText(ParentID, SelPath, IetfTag, NeutralIetfTag, OriginalIetfTag, TextQ)
                             If (Translated) Then
