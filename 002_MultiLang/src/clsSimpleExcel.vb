@@ -804,11 +804,11 @@ Friend Class clsSimpleExcel
             End With
 
             For Each nItem As Integer In StringLineByID.Keys
-                Dim Comment As IStringID
-                Comment = MLProject.TranslationStore.GetStringID(nItem)
+                Dim StringIdObject As IStringID
+                StringIdObject = MLProject.TranslationStore.GetStringID(nItem)
                 nStringLine = StringLineByID(nItem)
 
-                ExlSheet.Cells(nStringLine, col) = Comment.Comment
+                ExlSheet.Cells(nStringLine, col) = StringIdObject.Comment
 
                 nItemNumber += 1
                 RaiseEvent ProgressValue(nItemNumber)

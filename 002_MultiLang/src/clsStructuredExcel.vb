@@ -770,10 +770,10 @@ Friend Class clsStructuredExcel
                         MyCell.WrapText = True
                     Next
 
-                    Dim Translation As IStringID
+                    Dim StringIdObject As IStringID
 
-                    Translation = MLProject.TranslationStore.GetStringID(CurrentProperty.StringId)
-                    ControlsSheet.Cells(RowIndex, CommentColumn) = Translation.Comment
+                    StringIdObject = MLProject.TranslationStore.GetStringID(CurrentProperty.StringId)
+                    ControlsSheet.Cells(RowIndex, CommentColumn) = StringIdObject.Comment
 
                     MyCell = ControlsSheet.Cells(RowIndex, CommentColumn)
 
@@ -1013,10 +1013,10 @@ Friend Class clsStructuredExcel
                         MyCell.WrapText = True
                     Next
 
-                    Dim Translation As IStringID
+                    Dim StringIdObject As IStringID
 
-                    Translation = MLProject.TranslationStore.GetStringID(CurrentProperty.StringId)
-                    SourceSheet.Cells(RowIndex, CommentColumn) = Translation.Comment
+                    StringIdObject = MLProject.TranslationStore.GetStringID(CurrentProperty.StringId)
+                    SourceSheet.Cells(RowIndex, CommentColumn) = StringIdObject.Comment
 
                     MyCell = SourceSheet.Cells(RowIndex, CommentColumn)
 
