@@ -651,9 +651,9 @@ Friend Class clsSourceParser
                             CodeBuf.SkipWhiteSpace()
                             If CheckClosingBracket() Then
                                 If mNamespaceResMap.ContainsKey(":strings") Then
-                                    Dim g As Dictionary(Of String, clsResourceString) = mNamespaceResMap(":strings")
-                                    If g.ContainsKey(ResString) Then
-                                        Dim crs As clsResourceString = g(ResString)
+                                    Dim NsMap As Dictionary(Of String, clsResourceString) = mNamespaceResMap(":strings")
+                                    If NsMap.ContainsKey(ResString) Then
+                                        Dim crs As clsResourceString = NsMap(ResString)
                                         Log("Detected {0} = ""{1}""", ResString, crs.Text)
                                         Dim strOuterText As String = CodeBuf.GetSubString(BufferOffset1)
                                         ' The text comes from the resource, not from source, so
@@ -887,9 +887,9 @@ Friend Class clsSourceParser
                             CodeBuf.SkipWhiteSpace()
                             If CheckClosingBracket() Then
                                 If mNamespaceResMap.ContainsKey(":strings") Then
-                                    Dim g As Dictionary(Of String, clsResourceString) = mNamespaceResMap(":strings")
-                                    If g.ContainsKey(ResString) Then
-                                        Dim crs As clsResourceString = g(ResString)
+                                    Dim NsMap As Dictionary(Of String, clsResourceString) = mNamespaceResMap(":strings")
+                                    If NsMap.ContainsKey(ResString) Then
+                                        Dim crs As clsResourceString = NsMap(ResString)
                                         Log("Detected {0} = ""{1}""", ResString, crs.Text)
                                         Dim strOuterText As String = CodeBuf.GetSubString(BufferOffset1)
                                         Dim SubstrInfo As New SubStringInfo(crs.Text, Line1, Posn1, Line1, Posn1, mParserLanguage, """"c)
