@@ -447,7 +447,7 @@ Friend Class clsStandardExcel
 
                                     For Each ImportLang In mImportLangs
 
-                                        SearchText = CType(Sheet.Cells(ExcelRow, ImportLang.ExcelColumn), Object).Text
+                                        SearchText = Sheet.Cells(ExcelRow, ImportLang.ExcelColumn).Text
 
                                         'Some import tools seem to leave off
                                         'the final empty line from the spreadsheet and we
@@ -491,7 +491,7 @@ Friend Class clsStandardExcel
                                         FirstExcelColumn = .ExcelColumn
                                     End With
 
-                                    FirstText = CType(Sheet.Cells(ExcelRow, FirstExcelColumn), Object).Text
+                                    FirstText = Sheet.Cells(ExcelRow, FirstExcelColumn).Text
 
                                     ' Option B. Look across the whole store for any ID whose
                                     ' first-language text equals this row's, then check all
@@ -507,7 +507,7 @@ Friend Class clsStandardExcel
 
                                             For Each ImportLang In mImportLangs
 
-                                                SearchText = CType(Sheet.Cells(ExcelRow, ImportLang.ExcelColumn), Object).Text
+                                                SearchText = Sheet.Cells(ExcelRow, ImportLang.ExcelColumn).Text
 
                                                 If SearchText.Length = 0 Then
                                                     If PreTransls.ContainsKey(ImportLang.IetfTag) Then
