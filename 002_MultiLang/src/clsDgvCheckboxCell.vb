@@ -75,7 +75,7 @@ Friend Class clsDgvCheckboxCell
             Try
                 formError.ShowError(ex, "Error in Checkbox cell")
             Finally
-                If formError IsNot Nothing Then CType(formError, IDisposable).Dispose()
+                If formError IsNot Nothing Then formError.Dispose()
             End Try
 
         End Try
@@ -112,7 +112,7 @@ Friend Class clsDgvCheckboxCell
             Try
                 formError.ShowError(ex, "Error in Checkbox cell")
             Finally
-                If formError IsNot Nothing Then CType(formError, IDisposable).Dispose()
+                If formError IsNot Nothing Then formError.Dispose()
             End Try
 
         End Try

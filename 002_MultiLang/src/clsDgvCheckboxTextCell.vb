@@ -38,7 +38,7 @@ Friend Class clsDgvCheckboxTextCell
             Try
                 formError.ShowError(ex, "Error in Checkbox-Text cell")
             Finally
-                If formError IsNot Nothing Then CType(formError, IDisposable).Dispose()
+                If formError IsNot Nothing Then formError.Dispose()
             End Try
         End Try
 
@@ -70,7 +70,7 @@ Friend Class clsDgvCheckboxTextCell
             Try
                 formError.ShowError(ex, "Error in Checkbox-Text cell")
             Finally
-                If formError IsNot Nothing Then CType(formError, IDisposable).Dispose()
+                If formError IsNot Nothing Then formError.Dispose()
             End Try
         End Try
 
