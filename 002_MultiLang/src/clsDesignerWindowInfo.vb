@@ -41,8 +41,8 @@ Friend Class clsDesignerWindowInfo
 
         Dim CurrProc As System.Diagnostics.Process = System.Diagnostics.Process.GetCurrentProcess()
         Log("Mem Usage (Phys): {0}K, (Paged): {1}K, (GC): {2}K", _
-         System.Math.Round(CType(CurrProc.WorkingSet64 / 1024, Double)), System.Math.Round(CType(CurrProc.PagedMemorySize64 / 1024, Double)), _
-         System.Math.Round(CType(GC.GetTotalMemory(False) / 1024, Double)))
+         System.Math.Round(CurrProc.WorkingSet64 / 1024), System.Math.Round(CurrProc.PagedMemorySize64 / 1024), _
+         System.Math.Round(GC.GetTotalMemory(False) / 1024))
         Try
             Log("Garbage collection")
             ' Collecting twice, with finalizer waits, also reclaims objects released by
@@ -54,8 +54,8 @@ Friend Class clsDesignerWindowInfo
         Catch ex As Exception
         End Try
         Log("Mem Usage (Phys): {0}K, (Paged): {1}K, (GC): {2}K", _
-         System.Math.Round(CType(CurrProc.WorkingSet64 / 1024, Double)), System.Math.Round(CType(CurrProc.PagedMemorySize64 / 1024, Double)), _
-         System.Math.Round(CType(GC.GetTotalMemory(False) / 1024, Double)))
+         System.Math.Round(CurrProc.WorkingSet64 / 1024), System.Math.Round(CurrProc.PagedMemorySize64 / 1024), _
+         System.Math.Round(GC.GetTotalMemory(False) / 1024))
         DumpRunningDocuments()
     End Sub
 
