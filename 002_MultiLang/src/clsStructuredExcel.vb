@@ -466,7 +466,7 @@ Friend Class clsStructuredExcel
         Dim NewStringId As Integer
         Dim OldStringId As Integer
         Dim ComponentName As String
-        Dim LengthPlaceholder As String
+        Dim ElementName As String
         Dim fIsLineNumber As Boolean
         Dim LineNumber As Integer
         Dim ElementNumber As Integer
@@ -495,7 +495,7 @@ Friend Class clsStructuredExcel
                 If OldStringId <> NewStringId Then
                     ' Ok, now we have a control type, a control name, an old stringid, a new stringid, 
                     ' and an original text in the column of the original language
-                    LengthPlaceholder = Nothing
+                    ElementName = Nothing
                     ' New stringid string id. Try to find this component/property in the grid, and update the id
                     ' so that the new string id is used
                     ComponentName = SourceSheet.Cells(RowIndex, enumSourceWorksheetColumns.csComponent).Text
@@ -516,9 +516,9 @@ Friend Class clsStructuredExcel
                         newreg = New System.Text.RegularExpressions.Regex("([^ ]*)\+([0-9]+)")
                         m = newreg.Match(MethodElement)
                         If m.Success Then
-                            LengthPlaceholder = m.Groups(1).Value
+                            ElementName = m.Groups(1).Value
                             ElementNumber = CInt(m.Groups(2).Value)
-                            UpdateStringIdForSourceElement(MLProject, OldStringId, NewStringId, ComponentName, LengthPlaceholder, ElementNumber)
+                            UpdateStringIdForSourceElement(MLProject, OldStringId, NewStringId, ComponentName, ElementName, ElementNumber)
                         Else
                             regex2 = New System.Text.RegularExpressions.Regex(".* ([0-9]+)")
                             m2 = regex2.Match(MethodElement)
@@ -526,9 +526,9 @@ Friend Class clsStructuredExcel
                                 LineNumber = CInt(m2.Groups(1).Value)
                                 UpdateStringIdForSource(MLProject, OldStringId, NewStringId, ComponentName, LineNumber)
                             Else
-                                LengthPlaceholder = MethodElement.Trim()
+                                ElementName = MethodElement.Trim()
                                 ElementNumber = 0
-                                UpdateStringIdForSourceElement(MLProject, OldStringId, NewStringId, ComponentName, LengthPlaceholder, ElementNumber)
+                                UpdateStringIdForSourceElement(MLProject, OldStringId, NewStringId, ComponentName, ElementName, ElementNumber)
                             End If
                         End If
                     End If
