@@ -159,9 +159,9 @@ Friend Class clsXamlParser
     ''' </summary>
     Private Function AddMultiLangNamespaceInternal(ByVal MLProject As clsProject) As Boolean
         Dim NamespaceAdded As Boolean = False
-        Dim rtnStr As String = MLProject.RootNamespace
-        If rtnStr IsNot Nothing Then
-            Dim Val = String.Format("clr-namespace:{0}.ml_resources", rtnStr)
+        Dim strRootNamespace As String = MLProject.RootNamespace
+        If strRootNamespace IsNot Nothing Then
+            Dim Val = String.Format("clr-namespace:{0}.ml_resources", strRootNamespace)
 
             Dim FoundAtt = False
             For Each att As XAttribute In RootNode.Attributes()
