@@ -1231,15 +1231,15 @@ Friend Class clsXamlParser
                         End If
 
                         If PropertyName IsNot Nothing Then
-                            Dim lpt As String = Nothing
-                            Dim ib As Boolean = False
-                            FindStaticProperty2(PropertyName, lpt, ib)
-                            If ib Then
-                                Log("Static property {0} translated to text {1}", PropertyName, lpt)
+                            Dim StaticPropertyText As String = Nothing
+                            Dim PropertyFound As Boolean = False
+                            FindStaticProperty2(PropertyName, StaticPropertyText, PropertyFound)
+                            If PropertyFound Then
+                                Log("Static property {0} translated to text {1}", PropertyName, StaticPropertyText)
                                 Dim lXapth As String = XPathNode + "/@" + SimpleName
                                 ' The span length is that of the whole attribute text:
                                 ' Content="OK" gives 12.
-                                AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, lpt, lXapth,
+                                AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, StaticPropertyText, lXapth,
                                             StringId, NodeLineInfo, Attribute.ToString.Length, IsResource, False)
                             Else
                                 Log("Static property {0} not found", PropertyName)
@@ -1257,14 +1257,14 @@ Friend Class clsXamlParser
                             Log("Matched to binding Property={0}, Key={1}", path, keyText)
                             If Me.FileResourcesMap.ContainsKey(keyText) Then
                                 Dim propName = Me.FileResourcesMap.Item(keyText) & "." & path
-                                Dim ib As Boolean = False
-                                Dim lpt As String = Nothing
+                                Dim PropertyFound As Boolean = False
+                                Dim StaticPropertyText As String = Nothing
                                 Log("Looking for property={0}", propName)
-                                FindStaticProperty2(propName, lpt, ib)
-                                If ib Then
-                                    Log("property={0} translated to {1}", propName, lpt)
+                                FindStaticProperty2(propName, StaticPropertyText, PropertyFound)
+                                If PropertyFound Then
+                                    Log("property={0} translated to {1}", propName, StaticPropertyText)
                                     Dim lXapth As String = XPathNode + "/@" + SimpleName
-                                    AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, lpt,
+                                    AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, StaticPropertyText,
                                                 lXapth, -1, NodeLineInfo, Attribute.ToString.Length, IsResource,
                                                 False)
                                 End If
