@@ -1520,7 +1520,7 @@ Friend Class clsXamlParser
         Else
             prpNode.NodeType = enumNodeType.ntSimplePropertyDisabled
         End If
-        CType(prpNode, clsLanguageGridRow).IsHidden = IsMl
+        prpNode.IsHidden = IsMl
         prpNode.FullName = NewName
         CompilerName = NewName
         ' Resources have no generated field, so code reaches them through FindResourceByName.
