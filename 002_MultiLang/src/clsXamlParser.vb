@@ -1766,7 +1766,7 @@ Friend Class clsXamlParser
         Dim Matcher2 As Match
         Dim ParentXpath As String
         Dim AttName As String
-        Dim jsp As Object
+        Dim ColonIndex As Object
         Dim PrefixName As String
         Dim ChildNodeName As String
         Dim ContentString As String
@@ -1794,10 +1794,10 @@ Friend Class clsXamlParser
             AttName = xp.Substring(sp + 2)
             Log("Evaluating XPath {0}", ParentXpath)
             element = xd.XPathSelectElement(ParentXpath, xn)
-            jsp = AttName.IndexOf(":")
-            If jsp >= 0 Then
-                PrefixName = AttName.Substring(0, CInt(jsp))
-                ChildNodeName = AttName.Substring(CInt(jsp + 1))
+            ColonIndex = AttName.IndexOf(":")
+            If ColonIndex >= 0 Then
+                PrefixName = AttName.Substring(0, CInt(ColonIndex))
+                ChildNodeName = AttName.Substring(CInt(ColonIndex + 1))
                 ' A prefixed attribute name such as "x:Name" is resolved through the prefixes
                 ' declared on the root element.
                 attribute = element.Attribute(xd.Root.GetNamespaceOfPrefix(PrefixName) + ChildNodeName)
