@@ -241,7 +241,7 @@ Partial Friend Class clsRcFile
         Dim LineText As String
         Dim fr As StreamReader = Nothing
         Dim ex As Exception
-        Dim myCount As Integer
+        Dim nextBlock As Integer
         Dim linesSeen As Integer = 0
         Dim currentBlock As Integer = 0
         Dim LastOpening As String
@@ -276,12 +276,12 @@ Partial Friend Class clsRcFile
                 LineText = fr.ReadLine
 
                 linesSeen += 1
-                myCount = currentBlock + 1
+                nextBlock = currentBlock + 1
 
                 ' mBlockList must be ordered by Line. At most one block boundary is crossed per
-                ' line, and since myCount starts at 1, block 0 never sets the language.
-                If (myCount < mBlockList.Count) AndAlso linesSeen >= mBlockList(myCount).Line Then
-                    currentBlock = myCount
+                ' line, and since nextBlock starts at 1, block 0 never sets the language.
+                If (nextBlock < mBlockList.Count) AndAlso linesSeen >= mBlockList(nextBlock).Line Then
+                    currentBlock = nextBlock
                     ' This compares references, so two distinct objects for the same culture only
                     ' cause a reassignment of the same value.
                     If mBlockList(currentBlock).ci IsNot lh_LangCi Then ' is languange id different ?
@@ -354,7 +354,7 @@ Partial Friend Class clsRcFile
                                     "ACCELERATORS", "RCDATA", "TOOLBAR"
 
                                     If BrcOpen = 0 Then
-                                        'BUG 655 - testing that brcOpen = 0; we're only starting here if there is not
+                                        ' testing that brcOpen = 0; we're only starting here if there is not
                                         ' a previous language declaration
 
                                         LastResourceId = SearchResult(0).Value
@@ -381,7 +381,7 @@ Partial Friend Class clsRcFile
                                 Case "BITMAP", "CURSOR", "FONT", "HTML", _
                                      "ICON", "MESSAGETABLE", "RT_RIBBON_XML", "28", _
                                      "CODE"
-                                    If BrcOpen = 0 Then ' BUG 655 - code templates we get "LANG" statement from rc file not from templateblocks
+                                    If BrcOpen = 0 Then ' code templates we get "LANG" statement from rc file not from templateblocks
                                         ' single line templates
                                         LastResourceId = SearchResult(0).Value
                                         LastOpening = SearchResult(1).Value
@@ -612,7 +612,7 @@ Partial Friend Class clsRcFile
         ' The old text comes through the same fallback chain, so new text that equals the neutral
         ' or original fallback is not stored for IetfTag.
         If Not Saved OrElse CleanedText <> OldString Then
-            'BUG669 - have to separate the word IMPORTED from VERIFIED/REJECTED
+            'have to separate the word IMPORTED from VERIFIED/REJECTED
             If IetfTag = OriginalIetfTag Then
                 AtsResult = mMLProject.StoreText(StringID, mci, CleanedText, ITranslation.enumTranslationStatus.tsOriginalText)
             Else

@@ -182,7 +182,7 @@ Friend Class clsRcUtil
             CurrentMaxStringID = mRcFiles(0).MinStringID
 
             'Ensure min string Id is set for each rc file
-            If CurrentMaxStringID = 65536 Then
+            If CurrentMaxStringID = clsRcFile.UNDEFINED_STRING_ID Then
                 CurrentMaxStringID = 128
                 mRcFiles(0).MinStringID = CurrentMaxStringID
             End If
@@ -190,7 +190,7 @@ Friend Class clsRcUtil
             For RcIndex = 0 To mRcFiles.Count - 2
                 NextMinStringID = mRcFiles(RcIndex + 1).MinStringID
 
-                If NextMinStringID = 65536 Then
+                If NextMinStringID = clsRcFile.UNDEFINED_STRING_ID Then
                     ' An unset file starts 4096 above the previous file's start. For example, 128
                     ' gives 4224, already a multiple of 16, so the previous file ends at 4223.
                     NextMinStringID = CurrentMaxStringID + 4096
@@ -215,7 +215,7 @@ Friend Class clsRcUtil
         If Proj.Kind.ToUpper = "{8BC9CEB8-8B4A-11D0-8D11-00A0C91BC942}" AndAlso _
                 String.Compare(Proj.Name, ProjectName, True) = 0 Then
             FoundProj = Proj
-        ElseIf Proj.Kind.ToUpper = "{66A26720-8FB5-11D2-AA7E-00C04F688DDE}" Then
+        ElseIf Proj.Kind.ToUpper = EnvDTE80.ProjectKinds.vsProjectKindSolutionFolder Then
             'Is probably Folder so search folders in this project
             FoundProj = FindSatelliteDllProjectInFolder(Proj, ProjectName)
         End If

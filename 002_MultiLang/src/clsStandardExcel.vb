@@ -91,7 +91,7 @@ Friend Class clsStandardExcel
         LastRowCount = LastRow(Sheet)
 
         'Language columns start at column 5 (E)
-        For ExlCol = 5 To LastColumnCount
+        For ExlCol = enumWorksheetColumns.wcFirstLanguage To LastColumnCount
 
             IetfTag = Sheet.Cells(1, ExlCol).Text
 
@@ -124,7 +124,7 @@ Friend Class clsStandardExcel
             ' reject the sheet.
             For ExlRow = 2 To LastRowCount
 
-                StrIdText = Sheet.Cells(ExlRow, 3).Text
+                StrIdText = Sheet.Cells(ExlRow, enumWorksheetColumns.wcStringId).Text
 
                 If StrIdText.Trim.Length > 0 Then
 
@@ -163,7 +163,7 @@ Friend Class clsStandardExcel
         LastColumnCount = LastColumn(Sheet)
 
         'Language columns start at column 5 (E)
-        For ExlCol = 5 To LastColumnCount
+        For ExlCol = enumWorksheetColumns.wcFirstLanguage To LastColumnCount
 
             IetfTag = Sheet.Cells(1, ExlCol).Text
 
@@ -447,7 +447,7 @@ Friend Class clsStandardExcel
 
                                     For Each ImportLang In mImportLangs
 
-                                        SearchText = CType(Sheet.Cells(ExcelRow, ImportLang.ExcelColumn), Object).Text
+                                        SearchText = Sheet.Cells(ExcelRow, ImportLang.ExcelColumn).Text
 
                                         'Some import tools seem to leave off
                                         'the final empty line from the spreadsheet and we
@@ -491,7 +491,7 @@ Friend Class clsStandardExcel
                                         FirstExcelColumn = .ExcelColumn
                                     End With
 
-                                    FirstText = CType(Sheet.Cells(ExcelRow, FirstExcelColumn), Object).Text
+                                    FirstText = Sheet.Cells(ExcelRow, FirstExcelColumn).Text
 
                                     ' Option B. Look across the whole store for any ID whose
                                     ' first-language text equals this row's, then check all
@@ -507,7 +507,7 @@ Friend Class clsStandardExcel
 
                                             For Each ImportLang In mImportLangs
 
-                                                SearchText = CType(Sheet.Cells(ExcelRow, ImportLang.ExcelColumn), Object).Text
+                                                SearchText = Sheet.Cells(ExcelRow, ImportLang.ExcelColumn).Text
 
                                                 If SearchText.Length = 0 Then
                                                     If PreTransls.ContainsKey(ImportLang.IetfTag) Then
@@ -1212,7 +1212,7 @@ Friend Class clsStandardExcel
         ' Selected languages take consecutive columns from E in project order. Example: three
         ' selected languages go to E, F and G. Import finds them again by the tag written in row
         ' 1, not by position.
-        ExlCol = 5
+        ExlCol = enumWorksheetColumns.wcFirstLanguage
         For Each Language In MLProject.Languages
             If Language.Selected Then
                 Log("Language {0},{1},{2} Excel Column {3}", Language.VisibleName, Language.CultureInfo.LCID, Language.IetfTag, ExlCol)
@@ -1251,7 +1251,7 @@ Friend Class clsStandardExcel
 
         Dim ExlR As Object = Nothing              'Range object
 
-        Dim pwch As IStringID
+        Dim StringIdObject As IStringID
         Dim ExlCol As Integer              'Current column in worksheet
         Dim Location As String           'Code reference
         Dim Language As MyCultureInfo        'Language code
@@ -1293,10 +1293,10 @@ Friend Class clsStandardExcel
                     End If
 
                     Log("Property {0} at line number {1}", Node.FullName, Line)
-                    pwch = MLProject.TranslationStore.GetStringID(Node.StringId)
+                    StringIdObject = MLProject.TranslationStore.GetStringID(Node.StringId)
                     With ExlSheet
                         .Cells(Line, enumWorksheetColumns.wcLocation) = Location
-                        If pwch IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = pwch.Comment
+                        If StringIdObject IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = StringIdObject.Comment
                         .Cells(Line, enumWorksheetColumns.wcStringId) = Node.StringId
                         ExlR = .Cells(Line, enumWorksheetColumns.wcLocation)
                     End With
@@ -1442,7 +1442,7 @@ Friend Class clsStandardExcel
 
         Dim ExlR As Object = Nothing              'Range object
 
-        Dim pwch As IStringID
+        Dim StringIdObject As IStringID
         Dim ExlCol As Integer              'Current column in worksheet
         Dim Location As String           'Code reference
         Dim Language As MyCultureInfo        'Language code
@@ -1471,7 +1471,7 @@ Friend Class clsStandardExcel
 
                 If Not OnlySelectedStatus OrElse mUntranslatedIds.Contains(Node.StringId) Then
 
-                    pwch = MLProject.TranslationStore.GetStringID(Node.StringId)
+                    StringIdObject = MLProject.TranslationStore.GetStringID(Node.StringId)
 
                     SourceInf = CType(Node.AssociatedObject, SourceNodeInfo)
 
@@ -1490,7 +1490,7 @@ Friend Class clsStandardExcel
 
                     With ExlSheet
                         .Cells(Line, enumWorksheetColumns.wcLocation) = Location
-                        If pwch IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = pwch.Comment
+                        If StringIdObject IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = StringIdObject.Comment
                         .Cells(Line, enumWorksheetColumns.wcStringId) = Node.StringId
                         ExlR = .Cells(Line, enumWorksheetColumns.wcLocation)
                     End With
@@ -1625,7 +1625,7 @@ Friend Class clsStandardExcel
 
         Dim ExlR As Object = Nothing              'Range object
 
-        Dim pwch As IStringID
+        Dim StringIdObject As IStringID
         Dim ExlCol As Integer              'Current column in worksheet
         Dim Language As MyCultureInfo        'Language code
         Dim Translation As ITranslation
@@ -1652,13 +1652,13 @@ Friend Class clsStandardExcel
                 If Not OnlySelectedStatus OrElse mUntranslatedIds.Contains(Node.StringId) Then
 
                     Log("Resource {0} at line number {1}", Node.FullName, Line)
-                    pwch = MLProject.TranslationStore.GetStringID(Node.StringId)
+                    StringIdObject = MLProject.TranslationStore.GetStringID(Node.StringId)
 
                     With ExlSheet
                         ' "Resource" is the keyword the import uses to send relinking to
                         ' UpdateStringIdForResource.
                         .Cells(Line, enumWorksheetColumns.wcLocation) = String.Format("{0}, Resource {1}", Node.ComponentName, Node.FullName)
-                        If pwch IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = pwch.Comment
+                        If StringIdObject IsNot Nothing Then .Cells(Line, enumWorksheetColumns.wcComment) = StringIdObject.Comment
                         .Cells(Line, enumWorksheetColumns.wcStringId) = Node.StringId
                         ExlR = .Cells(Line, enumWorksheetColumns.wcLocation)
                     End With
@@ -1830,8 +1830,8 @@ Friend Class clsStandardExcel
 
 
     ''' <summary>
-    ''' Column numbers shared by export and import. wcFirstLanguage must stay equal to the literal 5
-    ''' used in the header loops and in WriteColumnHeaders.
+    ''' Column numbers shared by export and import. The language columns start at wcFirstLanguage
+    ''' in the header loops and in WriteColumnHeaders.
     ''' </summary>
     Private Enum enumWorksheetColumns
 

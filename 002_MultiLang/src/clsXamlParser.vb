@@ -158,10 +158,10 @@ Friend Class clsXamlParser
     ''' some xmlns declaration already has that value. Returns True only when one is added.
     ''' </summary>
     Private Function AddMultiLangNamespaceInternal(ByVal MLProject As clsProject) As Boolean
-        Dim MnLa As Boolean = False
-        Dim rtnStr As String = MLProject.RootNamespace
-        If rtnStr IsNot Nothing Then
-            Dim Val = String.Format("clr-namespace:{0}.ml_resources", rtnStr)
+        Dim NamespaceAdded As Boolean = False
+        Dim strRootNamespace As String = MLProject.RootNamespace
+        If strRootNamespace IsNot Nothing Then
+            Dim Val = String.Format("clr-namespace:{0}.ml_resources", strRootNamespace)
 
             Dim FoundAtt = False
             For Each att As XAttribute In RootNode.Attributes()
@@ -175,10 +175,10 @@ Friend Class clsXamlParser
             If Not FoundAtt Then
                 ' The xmlns namespace makes the attribute a namespace declaration.
                 RootNode.SetAttributeValue(xd.Root.GetNamespaceOfPrefix("xmlns") + "ml", Val)
-                MnLa = True
+                NamespaceAdded = True
             End If
         End If
-        Return MnLa
+        Return NamespaceAdded
     End Function
 
     Public Sub RemoveMultiLangNamespace(ByVal foc As clsFormOrControl)
@@ -1231,15 +1231,15 @@ Friend Class clsXamlParser
                         End If
 
                         If PropertyName IsNot Nothing Then
-                            Dim lpt As String = Nothing
-                            Dim ib As Boolean = False
-                            FindStaticProperty2(PropertyName, lpt, ib)
-                            If ib Then
-                                Log("Static property {0} translated to text {1}", PropertyName, lpt)
+                            Dim StaticPropertyText As String = Nothing
+                            Dim PropertyFound As Boolean = False
+                            FindStaticProperty2(PropertyName, StaticPropertyText, PropertyFound)
+                            If PropertyFound Then
+                                Log("Static property {0} translated to text {1}", PropertyName, StaticPropertyText)
                                 Dim lXapth As String = XPathNode + "/@" + SimpleName
                                 ' The span length is that of the whole attribute text:
                                 ' Content="OK" gives 12.
-                                AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, lpt, lXapth,
+                                AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, StaticPropertyText, lXapth,
                                             StringId, NodeLineInfo, Attribute.ToString.Length, IsResource, False)
                             Else
                                 Log("Static property {0} not found", PropertyName)
@@ -1257,14 +1257,14 @@ Friend Class clsXamlParser
                             Log("Matched to binding Property={0}, Key={1}", path, keyText)
                             If Me.FileResourcesMap.ContainsKey(keyText) Then
                                 Dim propName = Me.FileResourcesMap.Item(keyText) & "." & path
-                                Dim ib As Boolean = False
-                                Dim lpt As String = Nothing
+                                Dim PropertyFound As Boolean = False
+                                Dim StaticPropertyText As String = Nothing
                                 Log("Looking for property={0}", propName)
-                                FindStaticProperty2(propName, lpt, ib)
-                                If ib Then
-                                    Log("property={0} translated to {1}", propName, lpt)
+                                FindStaticProperty2(propName, StaticPropertyText, PropertyFound)
+                                If PropertyFound Then
+                                    Log("property={0} translated to {1}", propName, StaticPropertyText)
                                     Dim lXapth As String = XPathNode + "/@" + SimpleName
-                                    AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, lpt,
+                                    AddTextNode(ComponentNode, TypeFullName, ControlName, UidName, SimpleName, StaticPropertyText,
                                                 lXapth, -1, NodeLineInfo, Attribute.ToString.Length, IsResource,
                                                 False)
                                 End If
@@ -1504,8 +1504,8 @@ Friend Class clsXamlParser
             ' If the translation store knows N, that id is adopted and recorded as selected.
             If (FoundStringID = -1) AndAlso (DetectedStringID <> -1) Then
 
-                Dim xxx = mFoc.MLProject.TranslationStore.GetStringID(DetectedStringID)
-                If xxx IsNot Nothing Then
+                Dim StoredStringID = mFoc.MLProject.TranslationStore.GetStringID(DetectedStringID)
+                If StoredStringID IsNot Nothing Then
                     FoundStringID = DetectedStringID
                     AlreadySelected = True
                     IsMl = False
@@ -1520,7 +1520,7 @@ Friend Class clsXamlParser
         Else
             prpNode.NodeType = enumNodeType.ntSimplePropertyDisabled
         End If
-        CType(prpNode, clsLanguageGridRow).IsHidden = IsMl
+        prpNode.IsHidden = IsMl
         prpNode.FullName = NewName
         CompilerName = NewName
         ' Resources have no generated field, so code reaches them through FindResourceByName.
@@ -1609,7 +1609,7 @@ Friend Class clsXamlParser
 
         ' When the item is open in this view, the editor buffer is replaced and saved, so the
         ' open window and the file keep the same text.
-        IsOpen = Pit.IsOpen("{7651A703-06E5-11D1-8EBD-00A0C90F26EA}")
+        IsOpen = Pit.IsOpen(EnvDTE.Constants.vsViewKindTextView)
         Enc = GetEncoding(Pit.FileNames(0))
         Dim xws As New XmlWriterSettings
         ' No XML declaration is written, and the output is re-indented.
@@ -1766,7 +1766,7 @@ Friend Class clsXamlParser
         Dim Matcher2 As Match
         Dim ParentXpath As String
         Dim AttName As String
-        Dim jsp As Object
+        Dim ColonIndex As Object
         Dim PrefixName As String
         Dim ChildNodeName As String
         Dim ContentString As String
@@ -1794,10 +1794,10 @@ Friend Class clsXamlParser
             AttName = xp.Substring(sp + 2)
             Log("Evaluating XPath {0}", ParentXpath)
             element = xd.XPathSelectElement(ParentXpath, xn)
-            jsp = AttName.IndexOf(":")
-            If jsp >= 0 Then
-                PrefixName = AttName.Substring(0, CInt(jsp))
-                ChildNodeName = AttName.Substring(CInt(jsp + 1))
+            ColonIndex = AttName.IndexOf(":")
+            If ColonIndex >= 0 Then
+                PrefixName = AttName.Substring(0, CInt(ColonIndex))
+                ChildNodeName = AttName.Substring(CInt(ColonIndex + 1))
                 ' A prefixed attribute name such as "x:Name" is resolved through the prefixes
                 ' declared on the root element.
                 attribute = element.Attribute(xd.Root.GetNamespaceOfPrefix(PrefixName) + ChildNodeName)
