@@ -417,54 +417,58 @@ Friend Class MyCultureInfo
 
     Private Sub StoreLanguageFont()
         Dim Tag As String = mCultureInfo.Name
-        Dim kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegLangFonts)
-        kk.SetValue(Tag, mFont.Name)
-        Dim NSize As Integer = CInt(mFont.Size)
-        kk.SetValue(Tag & "size", NSize)
+        Using kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegLangFonts)
+            kk.SetValue(Tag, mFont.Name)
+            Dim NSize As Integer = CInt(mFont.Size)
+            kk.SetValue(Tag & "size", NSize)
+        End Using
     End Sub
 
     Private Sub GetStoredLanguageFont()
         Dim Tag As String = mCultureInfo.Name
         Dim LanguageId As Integer = mCultureInfo.LCID
         Dim LangIdString As String = CStr(LanguageId)
-        Dim kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegLangFonts)
-        Dim fn As String = CStr(kk.GetValue(Tag))
-        If fn Is Nothing AndAlso LanguageId <> &H1000 Then
-            fn = CStr(kk.GetValue(LangIdString))
-        End If
-        If Not fn Is Nothing Then
-            Dim fsize As Integer = 8
-            Dim vn As Object = kk.GetValue(Tag & "size")
-            If vn Is Nothing AndAlso LanguageId <> &H1000 Then
-                vn = kk.GetValue(LangIdString & "size")
+        Using kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegLangFonts)
+            Dim fn As String = CStr(kk.GetValue(Tag))
+            If fn Is Nothing AndAlso LanguageId <> &H1000 Then
+                fn = CStr(kk.GetValue(LangIdString))
             End If
-            If IsNumeric(vn) Then
-                Try
-                    fsize = CInt(vn)
-                Catch ex As Exception
+            If Not fn Is Nothing Then
+                Dim fsize As Integer = 8
+                Dim vn As Object = kk.GetValue(Tag & "size")
+                If vn Is Nothing AndAlso LanguageId <> &H1000 Then
+                    vn = kk.GetValue(LangIdString & "size")
+                End If
+                If IsNumeric(vn) Then
+                    Try
+                        fsize = CInt(vn)
+                    Catch ex As Exception
 
-                End Try
+                    End Try
+                End If
+                mFont = New Font(fn, fsize)
             End If
-            mFont = New Font(fn, fsize)
-        End If
+        End Using
     End Sub
 
     Private Function IsLanguageColumnHidden(ByVal IetfTag As String) As Boolean
         If AddInSettings Is Nothing Then
             Return False
         End If
-        Dim kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(AddInSettings.RegKeySettings & "\HiddenLanguageColumns")
-        Return CBool(kk.GetValue(IetfTag, 0))
+        Using kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(AddInSettings.RegKeySettings & "\HiddenLanguageColumns")
+            Return CBool(kk.GetValue(IetfTag, 0))
+        End Using
     End Function
 
     Private Sub HideLanguageColumn(ByVal IetfTag As String, ByVal HideColumn As Boolean)
         If AddInSettings IsNot Nothing Then
-            Dim kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(AddInSettings.RegKeySettings & "\HiddenLanguageColumns")
-            If HideColumn Then
-                kk.SetValue(IetfTag, 1, Microsoft.Win32.RegistryValueKind.DWord)
-            Else
-                kk.DeleteValue(IetfTag, False)
-            End If
+            Using kk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(AddInSettings.RegKeySettings & "\HiddenLanguageColumns")
+                If HideColumn Then
+                    kk.SetValue(IetfTag, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                Else
+                    kk.DeleteValue(IetfTag, False)
+                End If
+            End Using
         End If
     End Sub
 
@@ -596,6 +600,7 @@ Friend Class MyCultureInfoCollection
         Log("Initialising languages collection from project database")
         For Each lang As ILanguage In Store.ProjectLanguages
             Dim mci As MyCultureInfo = AddIetfTag(lang.IetfTag)
+            If mci Is Nothing Then Continue For
             Dim LangId As Integer = lang.LCID
             mci.AddSpecificAndNeutralToGDB()
             mci.InitMicrosoftTranslatorSupport()
