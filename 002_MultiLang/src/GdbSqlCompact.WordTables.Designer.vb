@@ -12,10 +12,11 @@ Partial Public Class GdbSqlCompact
 
 
         Public Sub SaveSelected() Implements IGdbLanguages.SaveSelected
-            Dim k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
-            For Each oRow As LanguagesRow In Me.Rows
-                k.SetValue(oRow.IetfLanguageTag, IIf(oRow.Selected, 1, 0))
-            Next
+            Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
+                For Each oRow As LanguagesRow In Me.Rows
+                    k.SetValue(oRow.IetfLanguageTag, IIf(oRow.Selected, 1, 0))
+                Next
+            End Using
         End Sub
 
 
