@@ -84,13 +84,14 @@ Partial Public Class GdbSqlCompact
             ' This selects texts that are the only row for their StringID and LanguageID pair but
             ' are not preferred. For example, one text for string 5 in language 7 with
             ' PreferredTranslation 0 becomes 1. Pairs with two or more rows are left alone.
-            Dim rd = cmd.ExecuteReader
-            While rd.Read
-                ' Each update runs on the same connection while the reader is still open.
-                Dim cmdu As New SqlServerCe.SqlCeCommand("UPDATE GeneralTexts SET PreferredTranslation=1 WHERE TextID = @TextID", mConnection)
-                cmdu.Parameters.AddWithValue("@TextID", rd("TextID"))
-                cmdu.ExecuteNonQuery()
-            End While
+            Using rd = cmd.ExecuteReader
+                While rd.Read
+                    ' Each update runs on the same connection while the reader is still open.
+                    Dim cmdu As New SqlServerCe.SqlCeCommand("UPDATE GeneralTexts SET PreferredTranslation=1 WHERE TextID = @TextID", mConnection)
+                    cmdu.Parameters.AddWithValue("@TextID", rd("TextID"))
+                    cmdu.ExecuteNonQuery()
+                End While
+            End Using
 
         Catch ex As Exception
             Log("Error in GlobalDatabaseDoctor")
@@ -351,11 +352,13 @@ Partial Public Class GdbSqlCompact
     Private Function IGlobalDatabase_GetUsedStringIDs() As List(Of Integer) Implements IGlobalDatabase.GetUsedStringIDs
         Dim ids As New List(Of Integer)
         ' The IDs come back ascending, each StringID once.
-        Dim cmd As New SqlServerCe.SqlCeCommand("SELECT DISTINCT StringID FROM GeneralTexts ORDER BY StringID", mConnection)
-        Dim rd As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
-        While rd.Read
-            ids.Add(CInt(rd("StringId")))
-        End While
+        Using cmd As New SqlServerCe.SqlCeCommand("SELECT DISTINCT StringID FROM GeneralTexts ORDER BY StringID", mConnection)
+            Using rd As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
+                While rd.Read
+                    ids.Add(CInt(rd("StringId")))
+                End While
+            End Using
+        End Using
         Return ids
     End Function
 
@@ -533,9 +536,9 @@ Partial Public Class GdbSqlCompact
                 isNewTextID = True
             Else
                 gtr = t.Rows(0)
-                ' Only the text without the accelerator is compared. "&Open" and "O&pen" both give
-                ' "Open", so nothing is saved and the stored position stays.
-                If gtr.LanguageText = RawText Then
+                ' The text without the accelerator and the accelerator position are compared.
+                ' "&Open" and "O&pen" both give "Open", but their positions differ, so the text is saved.
+                If gtr.LanguageText = RawText AndAlso If(gtr.IsAcceleratorPositionNull, -1, gtr.AcceleratorPosition) = newAccPos Then
                     isChanged = False
                 Else
                     gtr.LanguageText = RawText
@@ -574,6 +577,7 @@ Partial Public Class GdbSqlCompact
     ''' </summary>
     Friend Sub AddWordIndex(ByVal LanguageText As String, ByVal GdbNeutralId As Integer, ByVal ci As Globalization.CultureInfo, ByVal TextID As Integer)
         Dim WordID As Integer
+        Dim MappedWordIDs As New List(Of Integer)
         Dim Cmd As SqlServerCe.SqlCeCommand
 
         ' remove old map entries (important in case of update)
@@ -614,7 +618,8 @@ Partial Public Class GdbSqlCompact
                     End If
                     ' now enter the word list in the map
                     ' add the given text to the map
-                    If WordID <> -1 Then
+                    If WordID <> -1 AndAlso Not MappedWordIDs.Contains(WordID) Then
+                        MappedWordIDs.Add(WordID)
                         mAdapterWordMap.AddMapEntry(WordID, TextID)
                     End If
 
