@@ -595,13 +595,14 @@ Partial Public Class GdbSqlCompact
         Public Sub RestoreSelected()
             ' CreateSubKey opens the key and creates it when it does not exist. The loop below
             ' therefore always has a key to read.
-            Dim regGdb As RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
-            For Each langRow As LanguagesRow In Me.Rows
-                ' A language whose tag has no stored value falls back to 0, and CBool(0) is False,
-                ' so that language ends up unselected. Each row is looked up by its
-                ' IetfLanguageTag, so renaming a tag loses its saved selection.
-                langRow.Selected = CBool(regGdb.GetValue(langRow.IetfLanguageTag, 0))
-            Next
+            Using regGdb As RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
+                For Each langRow As LanguagesRow In Me.Rows
+                    ' A language whose tag has no stored value falls back to 0, and CBool(0) is False,
+                    ' so that language ends up unselected. Each row is looked up by its
+                    ' IetfLanguageTag, so renaming a tag loses its saved selection.
+                    langRow.Selected = CBool(regGdb.GetValue(langRow.IetfLanguageTag, 0))
+                Next
+            End Using
         End Sub
 
     End Class
