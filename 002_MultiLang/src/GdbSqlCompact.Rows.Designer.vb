@@ -312,9 +312,10 @@ Partial Public Class GdbSqlCompact
         Public Sub DeleteMe() Implements IGdbGeneralTextsRow.DeleteMe
             
             Dim Connection1 As System.Data.SqlServerCe.SqlCeConnection = CType(gdb,GdbSqlCompact).mConnection
-            Dim delcmd As System.Data.SqlServerCe.SqlCeCommand = New System.Data.SqlServerCe.SqlCeCommand("DELETE FROM WordMap WHERE TextID = @TextID", Connection1)
-            delcmd.Parameters.AddWithValue("@TextID", Me.TextID)
-            delcmd.ExecuteNonQuery()
+            Using delcmd As System.Data.SqlServerCe.SqlCeCommand = New System.Data.SqlServerCe.SqlCeCommand("DELETE FROM WordMap WHERE TextID = @TextID", Connection1)
+                delcmd.Parameters.AddWithValue("@TextID", Me.TextID)
+                delcmd.ExecuteNonQuery()
+            End Using
             
             Delete()
         End Sub
