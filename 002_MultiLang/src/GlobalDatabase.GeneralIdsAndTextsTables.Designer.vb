@@ -10,17 +10,19 @@ Partial Public Class GlobalDatabase
         Implements IGdbLanguages
 
         Public Sub RestoreSelected()
-            Dim Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
-            For Each lr As LanguagesRow In Rows
-                lr.Selected = CBool(Key.GetValue(lr.IetfLanguageTag, 0))
-            Next
+            Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
+                For Each lr As LanguagesRow In Rows
+                    lr.Selected = CBool(Key.GetValue(lr.IetfLanguageTag, 0))
+                Next
+            End Using
         End Sub
 
         Public Sub SaveSelected()
-            Dim Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
-            For Each lr As LanguagesRow In Rows
-                Key.SetValue(lr.IetfLanguageTag, IIf(lr.Selected, 1, 0))
-            Next
+            Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RegKeyGdb)
+                For Each lr As LanguagesRow In Rows
+                    Key.SetValue(lr.IetfLanguageTag, IIf(lr.Selected, 1, 0))
+                Next
+            End Using
         End Sub
 
         Public Function FindByIetfTag(ByVal IetfTag As String) As LanguagesRow
