@@ -647,9 +647,10 @@ Partial Public Class GlobalDatabase
         Public Sub DeleteMe()
             Dim Con As System.Data.OleDb.OleDbConnection = CType(gdb, GlobalDatabase).mConnection
             
-            Dim cmd As New System.Data.OleDb.OleDbCommand("DELETE FROM WordMap WHERE TextID = ?", Con)
-            cmd.Parameters.AddWithValue("@TextID", Me.TextID)
-            cmd.ExecuteNonQuery()
+            Using cmd As New System.Data.OleDb.OleDbCommand("DELETE FROM WordMap WHERE TextID = ?", Con)
+                cmd.Parameters.AddWithValue("@TextID", Me.TextID)
+                cmd.ExecuteNonQuery()
+            End Using
             
             Me.Delete()
         End Sub
