@@ -260,7 +260,7 @@ Friend Class ResxTranslationStore
 
     Private ReadOnly Property ProjectTranslations As ICollection(Of ITranslation) Implements ITranslationStore.ProjectTranslations
         Get
-            Return mProjectTranslations_0
+            Return mProjectTranslations.Values
         End Get
     End Property
 

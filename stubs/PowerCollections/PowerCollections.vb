@@ -108,6 +108,13 @@ Namespace Wintellect.PowerCollections
             End Get
         End Property
 
+        ''' <summary>The values of all keys, key by key, as a copy.</summary>
+        Public ReadOnly Property Values As ICollection(Of TValue)
+            Get
+                Return mMap.Values.SelectMany(Function(list) list).ToList()
+            End Get
+        End Property
+
         ''' <summary>The values of key, empty when the key is absent. The view stays live.</summary>
         Default Public ReadOnly Property Item(key As TKey) As ICollection(Of TValue)
             Get
