@@ -441,6 +441,10 @@ Friend Class SubStringInfo
         Dim epEnd As EditPoint = tdp.CreateEditPoint()
         epEnd.MoveToLineAndOffset(mOuterEndLine, mOuterEndChar)
         ViewWrapper.ReplaceText(epStart, epEnd, sNew)
+        mOuterPosLine = epStart.Line
+        mOuterPosChar = epStart.LineCharOffset
+        mOuterEndLine = epEnd.Line
+        mOuterEndChar = epEnd.LineCharOffset
         ' The attribute position is used after the string was replaced and is not adjusted for it,
         ' so it must be unaffected by that replacement.
         epStart.MoveToLineAndOffset(mAttribPosLine, mAttribPosChar)
@@ -451,14 +455,15 @@ Friend Class SubStringInfo
         If NewStringID = -1 Then
             If bAsExpectedIs Then
                 ViewWrapper.Delete(epStart, 3)
+                ShiftRightOnLine(mAttribPosLine, -3)
             End If
         Else
             If bAsExpectedIs = False Then
                 ViewWrapper.Insert(epStart, "ml_")
+                ShiftRightOnLine(mAttribPosLine, 3)
             End If
         End If
-        ' Only the outer text is refreshed here. The outer positions keep the values they had
-        ' before this edit.
+        ' The outer positions were refreshed above; the outer text is refreshed here.
         mOuterText = sNew
     End Sub
 
