@@ -71,7 +71,12 @@ Friend Class TransparentPicture
             Throw New ApplicationException("Failed to load embedded resource " & sResourceFullName & _
                 ". Ensure you have changed in the Properties window the Build Action for the bitmap file from Content to Embedded Resource.")
         End If
-        TransparentPicDisp = GetTransparentIPictureDispFromImage(ImageFromResFile)
+        Try
+            TransparentPicDisp = GetTransparentIPictureDispFromImage(ImageFromResFile)
+        Finally
+            ImageFromResFile.Dispose()
+            ResStream.Dispose()
+        End Try
 
         Return TransparentPicDisp
     End Function
