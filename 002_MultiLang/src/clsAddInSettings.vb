@@ -1140,6 +1140,7 @@ Class clsAddInSettings
       ' persists even if SaveToRegistry is never called.
       Dim Key As RegistryKey = Registry.CurrentUser.CreateSubKey(mRegKeySettings)
       Key.SetValue("FlatPropertiesList", IIf(mFlatPropertiesList, 1, 0))
+      Key.Close()
     End Set
   End Property
 
@@ -1154,6 +1155,7 @@ Class clsAddInSettings
       ' This is also written immediately, as DWORD 1 or 0, in the same way as FlatPropertiesList.
       Dim Key As RegistryKey = Registry.CurrentUser.CreateSubKey(mRegKeySettings)
       Key.SetValue("ShowHiddenProperties", IIf(mShowHiddenProperties, 1, 0))
+      Key.Close()
     End Set
   End Property
 
@@ -1686,6 +1688,9 @@ Class clsAddInSettings
       ' The field is written as it stands. If the getter has never run, this can be an empty
       ' string.
       Key.SetValue("ExcelRecentDirectory", mExcelRecentDirectory)
+      Key.Close()
+      KeyCommon.Close()
+      KeyBoulevard.Close()
 
     Catch ex As Exception
       ' The error is shown and swallowed. Values written before the failing call stay in the
@@ -1775,7 +1780,7 @@ Class clsAddInSettings
       mExportWithResourceFallback = CBool(Key.GetValue("ExportWithResourceFallback", False))
       mImportSetStatusOfAllTexts = CBool(Key.GetValue("ImportSetStatusOfAllTexts", False))
       mWrapText = CBool(Key.GetValue("WrapText", True))
-      mShowEscapeSequences = CInt(Key.GetValue("ShowEscapeSequences", True))
+      mShowEscapeSequences = CInt(Key.GetValue("ShowEscapeSequences", DisplayEscapeSequences.EscapeSequences))
       mTranslationStatusColours = CBool(Key.GetValue("TranslationStatusColours", True))
       mTranslationStatusTooltips = CBool(Key.GetValue("TranslationStatusTooltips", False))
       mShowSelectedLine = CBool(Key.GetValue("ShowSelectedLine", True))
@@ -1882,6 +1887,9 @@ Class clsAddInSettings
       ' An empty value is kept as it is. The ExcelRecentDirectory getter replaces it with the
       ' user's documents folder when it is first read.
       mExcelRecentDirectory = Key.GetValue("ExcelRecentDirectory", "")
+      Key.Close()
+      KeyCommon.Close()
+      KeyBoulevard.Close()
 
 
     Catch ex As Exception
