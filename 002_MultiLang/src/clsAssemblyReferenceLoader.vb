@@ -87,13 +87,13 @@ Public Class clsAssemblyReferenceLoader
 
             Dim TargetPath As String = Nothing
             Try
-                ' Example: FullPath "C:\Proj\", OutputPath "bin\Debug\", AssemblyName "App" give
-                ' "C:\Proj\bin\Debug\App.dll". Only a .dll name is built, so an .exe output ends
-                ' in the Catch.
+                ' Example: FullPath "C:\Proj\", OutputPath "bin\Debug\", OutputFileName "App.dll" give
+                ' "C:\Proj\bin\Debug\App.dll". The output file name carries its own extension, so
+                ' an .exe output is found as well.
                 Dim outputPath As String = CStr(Prj.ConfigurationManager.ActiveConfiguration.Properties.Item("OutputPath").Value)
                 Dim fullPath As String = Path.Combine(CStr(Prj.Properties.Item("FullPath").Value), outputPath)
                 Dim assemblyName As String = Prj.Properties.Item("AssemblyName").Value.ToString()
-                TargetPath = Path.Combine(fullPath, assemblyName & ".dll")
+                TargetPath = Path.Combine(fullPath, Prj.Properties.Item("OutputFileName").Value.ToString())
 
                 mProjectAssembly = LoadAssembly(TargetPath)
             Catch
