@@ -18,15 +18,15 @@ Friend Class clsDesignerWindowInfo
         If Not WasOpen AndAlso Not Wnd Is Nothing Then
             Try
                 Log("Closing designer window {0}", Doc.Name)
-                ' Both branches save on close. SaveOnClose only decides whether the window is
+                ' SaveOnClose decides whether changes are saved on close; when saving, the window is
                 ' activated first.
                 If SaveOnClose Then
                     Wnd.Activate()
                     Doc.Close(vsSaveChanges.vsSaveChangesYes)
                     Wnd.Close(vsSaveChanges.vsSaveChangesYes)
                 Else
-                    Doc.Close(vsSaveChanges.vsSaveChangesYes)
-                    Wnd.Close(vsSaveChanges.vsSaveChangesYes)
+                    Doc.Close(vsSaveChanges.vsSaveChangesNo)
+                    Wnd.Close(vsSaveChanges.vsSaveChangesNo)
                 End If
             Catch ex As Exception
             End Try
