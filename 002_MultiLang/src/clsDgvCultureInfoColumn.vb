@@ -13,6 +13,7 @@ Public Class clsDgvCultureInfoColumn
 
     Public Overrides Function Clone() As Object
         Dim c As clsDgvCultureInfoColumn = MyBase.Clone
+        c.DefaultLanguage = mDefaultLanguage
         Return c
     End Function
 
