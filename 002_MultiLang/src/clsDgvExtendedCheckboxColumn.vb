@@ -105,6 +105,9 @@ Public Class clsDgvExtendedCheckboxColumn
 
         col.mImageUnchecked = mImageUnchecked
         col.mImageChecked = mImageChecked
+        col.mImageFalse = mImageFalse
+        col.mImageTrue = mImageTrue
+        col.mRaiseClickEvent = mRaiseClickEvent
 
         Return col
     End Function
