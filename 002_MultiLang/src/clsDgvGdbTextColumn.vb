@@ -19,6 +19,13 @@ Public Class clsDgvGdbTextColumn
     Private mRow As IGdbLanguagesRow
 
     '--------------------------------------------------------------------------
+    ' New (parameterless, used by the base Clone to create the copy)
+    '--------------------------------------------------------------------------
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    '--------------------------------------------------------------------------
     ' New
     '--------------------------------------------------------------------------
     Friend Sub New(ByVal Row As IGdbLanguagesRow)
