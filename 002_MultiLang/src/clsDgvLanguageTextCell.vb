@@ -77,9 +77,9 @@ Public Class clsDgvLanguageTextCell
         Else
             ' The language is missing, so the whole cell is hatched and only the border is drawn.
             ' No text, selection color or value appears.
-            Dim brush As New HatchBrush(HatchStyle.ForwardDiagonal, SystemColors.ControlDark, Color.White)
-
-            graphics.FillRectangle(brush, cellBounds)
+            Using brush As New HatchBrush(HatchStyle.ForwardDiagonal, SystemColors.ControlDark, Color.White)
+                graphics.FillRectangle(brush, cellBounds)
+            End Using
             MyBase.PaintBorder(graphics, clipBounds, cellBounds, cellStyle, advancedBorderStyle)
         End If
 
