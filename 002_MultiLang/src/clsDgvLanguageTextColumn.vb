@@ -72,6 +72,7 @@ Public Class clsDgvLanguageTextColumn
         ' MyBase.Clone copies only base column state, so fields of this class must be copied here
         ' by hand.
         dgvCol.mLanguageIetfTag = mLanguageIetfTag
+        dgvCol.mLanguageName = mLanguageName
         dgvCol.mFont = mFont
 
         Return dgvCol
