@@ -521,15 +521,14 @@ Friend Class clsFormsAndControls
                 Case EnvDTE.Constants.vsProjectItemKindPhysicalFolder
                     ' A folder named after a culture passes that culture to its children. Any
                     ' other folder passes on the culture it inherited.
-                    Dim Culture As System.Globalization.CultureInfo = Nothing
+                    Dim Culture As System.Globalization.CultureInfo = CultureForResources
                     Try
                         ' Ignore any error, because there might really be a folder with a name other than a culture code.
                         Culture = New System.Globalization.CultureInfo(Pit.Name)
-                        CultureForResources = Culture
                     Catch ex As Exception
                     End Try
                     If Pit.ProjectItems IsNot Nothing Then
-                        AddChildren(Pit.ProjectItems, CultureForResources)
+                        AddChildren(Pit.ProjectItems, Culture)
                     End If
                 Case Else
                     ' Recurse
