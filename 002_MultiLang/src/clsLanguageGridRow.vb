@@ -327,10 +327,10 @@ Friend Class clsLanguageGridRow
         If IsTranslatable(mNodeType) Then
             If IsHidden Then
                 s.AppendLine(ml_string(1649, "Click on moon symbol to unhide the text (Shift+Space)"))
-                s.AppendLine(ml_string(1653, "Use the context menu to ignore the whole file (Ctrl+Shift+Space)"))
+                s.AppendLine(If(ProjectIgnoresModule, ml_string(1652, "Use the context menu to stop ignoring this file (Ctrl+Shift+Space)"), ml_string(1653, "Use the context menu to ignore the whole file (Ctrl+Shift+Space)")))
             ElseIf IsNotEnabled(mNodeType) Then
                 s.AppendLine(ml_string(1651, "Click on sun symbol to hide the text (Shift+Space)"))
-                s.AppendLine(ml_string(1653, "Use the context menu to ignore the whole file (Ctrl+Shift+Space)"))
+                s.AppendLine(If(ProjectIgnoresModule, ml_string(1652, "Use the context menu to stop ignoring this file (Ctrl+Shift+Space)"), ml_string(1653, "Use the context menu to ignore the whole file (Ctrl+Shift+Space)")))
             End If
         End If
         ' Cell 0 gets an empty tooltip when the row is enabled and shown, or not translatable.
