@@ -347,7 +347,7 @@ Public Class clsMetaData
         End If
 
         ' The path is FullPath + OutputPath + AssemblyName + ".dll". With "bin\Debug\" and "App"
-        ' it ends in "bin\Debug\App.dll". The extension is always ".dll".
+        ' it ends in "bin\Debug\App.dll". When no ".dll" exists there, ".exe" is used instead.
         Dim ProjectOutputAssembly As String = Nothing
 
         ' Any failure here, such as a missing property or file, leaves mProjectScope Nothing.
@@ -358,6 +358,9 @@ Public Class clsMetaData
             Dim Path1 As String = System.IO.Path.Combine(CType(Prj.Properties.Item("FullPath").Value, String), OutputPath)
             Dim Assemblyname1 = Prj.Properties.Item("AssemblyName").Value.ToString()
             ProjectOutputAssembly = System.IO.Path.Combine(Path1, Assemblyname1 & ".dll")
+            If Not System.IO.File.Exists(ProjectOutputAssembly) Then
+                ProjectOutputAssembly = System.IO.Path.Combine(Path1, Assemblyname1 & ".exe")
+            End If
             mProjectScope = mMetaDataUtil.OpenScope(ProjectOutputAssembly)
         Catch ex As Exception
             Log($"XAML: Failed to read meta data from file {ProjectOutputAssembly}")
