@@ -49,12 +49,21 @@ Partial Friend Class clsRcFile
                 fr = Nothing
             End Try
 
-            Try
-                fw = New StreamWriter(mFullPath, False, Encoding.Unicode)
-            Catch e As Exception
-                Log("Failed to open output file {0}", mFullPath)
+            If fr Is Nothing Then
                 fw = Nothing
-            End Try
+                Try
+                    File.Move(NewPath, mFullPath)
+                Catch e As Exception
+                    Log("Failed to restore file {0}", mFullPath)
+                End Try
+            Else
+                Try
+                    fw = New StreamWriter(mFullPath, False, Encoding.Unicode)
+                Catch e As Exception
+                    Log("Failed to open output file {0}", mFullPath)
+                    fw = Nothing
+                End Try
+            End If
 
             If fr IsNot Nothing AndAlso fw IsNot Nothing Then
                 Dim DialogOpening As String = Nothing
@@ -688,7 +697,7 @@ Partial Friend Class clsRcFile
             .SimpleName = ItemID
             .ArrayIndexOrCount = -1
             .ResourceName = ItemID
-            .ProgID = ControlType
+            .ProgID = ProgID
         End With
 
         ' IDC_STATIC items never get a property or a replaced caption, so their rows are always
