@@ -145,6 +145,7 @@ Partial Friend Class clsRcFile
         mResourceHSymbols = New SortedDictionary(Of String, Integer)
         mFileContainingNext = ""
 
+        Try
         If Not ins Is Nothing Then
 
             Dim line As String
@@ -440,11 +441,13 @@ Partial Friend Class clsRcFile
             Loop While Not line Is Nothing
         End If
 
+        Finally
         If Not ins Is Nothing Then
             ins.Close()
             ins.Dispose()
             ins = Nothing
         End If
+        End Try
 
     End Sub
 
@@ -579,6 +582,7 @@ Partial Friend Class clsRcFile
                 End Try
             End If
 
+            Try
             If [Continue] Then
 
                 Do
@@ -655,11 +659,13 @@ Partial Friend Class clsRcFile
                 InsertDialogResource(DialogLineBuffer.ToString())
             End If
 
+            Finally
             If Not sr Is Nothing Then
                 sr.Close()
                 sr.Dispose()
                 sr = Nothing
             End If
+            End Try
 
             ' The header is saved even when the INI file could not be opened.
             ResH.Save()
