@@ -150,8 +150,8 @@ Public Class clsResH
             sw.Close()
             sw.Dispose()
             sw = Nothing
+            mDirty = False
         End If
-        mDirty = False
     End Sub
 
     ''' <summary>
