@@ -808,7 +808,7 @@ Friend Class clsResXUtil
                                                 'version of the add-in will handle some string resources
                                                 'previously already present in the resource file.
                                                 '
-                                                Dim val As Object = dataNode.GetValue(CType(Nothing, ITypeResolutionService))
+                                                Dim val As Object = dataNode.GetValue(mMlProject.TypeResolver)
                                                 Dim vals As String = TryCast(val, String)
 
                                                 If Not vals Is Nothing Then
