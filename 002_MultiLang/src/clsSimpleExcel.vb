@@ -263,8 +263,6 @@ Friend Class clsSimpleExcel
         Dim UsedRange As Object
 
         Try
-            LangAdded = True
-
             ' Bulk mode stays on for the whole import and is switched off in the Finally, even on
             ' early exit or error.
             MLProject.TranslationStore.BulkUpdate = True
