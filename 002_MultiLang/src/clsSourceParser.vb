@@ -678,8 +678,8 @@ Friend Class clsSourceParser
                     AliasedNS = CodeBuf.ExtractAlphaNumericDotToken()
                     CodeBuf.SkipWhiteSpace()
                     ' An alias counts only if its target, or a namespace under it, holds
-                    ' resources. Dictionary.Add throws if the alias is already in the map, e.g. a
-                    ' second pass over a reused map.
+                    ' resources. An alias already in the map, e.g. from a second pass over a
+                    ' reused map, is overwritten.
                     If CodeBuf.CheckNextChar("="c) Then
                         'We have cases of type A=B;
                         '   - either A is a namespace on project level
@@ -689,7 +689,7 @@ Friend Class clsSourceParser
                         AliasPrefix = AliasID + "."
                         For Each i As String In mNamespaceResMap.Keys
                             If i = AliasID OrElse i.StartsWith(AliasPrefix) Then
-                                mAliasMap.Add(AliasedNS, AliasID)
+                                mAliasMap(AliasedNS) = AliasID
                                 Exit For
                             End If
                         Next i
@@ -920,7 +920,7 @@ Friend Class clsSourceParser
                         AliasPrefix = AliasID + "."
                         For Each i As String In mNamespaceResMap.Keys
                             If i = AliasID OrElse i.StartsWith(AliasPrefix) Then
-                                mAliasMap.Add(AliasedNS, AliasID)
+                                mAliasMap(AliasedNS) = AliasID
                                 Exit For
                             End If
                         Next i
@@ -1139,9 +1139,9 @@ Friend Class clsSourceParser
                             Dim StrPos2 As Integer = CodeBuf.LineOffset
                             CodeBuf.SkipToBufferOffset(Offset + Match.Length)
                             ' ml_j1_string marks a single-quoted literal and ml_j2_string a
-                            ' double-quoted one. The comparison is case-sensitive, although the
-                            ' regex is not.
-                            Dim QuoteChar As Char = IIf(strSpecificFunc = "ml_j1_string", "'"c, """"c)
+                            ' double-quoted one. The comparison ignores case, as the regex
+                            ' does.
+                            Dim QuoteChar As Char = IIf(String.Equals(strSpecificFunc, "ml_j1_string", StringComparison.OrdinalIgnoreCase), "'"c, """"c)
                             Dim strOuterText As String = CodeBuf.GetSubString(BufferOffset1)
                             Dim SubstrInfo As New SubStringInfo(strText, StrLine1, StrPos1, StrLine2, StrPos2, mParserLanguage, QuoteChar)
                             SubstrInfo.StringId = StringId
