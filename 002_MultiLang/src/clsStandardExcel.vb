@@ -246,10 +246,6 @@ Friend Class clsStandardExcel
             ' and this field refer to the same object, and the field is cleared in Finally.
             Me.mOrigIDsForProject = OrigIDsForProject
 
-            ' Set before the language loop, so it is True after any import that reaches this
-            ' point, whether or not a language was actually added.
-            LangAdded = True
-
             AddInSettings.ImportSetStatusOfAllTexts = UpdateStatusOfAllTexts
             AddInSettings.SaveToRegistry()
 
