@@ -321,10 +321,10 @@ Friend Class clsStructuredExcel
             dlg.ShowError(ex, "Unhandled error performing Excel Export")
 
         Finally
-            ' The data sheets are hidden only when the template has a welcome sheet. Very hidden
-            ' sheets cannot be unhidden from the Excel sheet tab menu, only through code, so the
-            ' saved file opens on the welcome page.
-            If Not WelcomeSheet Is Nothing Then
+            ' The data sheets are hidden only when the template has a welcome sheet and all three
+            ' data sheets. Very hidden sheets cannot be unhidden from the Excel sheet tab menu,
+            ' only through code, so the saved file opens on the welcome page.
+            If Not (WelcomeSheet Is Nothing OrElse ControlsSheet Is Nothing OrElse SourceSheet Is Nothing OrElse TextsSheet Is Nothing) Then
                 WelcomeSheet.Visible = XlSheetVisibility.xlSheetVisible
                 ControlsSheet.Visible = XlSheetVisibility.xlSheetVeryHidden
                 SourceSheet.Visible = XlSheetVisibility.xlSheetVeryHidden
