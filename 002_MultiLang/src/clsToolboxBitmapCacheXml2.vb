@@ -34,6 +34,7 @@ Friend Class clsToolboxBitmapCacheXml2
                     Dim ByteArray() As Byte = Row.Bitmap
                     Dim Stream As New MemoryStream()
                     Stream.Write(ByteArray, 0, ByteArray.Length)
+                    Stream.Position = 0
                     Dim Bmp As Bitmap = New Bitmap(Stream)
                     Cache.Add(Row.ProgID, Bmp)
 
@@ -111,7 +112,9 @@ Friend Class clsToolboxBitmapCacheXml2
                                 Grap.DrawImage(Bmp, 1, 0)
                                 Ret = New Bitmap(Bmp1716)
                                 Success = True
+                                Bmp.Dispose()
                             End If
+                            Stream.Dispose()
                         End If
                     Catch
                     End Try
