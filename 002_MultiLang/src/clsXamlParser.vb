@@ -404,7 +404,7 @@ Friend Class clsXamlParser
                 ' are taken from its navigator. The LoadXDocmuent and ProcessNamespaces calls
                 ' above are still needed to fill xn with the prefixes used in the stored
                 ' XPath.
-                Using sr As New IO.StreamReader(Pit.FileNames(0), System.Text.Encoding.GetEncoding("ISO-8859-1"))
+                Using sr As New IO.StreamReader(Pit.FileNames(0), GetEncoding(Pit.FileNames(0)))
                     Dim myXDoc = XDocument.Load(sr, LoadOptions.PreserveWhitespace Or LoadOptions.SetLineInfo)
                     xpd = New XPath.XPathDocument(myXDoc.CreateReader(), XmlSpace.Preserve)
                 End Using
@@ -596,7 +596,7 @@ Friend Class clsXamlParser
             ProcessNamespaces(RootNode)
             AppResNode = xd.XPathSelectElement("//def:Application.Resources", xn)
             If AppResNode Is Nothing Then
-                AppResNode = New XElement("Application.Resources")
+                AppResNode = New XElement(xdef + "Application.Resources")
                 RootNode.Add(AppResNode)
             End If
 
@@ -1642,18 +1642,21 @@ Friend Class clsXamlParser
         Dim x() As XElement
         Dim xa As XAttribute
         Dim ID As Integer
+        Dim ParsedID As UInteger
 
         ' -1 is returned when no element carries an ML_ name or Uid.
         mMaxMLID = -1
 
         ' "ML_0012" gives Substring(3) = "0012" and so 12. A suffix that is not a plain
-        ' unsigned number, or one above Integer.MaxValue, throws. GetMaxMLIdForXamlInFile then
-        ' reports the error.
+        ' unsigned number is skipped; one above Integer.MaxValue throws, and
+        ' GetMaxMLIdForXamlInFile then reports the error.
         x = xd.XPathSelectElements("//*[starts-with(@Name,'ML_')]", xn).ToArray
         For Each xe In x
             xa = xe.Attribute("Name")
-            ID = CInt(Convert.ToUInt32(xa.Value.Substring(3)))
-            If ID > mMaxMLID Then mMaxMLID = ID
+            If UInteger.TryParse(xa.Value.Substring(3), ParsedID) Then
+                ID = CInt(ParsedID)
+                If ID > mMaxMLID Then mMaxMLID = ID
+            End If
         Next
 
         If xx IsNot Nothing Then
@@ -1667,8 +1670,10 @@ Friend Class clsXamlParser
             If Not x Is Nothing Then
                 For Each xe In x
                     xa = xe.Attribute(xx + "Name")
-                    ID = CInt(Convert.ToUInt32(xa.Value.Substring(3)))
-                    If ID > mMaxMLID Then mMaxMLID = ID
+                    If UInteger.TryParse(xa.Value.Substring(3), ParsedID) Then
+                        ID = CInt(ParsedID)
+                        If ID > mMaxMLID Then mMaxMLID = ID
+                    End If
                 Next
             End If
 
@@ -1680,8 +1685,10 @@ Friend Class clsXamlParser
             If Not x Is Nothing Then
                 For Each xe In x
                     xa = xe.Attribute(xx + "Uid")
-                    ID = CInt(Convert.ToUInt32(xa.Value.Substring(3)))
-                    If ID > mMaxMLID Then mMaxMLID = ID
+                    If UInteger.TryParse(xa.Value.Substring(3), ParsedID) Then
+                        ID = CInt(ParsedID)
+                        If ID > mMaxMLID Then mMaxMLID = ID
+                    End If
                 Next
             End If
         End If
@@ -1701,7 +1708,7 @@ Friend Class clsXamlParser
                 If keyAtt IsNot Nothing Then
                     Dim key As String = keyAtt.Value
                     If key = "ml" OrElse key.EndsWith("_ml") Then
-                        Dim prefix As String = child.GetPrefixOfNamespace(child.Name.NamespaceName)
+                        Dim prefix As String = If(child.GetPrefixOfNamespace(child.Name.NamespaceName), "")
                         Dim assignPrefix As String = If((prefix.Length = 0), "def", prefix)
                         Dim LocalName As String = child.Name.LocalName
                         If Not mMLProject.MetaData.PrefixClrMapContainsKey(prefix) Then
@@ -1711,9 +1718,9 @@ Friend Class clsXamlParser
                         If mMLProject.MetaData.PrefixClrMapContainsKey(prefix) Then
                             Dim FirstClrNamespace = mMLProject.MetaData.GetFirstClrNamespace(prefix)
                             Dim TypeFullName = FirstClrNamespace + "." + LocalName
-                            ' Add throws when the key is already present, for example when a
-                            ' file reuses a key that Application.Resources already declares.
-                            ResMap.Add(key, TypeFullName)
+                            ' A key already present, for example one that Application.Resources
+                            ' already declares, is replaced by the one declared here.
+                            ResMap(key) = TypeFullName
                         End If
                     End If
                 End If
@@ -1731,9 +1738,9 @@ Friend Class clsXamlParser
             doc.Save("")  'No syntax error in XAML file, therefore save to disk
         End If
 
-        ' ISO-8859-1 maps every byte to exactly one character, so decoding never fails. Line
+        ' The file is read with the same encoding SaveXmlDocument writes it with. Line
         ' info is kept for positions and sort keys.
-        Using sr As New IO.StreamReader(Pit.FileNames(0), System.Text.Encoding.GetEncoding("ISO-8859-1"))
+        Using sr As New IO.StreamReader(Pit.FileNames(0), GetEncoding(Pit.FileNames(0)))
             xd = XDocument.Load(sr, LoadOptions.PreserveWhitespace Or LoadOptions.SetLineInfo)
         End Using
 
