@@ -112,7 +112,7 @@ Friend Class ctlProjectProperties
         If mMLProject.CppCli Then
             'C++/CLI
             cbMfcSatelliteDlls.Enabled = rbAsUnmanaged.Checked
-            cbMfcPerLanguageRcFile.Enabled = rbAsUnmanaged.Checked
+            cbMfcPerLanguageRcFile.Enabled = rbAsUnmanaged.Checked AndAlso cbMfcSatelliteDlls.Checked
         Else
             'Other project types
             cbMfcSatelliteDlls.Enabled = Not mMLProject.ManagedCode
