@@ -521,7 +521,7 @@ Partial Public Class ctlToolWindow
                                 ' with a line break is inserted as a verbatim string.
                                 row.IsVerbatim = row.ContainsLineBreak
                                 sstr.IsVerbatim = row.ContainsLineBreak
-                                sstr.QuickInsertMlString(StId, ptv, enumProgrammingLanguage.clVisualBasic)
+                                sstr.QuickInsertMlString(StId, ptv, cf.ProgLang)
                                 If AddInSettings.CacheAdditionalInformation = True Then
                                     ' Update the SourceScanResults
                                     Dim ssr As SourceScanResultsCache.SourceScanResultsRow = MLProject.FindBySourceScanID(NInfo.SourceScanID)
