@@ -329,6 +329,7 @@ Partial Public Class ctlToolWindow
     Private Sub RescanCurrentComponent()
 
         Dim DTEDoc As EnvDTE.Document = oDte.ActiveDocument
+        If DTEDoc Is Nothing Then Return
         Dim DTEPrjItem As EnvDTE.ProjectItem = DTEDoc.ProjectItem
         Dim MLProject As clsProject = Nothing
 
