@@ -233,8 +233,9 @@ Partial Public Class ctlToolWindow
                             'translation or the original text (if not translated yet).
                             'walk through string array properties of object
                             Try
-                                ' The Try covers the whole array. Any exception silently stops at
-                                ' that element and leaves the nodes already added. A Nothing or
+                                ' The Try covers the whole array. Any exception stops at that
+                                ' element, is reported to the output pane and leaves the nodes
+                                ' already added. A Nothing or
                                 ' empty array adds no node.
                                 Dim a() As String = CType(p.GetValue(Ctrl), String())
                                 If Not a Is Nothing Then
@@ -326,6 +327,7 @@ Partial Public Class ctlToolWindow
                                     End If
                                 End If
                             Catch ex As Exception
+                                oOutputPane.OutputString("Error reading string array in AddPropertyNodes(): " & PropControlName & vbCrLf)
                             End Try
                         End If
                     End If
