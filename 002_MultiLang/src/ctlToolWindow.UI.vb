@@ -143,8 +143,10 @@ Partial Public Class ctlToolWindow
         "                          (?# a comment to the end a line )", _
     RegexOptions.Multiline Or RegexOptions.IgnorePatternWhitespace)
         Dim regexCCommentCode As New Regex( _
-        "(?:""(?:[^""]|\\"")*"")           " & _
-        "(?# A quoted string, containing non quotes or double quotes)|" & _
+        "(?:(?<=@)""(?:""""|[^""])*"")       " & _
+        "(?# A verbatim string, containing non quotes or double quotes)|" & _
+        "(?:""(?:\\.|[^""\\])*"")          " & _
+        "(?# A quoted string, containing escaped characters or non quotes)|" & _
         "                                 (?# or )" & _
         "(?:\/\/.*$)" & _
         "                       (?# a comment to the end a line )", _
