@@ -76,7 +76,7 @@ Friend Class frmAddLanguage
                 Response = DialogResult.OK
                 Me.Close()
             Else
-                If ActiveProjects.Count = 1 Then
+                If ActiveProjects.Count > 1 Then
                     clsMessage.ShowMessage(String.Format(MLString.ml_string(1662, "{0} is already present in all projects"), Me.mciNew.CultureInfo.DisplayName), MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                 Else
                     clsMessage.ShowMessage(String.Format(MLString.ml_string(1663, "{0} is already present in the project"), Me.mciNew.CultureInfo.DisplayName), MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
