@@ -354,8 +354,9 @@ Public Class frmCleanup
         ts.BulkUpdate = False
       Next
     Catch ex As Exception
-      Dim errfx As New frmError
-      errfx.ShowError(ex, "Unhandled error")
+      Using errfx As New frmError
+        errfx.ShowError(ex, "Unhandled error")
+      End Using
     End Try
   End Sub
 
@@ -368,8 +369,9 @@ Public Class frmCleanup
       Next
       dgvStrings.Refresh()
     Catch ex As Exception
-      Dim errfx As New frmError
-      errfx.ShowError(ex, "Unhandled error")
+      Using errfx As New frmError
+        errfx.ShowError(ex, "Unhandled error")
+      End Using
     End Try
   End Sub
 
@@ -380,8 +382,9 @@ Public Class frmCleanup
       Next
       dgvStrings.Refresh()
     Catch ex As Exception
-      Dim errfx As New frmError
-      errfx.ShowError(ex, "Unhandled error")
+      Using errfx As New frmError
+        errfx.ShowError(ex, "Unhandled error")
+      End Using
     End Try
   End Sub
 
@@ -392,8 +395,9 @@ Public Class frmCleanup
       Next
       dgvStrings.Refresh()
     Catch ex As Exception
-      Dim errfx As New frmError
-      errfx.ShowError(ex, "Unhandled error")
+      Using errfx As New frmError
+        errfx.ShowError(ex, "Unhandled error")
+      End Using
     End Try
   End Sub
 #End Region
