@@ -104,9 +104,9 @@ Friend Class frmCopy
         End If
 
         Select Case CopyInfo.Scope1
-            Case enumCopyScope.csNone
-                ' With no saved scope, single text is used only when a string ID exists; otherwise
-                ' the component scope is used.
+            Case enumCopyScope.csNone, enumCopyScope.csSingleText
+                ' With no saved scope or a saved single-text scope, single text is used only when a
+                ' string ID exists; otherwise the component scope is used.
                 If StringID <> -1 Then rbScopeSingle.Checked = True Else rbScopeComponent.Checked = True
             Case enumCopyScope.csComponent
                 rbScopeComponent.Checked = True
