@@ -129,12 +129,15 @@ Friend Class frmError
         Try
             If objFileDialog.ShowDialog = DialogResult.OK Then
                 objStream = objFileDialog.OpenFile
-                objWriter = New System.IO.StreamWriter(objStream)
-                objWriter.Write(Me.ReportString)
-                ' Closing the writer flushes the report. Closing the stream again afterwards does
-                ' no harm.
-                objWriter.Close()
-                objStream.Close()
+                Try
+                    objWriter = New System.IO.StreamWriter(objStream)
+                    objWriter.Write(Me.ReportString)
+                    ' Closing the writer flushes the report. Closing the stream again afterwards does
+                    ' no harm.
+                    objWriter.Close()
+                Finally
+                    objStream.Close()
+                End Try
             End If
         Catch ex As Exception
             clsMessage.ShowMessage(ml_string(318, "Error saving report.") & vbCrLf & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1)
@@ -166,6 +169,7 @@ Friend Class frmError
             ' A help failure opens a second modal error dialog on top of this one.
             Dim frm As New frmError
             frm.ShowError(ex, "Unhandled error")
+            frm.Dispose()
         End Try
     End Sub
 
