@@ -210,7 +210,7 @@ Friend Class frmExcelCommonExport
             btCancel.Enabled = True
             btHelp.Enabled = True
             btExport.Enabled = True
-            cboFormat.Enabled = True
+            cboFormat.Enabled = Not rbAllProjects.Checked
             cbResourceFallback.Enabled = True
             cbOnlyForStatus.Enabled = True
             cbBackgroundColours.Enabled = True
