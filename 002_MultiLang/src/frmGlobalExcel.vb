@@ -530,9 +530,9 @@ Partial Friend Class frmGlobalExcel
 
         mLangs = New List(Of clsImportLangListItem)
 
-        ' Row 1 of every worksheet in the workbook is scanned, not only the chosen one.
-        ' ExcelColumn keeps the column index but not the sheet.
-        For Each sh In Me.ExcelWorkbook.Worksheets
+        ' Row 1 of the chosen worksheet is scanned. ExcelColumn keeps the column index, and
+        ' DoImport reads the same sheet.
+        For Each sh In New Object() {Me.ExcelWorkbook.Worksheets.Item(Me.cboWorksheet.Text)}
             Dim UsedRange As Object = sh.UsedRange
             With UsedRange
                 Dim NumCols As Int32 = .Columns.Count
@@ -631,7 +631,8 @@ Partial Friend Class frmGlobalExcel
             If LanguagesToImport > 0 Then
 
                 For Each mLang As clsImportLangListItem In mLangs
-                    If mLang.Selected Then
+                    ' Column 1 is always mapped, since its text is the key of each row.
+                    If mLang.Selected OrElse mLang.ExcelColumn = 1 Then
                         Dim ColumnID As Int32 = mLang.ExcelColumn
                         If Not mLang.InProject Then
                             ' A language not yet in the project is first added to the global
@@ -650,7 +651,7 @@ Partial Friend Class frmGlobalExcel
                     .Text = MLString.ml_string(333, "Importing")
                     .Value = 0
                     ' Row 1 holds the IETF tags, so data rows run from 2 to NumRows.
-                    .Maximum = NumRows - 2
+                    .Maximum = NumRows - 1
                     .Minimum = 0
                 End With
 
@@ -661,7 +662,7 @@ Partial Friend Class frmGlobalExcel
                     sName = Cell1.Text
                     ' The key text of a row is always read from column 1, in that column's
                     ' language. The Dictionary indexer throws KeyNotFoundException unless the
-                    ' language in column 1 is among the selected ones.
+                    ' language in column 1 has a valid header.
                     Dim LangForGeneralText As IGdbLanguagesRow = ColumnsToLanguages(1)
                     ' Rows with an empty first cell are skipped but still advance the progress
                     ' bar.
@@ -798,6 +799,9 @@ Partial Friend Class frmGlobalExcel
                 'Get workbook
                 If Me.NewFile Then
                     modGlobal.Log("Create new Excel worksheet")
+                    If Not Me.ExcelWorkbook Is Nothing Then
+                        Me.ExcelWorkbook.Close(False)
+                    End If
                     Me.ExcelWorkbook = Me.ExcelApp.Workbooks.Add(-4167)
                     xlSheet = Me.ExcelWorkbook.ActiveSheet
                     ' A new workbook holds one sheet, which is renamed to the chosen worksheet
@@ -831,9 +835,9 @@ Partial Friend Class frmGlobalExcel
                 Next
 
                 modGlobal.Log("Initialise the progress bar")
-                ' rowIndex ends at 2 plus the number of used string IDs, so this is that count
-                ' minus one. With 5 IDs, rowIndex ends at 7 and lnNumRows is 4.
-                lnNumRows = rowIndex - 3
+                ' rowIndex ends at 2 plus the number of used string IDs, so this is that count.
+                ' With 5 IDs, rowIndex ends at 7 and lnNumRows is 5.
+                lnNumRows = rowIndex - 2
 
                 With Me.spProgress
                     .Text = MLString.ml_string(338, "Exporting")
@@ -921,6 +925,8 @@ Partial Friend Class frmGlobalExcel
                         ExcelWorkbook.SaveAs(Me.txtFilename.Text, modExcelDefinitions.XlFileFormat.xlExcel8)
                     End If
                     ExportSuccess = True
+                    ' The saved workbook stays open, so a later export writes to it in place.
+                    Me.NewFile = False
                 Catch ex As System.Runtime.InteropServices.COMException
                     ExportSuccess = False
                 End Try
@@ -964,6 +970,13 @@ Partial Friend Class frmGlobalExcel
             errorForm.ShowError(ex, "Unhandled error")
         End Try
 
+    End Sub
+
+    Private Sub cboWorksheet_TextChanged(ByVal sender As System.Object, _
+                                         ByVal e As System.EventArgs) Handles cboWorksheet.TextChanged
+        ' The import's language list is read from the chosen worksheet, so another sheet needs it
+        ' read again.
+        Me.InitLanguageDone = False
     End Sub
 
     Private Sub txtFilename_TextChanged(ByVal sender As System.Object, _
