@@ -13,6 +13,10 @@ Friend Class frmGlobalSyncString
     ''' Row under the last mouse-up in the grid. The context menu handler acts on it.
     ''' </summary>
     Dim MouseClickRow As clsGlobalSyncGridRow = Nothing
+    ''' <summary>
+    ''' Fonts for the text columns, one per font name and size, shared by all cells.
+    ''' </summary>
+    Dim mLangFonts As New Dictionary(Of String, Font)
 
     Public Sub New()
         MyBase.New()
@@ -544,7 +548,7 @@ Friend Class frmGlobalSyncString
                         ' Rows whose language has no project text write nothing to the database.
                         If Text.Length > 0 Then
                             LogMsg = "Lang=" & CStr(LangID) & vbCrLf & "G-ID=" & CStr(mGlobalStringId) & vbCrLf & "Text=" & Text
-                            AccelPos = Row.ProjectAccelPos
+                            AccelPos = LangNode2.ProjectAccelPos
                             TextID = Row.GlobalTextID
 
                             gdbTextsRow = Nothing
@@ -657,7 +661,7 @@ Friend Class frmGlobalSyncString
             NewNode.GlobalText = ParentNode.ProjectText
             NewNode.GlobalLangID = ParentNode.GlobalLangID
             NewNode.IetfTag = ParentNode.IetfTag
-            NewNode.GlobalTextID = ParentNode.GlobalTextID
+            NewNode.GlobalTextID = -1
             NewNode.ProjectAccelPos = -1
             NewNode.GlobalAccelPos = ParentNode.ProjectAccelPos
 
@@ -894,20 +898,30 @@ Friend Class frmGlobalSyncString
                 e.Value = Node.GlobalText
                 GridRow = tgvAlternatives.Rows(e.RowIndex)
                 ' Both text columns use the preferred font and size of the database language.
-                LangFont = New Font(Node.FontName, Node.FontSize)
+                LangFont = GetLangFont(Node)
                 GridRow.Cells(e.ColumnIndex).Style.Font = LangFont
             Case enumColumns.colAction
                 e.Value = ImageForAction(Node.Action)
             Case enumColumns.colProjectText
                 e.Value = Node.ProjectText
                 GridRow = tgvAlternatives.Rows(e.RowIndex)
-                LangFont = New Font(Node.FontName, Node.FontSize)
+                LangFont = GetLangFont(Node)
                 GridRow.Cells(e.ColumnIndex).Style.Font = LangFont
             Case enumColumns.colProjectLang
                 e.Value = Node.ProjectLangName
         End Select
 
     End Sub
+
+    Private Function GetLangFont(ByVal Node As clsGlobalSyncGridRow) As Font
+        Dim Key As String = Node.FontName & "|" & CStr(Node.FontSize)
+        Dim LangFont As Font = Nothing
+        If Not mLangFonts.TryGetValue(Key, LangFont) Then
+            LangFont = New Font(Node.FontName, Node.FontSize)
+            mLangFonts.Add(Key, LangFont)
+        End If
+        Return LangFont
+    End Function
 
     Private Sub tgvAlternatives_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tgvAlternatives.MouseUp
         Dim hti As DataGridView.HitTestInfo
@@ -940,5 +954,9 @@ Friend Class frmGlobalSyncString
         ' The shared event would otherwise keep a reference to this form and call
         ' ml_UpdateControls on it after disposal.
         RemoveHandler MlRuntime.MlRuntime.LanguageChanged, AddressOf ml_UpdateControls
+        For Each CachedFont As Font In mLangFonts.Values
+            CachedFont.Dispose()
+        Next
+        mLangFonts.Clear()
     End Sub
 End Class
