@@ -93,6 +93,7 @@ Friend Class frmHideByRegEx
             Key.SetValue("FilterPrompted", CLng(Prompted))
             Key.SetValue("FilterCompareTo", CLng(ComparedToWhat))
         End If
+        Key.Close()
     End Function
 
 
@@ -123,6 +124,7 @@ Friend Class frmHideByRegEx
                 cboRegEx.Items.Add(Value)
             End If
         Next
+        Key.Close()
         If cboRegEx.Items.Count > 0 Then
             SetRegExString(CStr(cboRegEx.Items(0)))
         End If
@@ -160,6 +162,7 @@ Friend Class frmHideByRegEx
                 End If
             End If
         Next
+        Key.Close()
     End Sub
 
 
