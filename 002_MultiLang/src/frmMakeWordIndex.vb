@@ -47,11 +47,11 @@ Friend Class frmMakeWordIndex
               textID = row_text.TextID
               gdb.AddWordIndex(languageText, neutralLanguageID, cultureInfo, textID)
               count += 1
-              ' VB "/" divides as Double, and percent_prev rises by at most one per row. With
+              ' VB "/" divides as Double, and percent_prev is rounded up to a whole percent. With
               ' total = 400, row 1 (0.25) shows 1 %, and row 5 (1.25) shows 2 %. total is not zero
               ' here because this runs only inside a row loop.
               If 100 * count / total > percent_prev Then
-                percent_prev = percent_prev + 1
+                percent_prev = CInt(Math.Ceiling(100 * count / total))
                 pbWordIndex.Text = String.Format("{0} %", percent_prev)
                 pbWordIndex.Value = percent_prev
                 ' The loop runs on the UI thread, so the bar is repainted explicitly.
@@ -72,6 +72,8 @@ Friend Class frmMakeWordIndex
       End If
 
     Catch ex As Exception
+      mFinishing = True
+      Me.Cursor = Cursors.Default
       With New frmError
         .ShowError(ex, "Unhandled error")
       End With
