@@ -155,7 +155,7 @@ Friend Class frmMergeDuplicateStringIDs
                     Dim fromIndex As Integer = RelevantItem.VirtualIndex
                     ' The node now sits above its old row, so every row from its new position to
                     ' the old one has shifted and must be repainted.
-                    For x As Integer = fromIndex To currentIndex
+                    For x As Integer = fromIndex To Math.Min(currentIndex + RelevantItem.Nodes.Count, tgvMerge.RowCount - 1)
                         tgvMerge.InvalidateRow(x)
                     Next
 
@@ -177,7 +177,7 @@ Friend Class frmMergeDuplicateStringIDs
                     ParentNode.Nodes.RemoveAt(CurrPos)
                     ParentNode.Nodes.Insert(CurrPos + 1, RelevantItem)
                     Dim toIndex As Integer = RelevantItem.VirtualIndex
-                    For x As Integer = currentIndex To toIndex
+                    For x As Integer = currentIndex To Math.Min(toIndex + RelevantItem.Nodes.Count, tgvMerge.RowCount - 1)
                         tgvMerge.InvalidateRow(x)
                     Next
 
