@@ -58,7 +58,8 @@ Friend Class frmMultipleUsage2
             Me.dgvUsage.Refresh()
 
             ' The button Click handlers set mResponse before ShowDialog returns. Closing through
-            ' the title bar runs no handler, so mResponse keeps its earlier value.
+            ' the title bar runs no handler, so mResponse stays muCancel.
+            mResponse = enumMultipleUsage.muCancel
             Me.ShowDialog()
             ' ApplyToAll is only written when the dialog was shown.
             ApplyToAll = cbApplyToAll.Checked
