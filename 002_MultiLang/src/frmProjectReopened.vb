@@ -130,7 +130,7 @@ Friend Class frmProjectReopened
     End Function
 
     Private Sub rbRescanControls_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbRescanControls.CheckedChanged
-        If Not mMLProject.WebProject AndAlso mMLProject.ManagedCode Then
+        If Not mMLProject.WebProject AndAlso mMLProject.ManagedCode AndAlso Not mMLProject.WindowsStoreApp Then
 
             Me.panelScanMode.Enabled = Me.rbRescanControls.Checked
 
