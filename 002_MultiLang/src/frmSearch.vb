@@ -127,7 +127,9 @@ Friend Class frmSearch
                     If optSelectedLanguage.Checked Then
                         SearchInfo.LanguageMode = enumSearchLanguages.slSelectedLanguage
                         myMyCultureInfo = CType(cboLanguages.SelectedItem, MyCultureInfo)
-                        SearchInfo.SearchLangIetfTag = myMyCultureInfo.CultureInfo.Name
+                        If myMyCultureInfo IsNot Nothing Then
+                            SearchInfo.SearchLangIetfTag = myMyCultureInfo.CultureInfo.Name
+                        End If
                     End If
                 End If
             End If
