@@ -104,7 +104,7 @@ Friend Class frmUnusedStringIDs
             ' we are deleting the checked IDs
             For Each Ts As ITranslationStore In mMapOfUsedIDs.Keys
                 ' Every store in the map is put into bulk update mode before anything is removed.
-                ' They are switched back after the grid refresh.
+                ' They are switched back at the end, also after an error.
                 Ts.BulkUpdate = True
             Next
 
@@ -143,12 +143,19 @@ Friend Class frmUnusedStringIDs
                 End If
             Next
             dgvStrings.Refresh()
-            For Each Ts As ITranslationStore In mMapOfUsedIDs.Keys
-                Ts.BulkUpdate = False
-            Next
         Catch ex As Exception
             Dim mfrmError As New frmError
             mfrmError.ShowError(ex, "Unhandled error")
+        Finally
+            ' Leaving bulk update mode saves the stores; a failing save is shown like the errors above.
+            Try
+                For Each Ts As ITranslationStore In mMapOfUsedIDs.Keys
+                    Ts.BulkUpdate = False
+                Next
+            Catch ex As Exception
+                Dim mfrmError As New frmError
+                mfrmError.ShowError(ex, "Unhandled error")
+            End Try
         End Try
     End Sub
 
