@@ -573,7 +573,7 @@ Module modCodeModel
                     Compile = "resources->GetString(L""" & codeobj.ResourceName & """)"
                   End If
                   If nt = enumNodeType.ntExtendedProperty Then
-                    Compiler = Compiler.Replace("?", "ML_STRING ( " & NL.StringId & ", """ & tmp & """ )")
+                    Compiler = Compiler.Replace("?", Compile)
                     ViewWrapper.InsertLine(ep1, blank & "  " & Compiler & " ;")
                   ElseIf UpdateControlsMode = clsAddInSettings.enumUpdateControlsMode.ImplicitLocal Then
                     Dim pre As String = codeobj.ResourceName.Split(DelimiterDot)(0)
@@ -586,7 +586,7 @@ Module modCodeModel
                       End If
                     End If
                   Else
-                    ViewWrapper.InsertLine(ep1, blank & "  " & Compiler & " = ML_STRING ( " & NL.StringId & ", """ & tmp & """ ) ;")
+                    ViewWrapper.InsertLine(ep1, blank & "  " & Compiler & " = " & Compile & " ;")
                   End If
               End Select
             End If
@@ -1463,7 +1463,7 @@ Module modCodeModel
                   End If
               End Select
               If CodeElementsCount(CodeEls2) > 0 Then
-                CreateFunctionNameMapRecursive(CodeEls2, fipi, Prefix, Depth + 1)
+                CreateFunctionNameMapRecursive(CodeEls2, fipi, RecursivePrefix, Depth + 1)
               End If
             End If
           End If
