@@ -230,8 +230,11 @@ Module modComponentModel
                     ' The window is closed only when this call opened it, and without saving, so
                     ' windows the user already had open stay as they were.
                     If Not WasOpen Then
-                        Doc.Close(vsSaveChanges.vsSaveChangesNo)
-                        Wnd.Close(vsSaveChanges.vsSaveChangesNo)
+                        If Not Doc Is Nothing Then
+                            Doc.Close(vsSaveChanges.vsSaveChangesNo)
+                        Else
+                            Wnd.Close(vsSaveChanges.vsSaveChangesNo)
+                        End If
                     End If
                     IDH = Nothing
                     Doc = Nothing
