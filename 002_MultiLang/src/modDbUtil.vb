@@ -120,7 +120,7 @@ Module modDbUtil
                 InProjectDB = True
                 ' A stored StringID of -1 means the property is recorded but has no ID yet.
                 If prop.StringID = -1 Then
-                    If Create Then
+                    If Create AndAlso Not MLProject.TranslationStore.IsReadOnly Then
                         StringID = MLProject.GetNewStringIDValue(Nothing)
                         MLProject.ProjectInfo.SetStringID(prop, StringID)
                         dirty = True
@@ -222,7 +222,9 @@ Module modDbUtil
                 StringID = GetStringID(MLProject, CompName, PropName, ResourceName, _
                         Selected, Hidden, InProjectDB, True, False, True)
                 ' The new text is stored as the original-language record for the ID just obtained.
-                MLProject.StoreText(StringID, MLProject.OriginalLanguage, Text, ITranslation.enumTranslationStatus.tsOriginalText)
+                If StringID <> -1 Then
+                    MLProject.StoreText(StringID, MLProject.OriginalLanguage, Text, ITranslation.enumTranslationStatus.tsOriginalText)
+                End If
             End If
         Else
             ' Reuse of the string ID with the same text should only reuse
