@@ -73,9 +73,9 @@ Friend Sub OpenGlobalDatabaseConnection()
             If Not gdb Is Nothing Then
                 If gdb.ConnectionString <> ConnectionString Then
                     gdb.Close()
+                    gdb = Nothing
                 End If
             End If
-            gdb = Nothing
             If gdb Is Nothing Then
                 Select Case AddInSettings.GlobalDBConnectionMode
 
