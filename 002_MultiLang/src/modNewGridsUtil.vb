@@ -660,7 +660,6 @@ Module modNewGridsUtil
             If lgrNode.Nodes.Count > 0 Then
                 If lgrNode.MLProject Is Nothing Then
                     GetHiddenNodesForProject(MLProject, lgrNode.Nodes, FoundNodes)
-                    GetHiddenNodes(lgrNode.Nodes, FoundNodes)
                 ElseIf lgrNode.MLProject Is MLProject Then
                     GetHiddenNodes(lgrNode.Nodes, FoundNodes)
                 End If
