@@ -99,6 +99,7 @@ Module modVSNetUtil
 
         Dim Child As ProjectItem
         For Each Pit In Pits
+            If Pit.ProjectItems Is Nothing Then Continue For
             Child = GetApplicationDefinitionPitRecursive(Pit.ProjectItems)
             If Not Child Is Nothing Then
                 Return Child
