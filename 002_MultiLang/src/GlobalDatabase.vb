@@ -289,10 +289,11 @@ Partial Public Class GlobalDatabase
         ' Only StringIDs that have at least one text are returned, in ascending order without
         ' duplicates.
         Dim cmd As New Data.OleDb.OleDbCommand("SELECT DISTINCT StringID FROM GeneralTexts ORDER BY StringID", mConnection)
-        Dim Reader As Data.OleDb.OleDbDataReader = cmd.ExecuteReader()
-        While Reader.Read()
-            List.Add(CInt(Reader("StringId")))
-        End While
+        Using Reader As Data.OleDb.OleDbDataReader = cmd.ExecuteReader()
+            While Reader.Read()
+                List.Add(CInt(Reader("StringId")))
+            End While
+        End Using
         Return List
     End Function
 
@@ -429,9 +430,9 @@ Partial Public Class GlobalDatabase
                 AddedNewText = True
             Else
                 r = DirectCast(TextTable.Rows(0), GeneralTextsRow)
-                ' Text is compared without the accelerator. When it is unchanged, both the
+                ' Text and accelerator position are compared. When both are unchanged, the
                 ' database write and the word index rebuild are skipped.
-                If r.LanguageText = NewTextWithoutAccelarator Then
+                If r.LanguageText = NewTextWithoutAccelarator AndAlso If(r.IsAcceleratorPositionNull, -1, r.AcceleratorPosition) = AcceleratorPosition Then
                     changed = False
                 Else
                     r.LanguageText = NewTextWithoutAccelarator
@@ -480,6 +481,7 @@ Partial Public Class GlobalDatabase
         ' Split uses single spaces after double spaces are collapsed. The Set drops repeated words
         ' before punctuation is stripped.
         Dim WordList As New Wintellect.PowerCollections.Set(Of String)(Split(LanguageText, " "))
+        Dim MappedWordIDs As New List(Of Integer)
 
         For Each Word As String In WordList
             Word = RemoveLeadingAndTrailingPunctuation(Word)
@@ -517,7 +519,8 @@ Partial Public Class GlobalDatabase
                     Dim r As WordsRow = DirectCast(Rows.Rows(0), WordsRow)
                     WordID = r.WordID
                 End If
-                If Not (WordID = -1) Then
+                If Not (WordID = -1) AndAlso Not MappedWordIDs.Contains(WordID) Then
+                    MappedWordIDs.Add(WordID)
                     mAdapterWordMap.AddMapEntry(WordID, TextID)
                 End If
             End If
@@ -691,6 +694,7 @@ Partial Public Class GlobalDatabase
             Reader.Read()
             version = CInt(Reader("NumValue"))
         End If
+        Reader.Close()
         ' Upgrades run in sequence, so a version 1 or 2 database gets 2->3 and then 3->4. The word
         ' index is rebuilt only when the 2->3 step ran.
         If (version < 3) Then
