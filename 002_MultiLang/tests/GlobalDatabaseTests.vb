@@ -182,4 +182,24 @@ Public Class GlobalDatabaseTests
         Assert.Equal(1, modGlobal.gdb.Languages_Fill())
     End Sub
 
+    ''' <summary>A language of the database, added as the add-in adds one.</summary>
+    Private Shared Function GdbLanguage(ByVal IetfTag As String) As IGdbLanguagesRow
+        Dim Language As New MyCultureInfo(CultureInfo.GetCultureInfo(IetfTag))
+        Language.AddToGdb()
+        Return modGlobal.gdb.Languages.FindByIetfTag(IetfTag)
+    End Function
+
+    <Fact>
+    Public Sub TextWhoseAcceleratorAloneMovedIsSaved()
+        modGlobal.gdb = OpenDatabase()
+        Dim English As IGdbLanguagesRow = GdbLanguage("en-US")
+        Dim StringID As Integer = -1
+        Dim TextID As Integer = -1
+        modGlobal.gdb.SaveString(StringID, TextID, English, "&Open")
+        ' The global database window: the cell edited to "O&pen", saved and read back.
+        modGlobal.gdb.SaveString(StringID, TextID, English, "O&pen")
+        Assert.Equal(1, modGlobal.gdb.GeneralTexts_FillByStringID(StringID))
+        Assert.Equal("O&pen", modGlobal.gdb.GeneralTexts(0).TextWithAccelerator)
+    End Sub
+
 End Class
