@@ -202,4 +202,21 @@ Public Class GlobalDatabaseTests
         Assert.Equal("O&pen", modGlobal.gdb.GeneralTexts(0).TextWithAccelerator)
     End Sub
 
+    <Fact>
+    Public Sub WordTwiceInATextGivesOneTranslationMemoryEntry()
+        modGlobal.gdb = OpenDatabase()
+        Dim English As IGdbLanguagesRow = GdbLanguage("en-US")
+        Dim German As IGdbLanguagesRow = GdbLanguage("de-DE")
+        Dim StringID As Integer = -1
+        Dim TextID As Integer = -1
+        modGlobal.gdb.SaveString(StringID, TextID, English, "Open the file, then close the file.")
+        TextID = -1
+        modGlobal.gdb.SaveString(StringID, TextID, German, "Die Datei öffnen, dann schließen.")
+
+        Assert.Equal(1, modGlobal.gdb.Words_FillByNeutralIdAndWordList(English.NeutralID, New Wintellect.PowerCollections.Set(Of String)({"file"})))
+        Dim WordIDs As New Wintellect.PowerCollections.Set(Of Integer)({modGlobal.gdb.Words(0).WordID})
+        Assert.Equal(1, modGlobal.gdb.TranslationMemory_FillByNeutralIDsAndWordList(English.NeutralID, German.NeutralID, WordIDs))
+        Assert.Equal("Die Datei öffnen, dann schließen.", modGlobal.gdb.TranslationMemory(0).TargetText)
+    End Sub
+
 End Class
