@@ -52,6 +52,22 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub StoreLanguageThatTheSystemLacksLeavesTheOthersOpen()
+        Dim p As clsProject = OpenProject()
+        ' A language added on a machine that knows it; this one has no culture for it.
+        p.TranslationStore.AddLanguage("tlh", &H1000, "Klingon", p.TranslationStore.ProjectLanguages.Count)
+        p.Languages.AddToPdb(New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE")), p.TranslationStore)
+        p.TranslationStore.BulkUpdate = False
+        p.ProjectInfo.BulkUpdate = False
+        p.CloseDatabase()
+
+        Dim Reopened As clsProject = OpenProject()
+        Assert.True(Reopened.Languages.ExistsByIetfTag("de-DE"))
+        Assert.False(Reopened.Languages.ExistsByIetfTag("tlh"))
+        Reopened.CloseDatabase()
+    End Sub
+
+    <Fact>
     Public Sub UnlicensedRunRefuses101stTranslationButNotOriginalsOrChanges()
         modLicenseCalc.IsLicensed = False
         Dim p As clsProject = OpenProject()
