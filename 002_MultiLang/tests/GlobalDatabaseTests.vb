@@ -9,7 +9,8 @@ Imports MultiLang
 ''' <summary>
 ''' The global translation database in SQL Server Compact mode (the SqlServerCe stand-in), on a file made
 ''' from GlobalDatabaseSchema.sql as the README says: saving a project's translations from the tool window,
-''' finding them for a project of another solution, a database chosen while a project is open, a language's IDs.
+''' finding them for a project of another solution, a database chosen while a project is open, a language's IDs,
+''' a spreadsheet imported through the global Excel dialog.
 ''' </summary>
 Public Class GlobalDatabaseTests
     Implements IDisposable
@@ -217,6 +218,70 @@ Public Class GlobalDatabaseTests
         Dim WordIDs As New Wintellect.PowerCollections.Set(Of Integer)({modGlobal.gdb.Words(0).WordID})
         Assert.Equal(1, modGlobal.gdb.TranslationMemory_FillByNeutralIDsAndWordList(English.NeutralID, German.NeutralID, WordIDs))
         Assert.Equal("Die Datei öffnen, dann schließen.", modGlobal.gdb.TranslationMemory(0).TargetText)
+    End Sub
+
+    <Fact>
+    Public Sub SpreadsheetImportTakesTheChosenSheetAndSelectedLanguagesOnly()
+        modGlobal.gdb = OpenDatabase()
+        ' The chosen sheet holds English keys in column 1 and German texts; another sheet comes first.
+        Dim Workbook As String = Path.Combine(mDir, "Global.xls")
+        Dim Excel As Object = CreateObject("Excel.Application")
+        Dim Book As Object = Excel.Workbooks.Add()
+        Dim Sheet As Object = Book.Worksheets(1)
+        Sheet.Name = "Global Translations"
+        Sheet.Cells(1, 1).Value = "en-US"
+        Sheet.Cells(1, 2).Value = "de-DE"
+        Sheet.Cells(2, 1).Value = "Hello"
+        Sheet.Cells(2, 2).Value = "Hallo"
+        Dim Other As Object = Book.Worksheets.Add()
+        Other.Name = "Other"
+        Other.Cells(1, 1).Value = "fr-FR"
+        Other.Cells(1, 2).Value = "de-DE"
+        Other.Cells(2, 1).Value = "Bonjour"
+        Other.Cells(2, 2).Value = "Guten Tag"
+        Book.SaveAs(Workbook)
+        Excel.Quit()
+        ' The wizard: import, the file, its default sheet, German only (all start selected), Start, Finish.
+        mDialogTimer.Stop()
+        Dim Driven As Boolean = False
+        Dim Closer As New Timer With {.Interval = 300}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                        Dim Dialog As frmGlobalExcel = TryCast(F, frmGlobalExcel)
+                                        If Dialog Is Nothing Then
+                                            mDialogs.Add(F.GetType().Name & ": " & F.Text)
+                                            F.Close()
+                                        ElseIf Not Driven Then
+                                            Driven = True
+                                            Dialog.BeginInvoke(Sub()
+                                                                   Dialog.optImport.Checked = True
+                                                                   Dialog.btNext.PerformClick()
+                                                                   Dialog.txtFilename.Text = Workbook
+                                                                   Dialog.btNext.PerformClick()
+                                                                   Dialog.btNext.PerformClick()
+                                                                   For Each Row As DataGridViewRow In Dialog.dgvLanguages.Rows
+                                                                       Row.Cells(Dialog.Selected.Index).Value = (DirectCast(Row.DataBoundItem, clsImportLangListItem).IetfTag = "de-DE")
+                                                                   Next
+                                                                   Dialog.btNext.PerformClick()
+                                                                   Dialog.btStart.PerformClick()
+                                                                   Dialog.btFinish.PerformClick()
+                                                               End Sub)
+                                        End If
+                                    Next
+                                End Sub
+        Closer.Start()
+        Dim LanguageAdded As Boolean
+        Using Dialog As New frmGlobalExcel
+            Assert.Equal(DialogResult.OK, Dialog.ShowExcelDialog(False, Nothing, LanguageAdded))
+        End Using
+        Closer.Dispose()
+
+        Assert.Empty(mDialogs)
+        Dim German As IGdbLanguagesRow = modGlobal.gdb.Languages.FindByIetfTag("de-DE")
+        Assert.Equal(1, modGlobal.gdb.GeneralTexts_FillByLanguageIDAndText(German.LanguageID, "Hallo"))
+        Assert.Equal(0, modGlobal.gdb.GeneralTexts_FillByLanguageIDAndText(German.LanguageID, "Guten Tag"))
+        ' The keys in column 1 are read, not imported.
+        Assert.Equal(0, modGlobal.gdb.GeneralTexts_FillByLanguageIDAndText(modGlobal.gdb.Languages.FindByIetfTag("en-US").LanguageID, "Hello"))
     End Sub
 
 End Class
