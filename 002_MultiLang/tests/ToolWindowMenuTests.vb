@@ -186,6 +186,37 @@ Public Class ToolWindowMenuTests
         Excel.Quit()
     End Sub
 
+    <Fact>
+    Public Sub StructuredExportWithATemplateLackingTheControlsSheetEndsCleanly()
+        ' The template has the welcome sheet but no sheet with code name VBAControls.
+        Dim Excel As Object = CreateObject("Excel.Application")
+        Dim Template As Object = Excel.Workbooks.Add()
+        For Each CodeName As String In {"VBATexts", "VBASource", "WelcomePage"}
+            If Template.Worksheets(1).CodeName <> "" Then Template.Worksheets.Add()
+            Template.Worksheets(1).CodeName = CodeName
+        Next
+        modGlobal.AddInSettings.ExcelTemplate = Path.Combine(mDir, "Template.xls")
+        Template.SaveAs(modGlobal.AddInSettings.ExcelTemplate)
+        Template.Close(False)
+        Dim Shown As New List(Of String)
+        Dim Closer As New Timer With {.Interval = 300}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                        Shown.Add(F.GetType().Name)
+                                        F.Close()
+                                    Next
+                                End Sub
+        Closer.Start()
+
+        Assert.True(New clsStructuredExcel().ExportToWorksheet(mProject, Excel, Path.Combine(mDir, "Structured.xls"), mProject.ProjectName, False, False, False, False))
+        Closer.Dispose()
+
+        ' Only the message about the missing sheet; Excel's events are on again.
+        Assert.Equal({"frmMessage"}, Shown)
+        Assert.True(CBool(Excel.EnableEvents))
+        Excel.Quit()
+    End Sub
+
     ''' <summary>
     ''' Runs the export dialog: checks the names in its format list, chooses the format at Index
     ''' (the last one for all projects) with every option on and exports to Workbook; returns it.
