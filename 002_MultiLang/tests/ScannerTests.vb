@@ -197,6 +197,59 @@ Public Class ScannerTests
         p.CloseDatabase()
     End Sub
 
+    ''' <summary>A WPF project in mDir with the given XAML files (name, item type, text) written as UTF-8 without BOM.</summary>
+    Private Function OpenWpfProject(ByVal ParamArray Files As String()()) As clsProject
+        Dim RefDir As String = Path.Combine(If(Environment.GetEnvironmentVariable("NUGET_PACKAGES"), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".nuget", "packages")),
+                                            "microsoft.netframework.referenceassemblies.net48", "1.0.3", "build", ".NETFramework", "v4.8")
+        Dim Refs As String = String.Concat({"PresentationFramework", "PresentationCore", "WindowsBase", "System.Xaml"}.Select(
+            Function(n) String.Format("<Reference Include=""{0}""><HintPath>{1}</HintPath></Reference>", n, Path.Combine(RefDir, n & ".dll"))))
+        File.WriteAllText(Path.Combine(mDir, "Wpf1.vbproj"),
+            "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Wpf1</RootNamespace>" &
+            "<ProjectTypeGuids>{60dc8134-eba5-43b8-bcc9-bb4bc16c2548};{F184B08F-C81C-45F6-A57F-5ABD9991F28F}</ProjectTypeGuids></PropertyGroup>" &
+            "<ItemGroup>" & Refs & "</ItemGroup><ItemGroup>" &
+            String.Concat(Files.Select(Function(f) String.Format("<{0} Include=""{1}"" />", f(1), f(0)))) & "</ItemGroup></Project>")
+        For Each f As String() In Files
+            File.WriteAllText(Path.Combine(mDir, f(0)), f(2))
+        Next
+        Dim Dte As New VisualStudioHost.DteRoot(mDir)
+        modGlobal.oDte = Dte
+        Dim p As clsProject = OpenProject(Dte.Solution.Projects.Item(1))
+        p.InitialiseFormsAndControls()
+        p.LoadMetaData()
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub XamlParser_ReadsNonAsciiTextOfAUtf8FileWithoutByteOrderMark()
+        Dim p As clsProject = OpenWpfProject({"MainWindow.xaml", "Page",
+            "<Window x:Class=""MainWindow"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
+            "        xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" Title=""Größe ändern"">" & vbCrLf &
+            "    <Button Content=""Schließen"" />" & vbCrLf &
+            "</Window>" & vbCrLf})
+        Dim Component As clsLanguageGridRow = New clsXamlParser().ScanSingleXamlFile(p.FormsAndControls.FindByInternalName("MainWindow.xaml"))
+        Dim Texts As New List(Of clsLanguageGridRow)
+        GetTranslatableNodes(Component.Nodes, Texts)
+        Assert.Equal({"Größe ändern", "Schließen"}, Texts.Select(Function(r) r.OriginalText).OrderBy(Function(t) t))
+        p.CloseDatabase()
+    End Sub
+
+    <Fact>
+    Public Sub XamlParser_AddsApplicationResourcesInThePresentationNamespace()
+        Dim p As clsProject = OpenWpfProject({"App.xaml", "ApplicationDefinition",
+            "<Application x:Class=""Application"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
+            "             xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" StartupUri=""MainWindow.xaml"">" & vbCrLf &
+            "</Application>" & vbCrLf})
+        Dim Parser As New clsXamlParser
+        Parser.AddApplicationResources(p)
+        Dim Xaml As String = File.ReadAllText(Path.Combine(mDir, "App.xaml"))
+        Assert.DoesNotContain("xmlns=""""", Xaml)
+        Dim Presentation As Xml.Linq.XNamespace = "http://schemas.microsoft.com/winfx/2006/xaml/presentation"
+        Dim Resources As Xml.Linq.XElement = Xml.Linq.XDocument.Parse(Xaml).Root.Element(Presentation + "Application.Resources")
+        Assert.NotNull(Resources)
+        Assert.Equal("ml", Resources.Elements().Single().Attribute(CType("http://schemas.microsoft.com/winfx/2006/xaml", Xml.Linq.XNamespace) + "Key").Value)
+        p.CloseDatabase()
+    End Sub
+
     <Fact>
     Public Sub HtmlParser_FindsPageTextAndLabelTextAndHidesMlHidePart()
         File.WriteAllText(Path.Combine(mDir, "Web1.vbproj"),
