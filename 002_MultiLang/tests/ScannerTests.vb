@@ -251,6 +251,23 @@ Public Class ScannerTests
     End Sub
 
     <Fact>
+    Public Sub ProjectScan_TakesReswFilesOnlyFromTheFolderOfTheOriginalCulture()
+        File.WriteAllText(Path.Combine(mDir, "Store1.vbproj"),
+            "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Store1</RootNamespace></PropertyGroup>" &
+            "<ItemGroup><Content Include=""en-US\Resources.resw"" /><Content Include=""Misc\Misc.resw"" /></ItemGroup></Project>")
+        For Each f As String In {"en-US\Resources.resw", "Misc\Misc.resw"}
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(mDir, f.Replace("\"c, Path.DirectorySeparatorChar))))
+            File.WriteAllText(Path.Combine(mDir, f.Replace("\"c, Path.DirectorySeparatorChar)), "<root />")
+        Next
+        Dim Dte As New VisualStudioHost.DteRoot(mDir)
+        modGlobal.oDte = Dte
+        Dim p As clsProject = OpenProject(Dte.Solution.Projects.Item(1))
+        p.InitialiseFormsAndControls()
+        Assert.Equal({"Resources.resw"}, p.FormsAndControls.GlobalResources.Select(Function(r) Path.GetFileName(r.MainPit.FileNames(0))))
+        p.CloseDatabase()
+    End Sub
+
+    <Fact>
     Public Sub HtmlParser_FindsPageTextAndLabelTextAndHidesMlHidePart()
         File.WriteAllText(Path.Combine(mDir, "Web1.vbproj"),
             "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Web1</RootNamespace></PropertyGroup>" &
