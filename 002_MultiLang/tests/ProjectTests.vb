@@ -86,6 +86,24 @@ Public Class ProjectTests
         p.CloseDatabase()
     End Sub
 
+    <Fact>
+    Public Sub NewTextOfAReadOnlyStoreGetsNoIdAndIsNotStored()
+        Dim p As clsProject = OpenProject()
+        p.StoreText(p.GetNewStringIDValue(Nothing), p.OriginalLanguage, "Open file", ITranslation.enumTranslationStatus.tsOriginalText)
+        p.CloseDatabase()
+        Dim StoreFile As String = Path.Combine(mDir, "WindowsApp1_ml.xml")
+        File.SetAttributes(StoreFile, FileAttributes.ReadOnly)
+        Try
+            Dim Reopened As clsProject = OpenProject()
+            Assert.True(Reopened.TranslationStore.IsReadOnly)
+            Assert.Equal(-1, modDbUtil.NewPropertyWithString(Reopened, "Form1", "Form1.Button1.Text", "Button1.Text", "Save file"))
+            Assert.Null(Reopened.TranslationStore.TranslationForIDAndLang(-1, "en-US"))
+            Reopened.CloseDatabase()
+        Finally
+            File.SetAttributes(StoreFile, FileAttributes.Normal)
+        End Try
+    End Sub
+
 End Class
 
 ''' <summary>
