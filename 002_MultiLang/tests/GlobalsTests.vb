@@ -89,6 +89,18 @@ Public Class GlobalsTests
     End Sub
 
     <Fact>
+    Public Sub AddInSettings_FirstRunShowsEscapeSequences()
+        ' Version 8 has a settings key of its own that no other test uses; deleting it is a first run.
+        Dim Key As String = New clsAddInSettings(8).RegKeySettings
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Key, False)
+        Try
+            Assert.Equal(clsAddInSettings.DisplayEscapeSequences.EscapeSequences, New clsAddInSettings(8).ShowEscapeSequences)
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Key, False)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SetAndClearEnabled_SwitchOnlyTranslatableRows()
         Dim nt As enumNodeType = enumNodeType.ntSimplePropertyDisabled
         SetEnabled(nt)
