@@ -161,6 +161,32 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub UsageDialogClosedByItsTitleBarCancelsTheEdit()
+        Dim Cs As clsProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "CsSample")
+        Cs.ChangeOriginalLanguage("en-US")
+        Cs.UseNamedResources = False
+        Cs.ScanInitializeComponents = True
+        mWindow.cboProjects.SelectedItem = Cs
+        Cs.Languages.AddToPdb(mGerman, Cs.TranslationStore)
+        Invoke("InitLanguageColumns", New Object() {Nothing})
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(Cs.RootNodeSource.Nodes, Rows)
+        Dim Caption As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "C# sample")
+        mWindow.ToggleSelected(mWindow.tgvSource, Caption)
+        Dim SharedId As Integer = Caption.StringId
+        ' The usage dialog is closed without a button, as its title bar's close box does.
+        Dim Asked As Boolean = False
+        Answering(Of frmMultipleUsage2)(Sub(F)
+                                            Asked = True
+                                            F.Close()
+                                        End Sub, Sub() Type(Caption, "de-DE", "C#-Beispiel"))
+
+        Assert.True(Asked)
+        Assert.Equal(SharedId, Caption.StringId)
+        Assert.Null(Cs.TranslationStore.TranslationForIDAndLang(SharedId, "de-DE"))
+    End Sub
+
+    <Fact>
     Public Sub SelectedStringsGetTheProjectItsMlStringModuleOnce()
         mWindow.ToggleSelected(mWindow.tgvSource, SourceRow("Hello "))
         mWindow.ToggleSelected(mWindow.tgvSource, SourceRow("Greeting"))
