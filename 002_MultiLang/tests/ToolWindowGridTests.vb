@@ -303,6 +303,29 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub CopyDialogOnAStringNotSelectedOffersTheComponentInsteadOfTheSingleText()
+        ' A copy from a cell's context menu leaves the single text as the saved scope.
+        modGlobal.CopyInfo.Scope1 = enumCopyScope.csSingleText
+        Dim Goodbye As clsLanguageGridRow = SourceRow("Goodbye")
+        Dim SingleChecked As Boolean = True, ComponentChecked As Boolean = False
+        Using Frame As New Form With {.Size = New Drawing.Size(900, 600)}
+            mWindow.Dock = DockStyle.Fill
+            Frame.Controls.Add(mWindow)
+            Frame.Show()
+            mWindow.Tabber.SelectedIndex = enumTabNumbers.tnSource
+            mWindow.tgvSource.CurrentCell = mWindow.tgvSource.Rows(Goodbye.VirtualIndex).Cells(Column("en-US"))
+            Answering(Of frmCopy)(Sub(F)
+                                      SingleChecked = F.rbScopeSingle.Checked
+                                      ComponentChecked = F.rbScopeComponent.Checked
+                                      F.btCancel.PerformClick()
+                                  End Sub, Sub() Invoke("tsbAdvancedCopy_Click", New Object() {Nothing, EventArgs.Empty}))
+            Frame.Controls.Remove(mWindow)
+        End Using
+        Assert.False(SingleChecked)
+        Assert.True(ComponentChecked)
+    End Sub
+
+    <Fact>
     Public Sub MenuCommandIsNotFollowedByTheEditOpenWhenTheMenuOpened()
         Dim Goodbye As clsLanguageGridRow = ResourceRow("Goodbye"), Welcome As clsLanguageGridRow = ResourceRow("Welcome")
         Dim Grid As TreeGridViewVirtual.TreeGridView = mWindow.tgvResources
