@@ -52,6 +52,22 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub StoreLanguageThatTheSystemLacksLeavesTheOthersOpen()
+        Dim p As clsProject = OpenProject()
+        ' A language added on a machine that knows it; this one has no culture for it.
+        p.TranslationStore.AddLanguage("tlh", &H1000, "Klingon", p.TranslationStore.ProjectLanguages.Count)
+        p.Languages.AddToPdb(New MyCultureInfo(CultureInfo.GetCultureInfo("de-DE")), p.TranslationStore)
+        p.TranslationStore.BulkUpdate = False
+        p.ProjectInfo.BulkUpdate = False
+        p.CloseDatabase()
+
+        Dim Reopened As clsProject = OpenProject()
+        Assert.True(Reopened.Languages.ExistsByIetfTag("de-DE"))
+        Assert.False(Reopened.Languages.ExistsByIetfTag("tlh"))
+        Reopened.CloseDatabase()
+    End Sub
+
+    <Fact>
     Public Sub UnlicensedRunRefuses101stTranslationButNotOriginalsOrChanges()
         modLicenseCalc.IsLicensed = False
         Dim p As clsProject = OpenProject()
@@ -68,6 +84,24 @@ Public Class ProjectTests
         Assert.Null(p.TranslationStore.TranslationForIDAndLang(Last, "fr-FR"))
         Assert.Equal(ITranslationStore.AddTranslationStatus.Replaced, p.StoreText(Last - 1, French, "Texte cent", ITranslation.enumTranslationStatus.tsEdited))
         p.CloseDatabase()
+    End Sub
+
+    <Fact>
+    Public Sub NewTextOfAReadOnlyStoreGetsNoIdAndIsNotStored()
+        Dim p As clsProject = OpenProject()
+        p.StoreText(p.GetNewStringIDValue(Nothing), p.OriginalLanguage, "Open file", ITranslation.enumTranslationStatus.tsOriginalText)
+        p.CloseDatabase()
+        Dim StoreFile As String = Path.Combine(mDir, "WindowsApp1_ml.xml")
+        File.SetAttributes(StoreFile, FileAttributes.ReadOnly)
+        Try
+            Dim Reopened As clsProject = OpenProject()
+            Assert.True(Reopened.TranslationStore.IsReadOnly)
+            Assert.Equal(-1, modDbUtil.NewPropertyWithString(Reopened, "Form1", "Form1.Button1.Text", "Button1.Text", "Save file"))
+            Assert.Null(Reopened.TranslationStore.TranslationForIDAndLang(-1, "en-US"))
+            Reopened.CloseDatabase()
+        Finally
+            File.SetAttributes(StoreFile, FileAttributes.Normal)
+        End Try
     End Sub
 
 End Class

@@ -161,6 +161,32 @@ Public Class ToolWindowGridTests
     End Sub
 
     <Fact>
+    Public Sub UsageDialogClosedByItsTitleBarCancelsTheEdit()
+        Dim Cs As clsProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "CsSample")
+        Cs.ChangeOriginalLanguage("en-US")
+        Cs.UseNamedResources = False
+        Cs.ScanInitializeComponents = True
+        mWindow.cboProjects.SelectedItem = Cs
+        Cs.Languages.AddToPdb(mGerman, Cs.TranslationStore)
+        Invoke("InitLanguageColumns", New Object() {Nothing})
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(Cs.RootNodeSource.Nodes, Rows)
+        Dim Caption As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "C# sample")
+        mWindow.ToggleSelected(mWindow.tgvSource, Caption)
+        Dim SharedId As Integer = Caption.StringId
+        ' The usage dialog is closed without a button, as its title bar's close box does.
+        Dim Asked As Boolean = False
+        Answering(Of frmMultipleUsage2)(Sub(F)
+                                            Asked = True
+                                            F.Close()
+                                        End Sub, Sub() Type(Caption, "de-DE", "C#-Beispiel"))
+
+        Assert.True(Asked)
+        Assert.Equal(SharedId, Caption.StringId)
+        Assert.Null(Cs.TranslationStore.TranslationForIDAndLang(SharedId, "de-DE"))
+    End Sub
+
+    <Fact>
     Public Sub SelectedStringsGetTheProjectItsMlStringModuleOnce()
         mWindow.ToggleSelected(mWindow.tgvSource, SourceRow("Hello "))
         mWindow.ToggleSelected(mWindow.tgvSource, SourceRow("Greeting"))
@@ -274,6 +300,29 @@ Public Class ToolWindowGridTests
         Assert.Equal("Sag ""hallo""", mProject.TranslationStore.TranslationForIDAndLang(Button.StringId, "en-US").Text)
         Assert.Equal("Auf Wiedersehen!", ResourceRow("Goodbye").OriginalText)
         Assert.Equal("Auf Wiedersehen!", mProject.TranslationStore.TranslationForIDAndLang(Goodbye.StringId, "en-US").Text)
+    End Sub
+
+    <Fact>
+    Public Sub CopyDialogOnAStringNotSelectedOffersTheComponentInsteadOfTheSingleText()
+        ' A copy from a cell's context menu leaves the single text as the saved scope.
+        modGlobal.CopyInfo.Scope1 = enumCopyScope.csSingleText
+        Dim Goodbye As clsLanguageGridRow = SourceRow("Goodbye")
+        Dim SingleChecked As Boolean = True, ComponentChecked As Boolean = False
+        Using Frame As New Form With {.Size = New Drawing.Size(900, 600)}
+            mWindow.Dock = DockStyle.Fill
+            Frame.Controls.Add(mWindow)
+            Frame.Show()
+            mWindow.Tabber.SelectedIndex = enumTabNumbers.tnSource
+            mWindow.tgvSource.CurrentCell = mWindow.tgvSource.Rows(Goodbye.VirtualIndex).Cells(Column("en-US"))
+            Answering(Of frmCopy)(Sub(F)
+                                      SingleChecked = F.rbScopeSingle.Checked
+                                      ComponentChecked = F.rbScopeComponent.Checked
+                                      F.btCancel.PerformClick()
+                                  End Sub, Sub() Invoke("tsbAdvancedCopy_Click", New Object() {Nothing, EventArgs.Empty}))
+            Frame.Controls.Remove(mWindow)
+        End Using
+        Assert.False(SingleChecked)
+        Assert.True(ComponentChecked)
     End Sub
 
     <Fact>
