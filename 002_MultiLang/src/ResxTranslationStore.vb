@@ -15,7 +15,6 @@ Friend Class ResxTranslationStore
     Private mProject As EnvDTE.Project
     Private mProjectStringIDs As OrderedDictionary(Of Integer, IStringID)
     Private mProjectLanguages As List(Of ILanguage)
-    Private mProjectTranslations_0 As List(Of ITranslation)
     Private mProjectTranslations As OrderedMultiDictionary(Of Integer, ITranslation)
     Private mBulkUpdate As Boolean
     Private mIsReadOnly As Boolean
@@ -31,7 +30,6 @@ Friend Class ResxTranslationStore
         mProject = Project
         mProjectStringIDs = New OrderedDictionary(Of Integer, IStringID)
         mProjectLanguages = New List(Of ILanguage)
-        mProjectTranslations_0 = New List(Of ITranslation)
         ' False rejects a repeated value under one key. Each ID gathers one entry per language
         ' file that translates it.
         mProjectTranslations = New OrderedMultiDictionary(Of Integer, ITranslation)(False)
