@@ -162,28 +162,16 @@ Public Class ScannerTests
 
     <Fact>
     Public Sub XamlParser_FindsTheTextsOfAWindow()
-        Dim RefDir As String = Path.Combine(If(Environment.GetEnvironmentVariable("NUGET_PACKAGES"), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".nuget", "packages")),
-                                            "microsoft.netframework.referenceassemblies.net48", "1.0.3", "build", ".NETFramework", "v4.8")
-        Dim Refs As String = String.Concat({"PresentationFramework", "PresentationCore", "WindowsBase", "System.Xaml"}.Select(
-            Function(n) String.Format("<Reference Include=""{0}""><HintPath>{1}</HintPath></Reference>", n, Path.Combine(RefDir, n & ".dll"))))
-        File.WriteAllText(Path.Combine(mDir, "Wpf1.vbproj"),
-            "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Wpf1</RootNamespace>" &
-            "<ProjectTypeGuids>{60dc8134-eba5-43b8-bcc9-bb4bc16c2548};{F184B08F-C81C-45F6-A57F-5ABD9991F28F}</ProjectTypeGuids></PropertyGroup>" &
-            "<ItemGroup>" & Refs & "</ItemGroup><ItemGroup><Page Include=""MainWindow.xaml"" /><Compile Include=""MainWindow.xaml.vb""><DependentUpon>MainWindow.xaml</DependentUpon></Compile></ItemGroup></Project>")
-        File.WriteAllText(Path.Combine(mDir, "MainWindow.xaml.vb"), "Class MainWindow" & vbCrLf & "End Class" & vbCrLf)
-        File.WriteAllText(Path.Combine(mDir, "MainWindow.xaml"),
+        Dim p As clsProject = OpenWpfProject(
+            {"MainWindow.xaml", "Page",
             "<Window x:Class=""MainWindow"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
             "        xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" Title=""Main window"">" & vbCrLf &
             "    <StackPanel>" & vbCrLf &
             "        <Button x:Name=""btnOk"" Content=""OK"" />" & vbCrLf &
             "        <TextBlock>Some   text</TextBlock>" & vbCrLf &
             "    </StackPanel>" & vbCrLf &
-            "</Window>" & vbCrLf)
-        Dim Dte As New VisualStudioHost.DteRoot(mDir)
-        modGlobal.oDte = Dte
-        Dim p As clsProject = OpenProject(Dte.Solution.Projects.Item(1))
-        p.InitialiseFormsAndControls()
-        p.LoadMetaData()
+            "</Window>" & vbCrLf},
+            {"MainWindow.xaml.vb", "Compile", "Class MainWindow" & vbCrLf & "End Class" & vbCrLf, "<DependentUpon>MainWindow.xaml</DependentUpon>"})
         Dim foc As clsFormOrControl = p.FormsAndControls.FindByInternalName("MainWindow.xaml")
 
         Dim Component As clsLanguageGridRow = New clsXamlParser().ScanSingleXamlFile(foc)
@@ -197,7 +185,8 @@ Public Class ScannerTests
         p.CloseDatabase()
     End Sub
 
-    ''' <summary>A WPF project in mDir with the given XAML files (name, item type, text) written as UTF-8 without BOM.</summary>
+    ''' <summary>A WPF project in mDir with the given files (name, item type, text and, optionally, the item's
+    ''' metadata as XML) written as UTF-8 without BOM.</summary>
     Private Function OpenWpfProject(ByVal ParamArray Files As String()()) As clsProject
         Dim RefDir As String = Path.Combine(If(Environment.GetEnvironmentVariable("NUGET_PACKAGES"), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".nuget", "packages")),
                                             "microsoft.netframework.referenceassemblies.net48", "1.0.3", "build", ".NETFramework", "v4.8")
@@ -207,7 +196,7 @@ Public Class ScannerTests
             "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Wpf1</RootNamespace>" &
             "<ProjectTypeGuids>{60dc8134-eba5-43b8-bcc9-bb4bc16c2548};{F184B08F-C81C-45F6-A57F-5ABD9991F28F}</ProjectTypeGuids></PropertyGroup>" &
             "<ItemGroup>" & Refs & "</ItemGroup><ItemGroup>" &
-            String.Concat(Files.Select(Function(f) String.Format("<{0} Include=""{1}"" />", f(1), f(0)))) & "</ItemGroup></Project>")
+            String.Concat(Files.Select(Function(f) String.Format("<{0} Include=""{1}"">{2}</{0}>", f(1), f(0), If(f.Length > 3, f(3), "")))) & "</ItemGroup></Project>")
         For Each f As String() In Files
             File.WriteAllText(Path.Combine(mDir, f(0)), f(2))
         Next

@@ -91,6 +91,25 @@ Public Class ToolWindowGridTests
         Return e.Value
     End Function
 
+    ''' <summary>
+    ''' The C# sample's caption row, selected in the source grid, with the C# sample (en-US, German added,
+    ''' its designer code scanned) as the current project in Cs.
+    ''' </summary>
+    Private Function SelectedCsCaption(ByRef Cs As clsProject) As clsLanguageGridRow
+        Cs = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "CsSample")
+        Cs.ChangeOriginalLanguage("en-US")
+        Cs.UseNamedResources = False
+        Cs.ScanInitializeComponents = True
+        mWindow.cboProjects.SelectedItem = Cs
+        Cs.Languages.AddToPdb(mGerman, Cs.TranslationStore)
+        Invoke("InitLanguageColumns", New Object() {Nothing})
+        Dim Rows As New List(Of clsLanguageGridRow)
+        modNewGridsUtil.GetTranslatableNodes(Cs.RootNodeSource.Nodes, Rows)
+        Dim Caption As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "C# sample")
+        mWindow.ToggleSelected(mWindow.tgvSource, Caption)
+        Return Caption
+    End Function
+
     Private Function Code(ByVal FileName As String) As String
         Using View As New TextViewWrapper(mProject.FormsAndControls.Files.FindByInternalName(FileName).Pit)
             Return View.FullText
@@ -126,18 +145,9 @@ Public Class ToolWindowGridTests
 
     <Fact>
     Public Sub TextTypedForItsOwnRowOnlyMovesThatRowToANewStringId()
-        Dim Cs As clsProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "CsSample")
-        Cs.ChangeOriginalLanguage("en-US")
-        Cs.UseNamedResources = False
-        Cs.ScanInitializeComponents = True
-        mWindow.cboProjects.SelectedItem = Cs
-        Cs.Languages.AddToPdb(mGerman, Cs.TranslationStore)
-        Invoke("InitLanguageColumns", New Object() {Nothing})
-        Dim Rows As New List(Of clsLanguageGridRow)
-        modNewGridsUtil.GetTranslatableNodes(Cs.RootNodeSource.Nodes, Rows)
-        Dim Caption As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "C# sample")
+        Dim Cs As clsProject = Nothing
         ' Selected, the caption takes the string ID of the form's title, which has the same text.
-        mWindow.ToggleSelected(mWindow.tgvSource, Caption)
+        Dim Caption As clsLanguageGridRow = SelectedCsCaption(Cs)
         Dim SharedId As Integer = Caption.StringId
         ' The usage dialog is answered with "Apply to edited text only".
         Dim Answer As New Timer With {.Interval = 200}
@@ -162,17 +172,8 @@ Public Class ToolWindowGridTests
 
     <Fact>
     Public Sub UsageDialogClosedByItsTitleBarCancelsTheEdit()
-        Dim Cs As clsProject = mWindow.cboProjects.Items.OfType(Of clsProject)().First(Function(p) p.ProjectName = "CsSample")
-        Cs.ChangeOriginalLanguage("en-US")
-        Cs.UseNamedResources = False
-        Cs.ScanInitializeComponents = True
-        mWindow.cboProjects.SelectedItem = Cs
-        Cs.Languages.AddToPdb(mGerman, Cs.TranslationStore)
-        Invoke("InitLanguageColumns", New Object() {Nothing})
-        Dim Rows As New List(Of clsLanguageGridRow)
-        modNewGridsUtil.GetTranslatableNodes(Cs.RootNodeSource.Nodes, Rows)
-        Dim Caption As clsLanguageGridRow = Rows.First(Function(r) r.OriginalText = "C# sample")
-        mWindow.ToggleSelected(mWindow.tgvSource, Caption)
+        Dim Cs As clsProject = Nothing
+        Dim Caption As clsLanguageGridRow = SelectedCsCaption(Cs)
         Dim SharedId As Integer = Caption.StringId
         ' The usage dialog is closed without a button, as its title bar's close box does.
         Dim Asked As Boolean = False
