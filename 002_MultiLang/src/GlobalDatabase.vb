@@ -489,9 +489,9 @@ Partial Public Class GlobalDatabase
             ' Empty tokens and numbers get no word index entry.
             If Word.Length > 0 AndAlso Not (IsNumeric(Word)) Then
                 Dim WordID As Integer
-                Dim Rows As GlobalDatabase.WordsDataTable = Nothing
+                Dim Rows As New GlobalDatabase.WordsDataTable
                 Try
-                    Rows = mAdapterWords.GetDataByWord(Word, GdbNeutralId)
+                    mAdapterWords.FillByWord(Rows, Word, GdbNeutralId)
                 Catch ex As ConstraintException
                     For Each Row As WordsRow In Rows
                         If Row.IsNull(Me.Words.IgnoredColumn.ColumnName) Then

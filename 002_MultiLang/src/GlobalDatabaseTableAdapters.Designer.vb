@@ -720,6 +720,10 @@ Namespace GlobalDatabaseTableAdapters
             Me._commandCollection(0).Parameters.Add(NewParameter("neutrallanguageid", Global.System.Data.OleDb.OleDbType.[Integer], "NeutralLanguageID"))
         End Sub
 
+        Public Overridable Function FillByWord(ByVal dataTable As GlobalDatabase.WordsDataTable, ByVal wordtext As String, ByVal neutrallanguageid As Integer) As Integer
+            Return FillByCommand(Me.Adapter, Me.CommandCollection(0), dataTable, Me.ClearBeforeFill, wordtext, neutrallanguageid)
+        End Function
+
         Public Overridable Function GetDataByWord(ByVal wordtext As String, ByVal neutrallanguageid As Integer) As GlobalDatabase.WordsDataTable
             Dim dataTable As GlobalDatabase.WordsDataTable = New GlobalDatabase.WordsDataTable()
             FillByCommand(Me.Adapter, Me.CommandCollection(0), dataTable, False, wordtext, neutrallanguageid)
