@@ -374,7 +374,7 @@ Friend Class frmImportLocalization
 
                     'Replace text with new ml_string
                     Dim Cmd As String = Nothing
-                    ' Only VB, C# and C++ get a replacement call.
+                    ' Only VB, C# and C++ get a replacement call; in other files the text stays.
                     Select Case pit.FileCodeModel.Language
                         Case EnvDTE.CodeModelLanguageConstants.vsCMLanguageVB
                             Cmd = String.Format("ml_string({0},""{1}"")", StrID, ex.ResourceText)
@@ -382,6 +382,8 @@ Friend Class frmImportLocalization
                             Cmd = String.Format("ml.ml_string({0}, ""{1}"")", StrID, ex.ResourceText)
                         Case EnvDTE.CodeModelLanguageConstants.vsCMLanguageVC
                             Cmd = String.Format("ML_STRING({0}, ""{1}"")", StrID, ex.ResourceText)
+                        Case Else
+                            Cmd = ex.Text
                     End Select
                     sb.Remove(ex.Match.Index, ex.Match.Length)
                     sb.Insert(ex.Match.Index, Cmd)
@@ -409,9 +411,6 @@ Friend Class frmImportLocalization
             Dim rxResxCultures As New Text.RegularExpressions.Regex(rxString, _
                 System.Text.RegularExpressions.RegexOptions.IgnoreCase)
 
-            ' An unknown culture tag makes the CultureInfo constructor throw, and that lands in
-            ' the handler below. Response then stays Cancel, although the code files are already
-            ' saved.
             ImportCultureResxFiles(mMLProject.Project.ProjectItems, rxResxCultures, Cancelled)
 
             'Show success
@@ -437,9 +436,17 @@ Friend Class frmImportLocalization
             Select Case Pit.Kind
                 Case EnvDTE.Constants.vsProjectItemKindPhysicalFile
                     Dim m As System.Text.RegularExpressions.Match = rx.Match(Pit.Name)
+                    Dim ci As Globalization.CultureInfo = Nothing
                     If m.Success Then
+                        ' A segment that is not a known culture marks another resource file, as in
+                        ' the file list, not a culture file of the chosen one; it is skipped.
+                        Try
+                            ci = New Globalization.CultureInfo(m.Groups(1).ToString)
+                        Catch ex As Globalization.CultureNotFoundException
+                        End Try
+                    End If
+                    If ci IsNot Nothing Then
                         Dim ietf As String = m.Groups(1).ToString
-                        Dim ci As Globalization.CultureInfo = New Globalization.CultureInfo(ietf)
 
                         'Make sure we have this language setup for MultiLang project
                         Dim ml_ci As MyCultureInfo = mMLProject.Languages.GetByIetfTag(ietf)

@@ -269,13 +269,16 @@ Public Class ToolWindowMenuTests
         Return Chosen
     End Function
 
-    <Fact>
-    Public Sub LanguageSelectionFormAndMlStringModuleAreAddedWithTheProjectsCultures()
-        ' The menu's dialog is run with Add Now; message boxes it may show are closed.
+    ''' <summary>
+    ''' The runtime support menu's Add Language-Selection Form dialog, run with Add Now; message boxes
+    ''' it may show are closed. Gives the dialogs shown.
+    ''' </summary>
+    Private Function AddLanguageSelectionForm() As List(Of String)
         Dim Shown As New List(Of String)
         Dim Closer As New Timer With {.Interval = 300}
         AddHandler Closer.Tick, Sub()
                                     For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                        If Shown.Contains(F.GetType().Name) AndAlso TypeOf F Is frmAddLanguageSelect2 Then Continue For
                                         Shown.Add(F.GetType().Name)
                                         If TypeOf F Is frmAddLanguageSelect2 Then
                                             ' Clicked later, so that this handler can close the message boxes the click shows.
@@ -294,8 +297,12 @@ Public Class ToolWindowMenuTests
         GetType(ctlToolWindow).GetMethod("tsbRuntimeSupportMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
         DirectCast(GetType(ctlToolWindow).GetField("_tsmiAddLanguageSelectionFormOrControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
         Closer.Dispose()
+        Return Shown
+    End Function
 
-        Assert.Equal({"frmAddLanguageSelect2"}, Shown)
+    <Fact>
+    Public Sub LanguageSelectionFormAndMlStringModuleAreAddedWithTheProjectsCultures()
+        Assert.Equal({"frmAddLanguageSelect2"}, AddLanguageSelectionForm())
         Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
         Dim Module1 As String = File.ReadAllText(Path.Combine(Dir, "MlString.vb"))
         Assert.Contains("SupportedCultures As String() = {""en-US"", ""de-DE""}", Module1)
@@ -307,22 +314,55 @@ Public Class ToolWindowMenuTests
     End Sub
 
     <Fact>
+    Public Sub SubMainAddedForAStartupFormWithoutNamespaceLeavesStartingTheFormToTheUser()
+        ' The project has no Sub Main, and its startup form, of a project without root namespace, has no dot.
+        Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
+        File.WriteAllText(Path.Combine(Dir, "Program.vb"), File.ReadAllText(Path.Combine(Dir, "Program.vb")).Replace("Sub Main()", "Sub Start()"))
+        mProject.Project.Properties.Item("StartupObject").Value = "Form1"
+
+        Assert.Equal({"frmAddLanguageSelect2"}, AddLanguageSelectionForm())
+        Dim Main As String = File.ReadAllText(Path.Combine(Dir, "modMain.vb"))
+        Assert.Contains("frmLang.LoadSettingsAndShow", Main)
+        Assert.DoesNotContain("Application.Run", Main)
+        ' The steps after it ran: Sub Main is the startup object now.
+        Assert.Equal("", mProject.Project.Properties.Item("StartupObject").Value)
+    End Sub
+
+    <Fact>
     Public Sub ImportedLocalizationTakesTheTextsOfCultureFilesUnderTheNeutralFile()
         Dim Dir As String = Path.Combine(mDir, "WinFormsSample")
         Using Writer As New ResXResourceWriter(Path.Combine(Dir, "Strings.de-DE.resx"))
             Writer.AddResource("Goodbye", "Auf Wiedersehen!")
         End Using
         mProject.GetPit("Strings.resx").ProjectItems.AddFromFile(Path.Combine(Dir, "Strings.de-DE.resx"))
-        ' The dialog searches for Strings.GetString("key") in Strings.resx and imports what it finds.
+        ' Beside it a resource file whose extra name part is no culture, which the file list offers too.
+        Using Writer As New ResXResourceWriter(Path.Combine(Dir, "Strings.old.resx"))
+            Writer.AddResource("Goodbye", "Bye!")
+        End Using
+        mProject.Project.ProjectItems.AddFromFile(Path.Combine(Dir, "Strings.old.resx"))
+        ' The dialog searches for Strings.GetString("key") in Strings.resx and imports what it finds;
+        ' other dialogs are noted and closed.
+        Dim Driven As Boolean = False
+        Dim Shown As New List(Of String)
         Dim Closer As New Timer With {.Interval = 300}
         AddHandler Closer.Tick, Sub()
-                                    Dim F As frmImportLocalization = Application.OpenForms.OfType(Of frmImportLocalization)().FirstOrDefault()
-                                    If F Is Nothing Then Return
-                                    Closer.Stop()
-                                    F.cboRegEx.Text = "Strings\.GetString\(""(?<param>\w+)""\)"
-                                    F.cboResourceFile.SelectedItem = F.cboResourceFile.Items.Cast(Of EnvDTE.ProjectItem)().Single(Function(p) p.Name = "Strings.resx")
-                                    F.btSearch.PerformClick()
-                                    F.btImport.PerformClick()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                        Dim Dialog As frmImportLocalization = TryCast(F, frmImportLocalization)
+                                        If Dialog Is Nothing Then
+                                            Shown.Add(F.GetType().Name)
+                                            F.Close()
+                                        ElseIf Not Driven Then
+                                            Driven = True
+                                            Dialog.BeginInvoke(Sub()
+                                                                   Dialog.cboRegEx.Text = "Strings\.GetString\(""(?<param>\w+)""\)"
+                                                                   Dialog.cboResourceFile.SelectedItem = Dialog.cboResourceFile.Items.Cast(Of EnvDTE.ProjectItem)().Single(Function(p) p.Name = "Strings.resx")
+                                                                   Dialog.btSearch.PerformClick()
+                                                                   Dialog.btImport.PerformClick()
+                                                                   ' A failed import leaves the dialog open.
+                                                                   Dialog.Close()
+                                                               End Sub)
+                                        End If
+                                    Next
                                 End Sub
         Closer.Start()
         GetType(ctlToolWindow).GetMethod("tsbToolsMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
@@ -334,6 +374,9 @@ Public Class ToolWindowMenuTests
         Assert.Equal("Auf Wiedersehen!", mProject.TranslationStore.TranslationForIDAndLang(CInt(Call1.Groups(1).Value), "de-DE").Text)
         ' The calls compile: the project has its MlString module.
         Assert.NotNull(mProject.GetPit("MlString.vb"))
+        ' The import ended well: no error, and the source scan shows the new strings.
+        Assert.Empty(Shown)
+        Assert.Equal(CInt(enumTabNumbers.tnSource), mWindow.Tabber.SelectedIndex)
     End Sub
 
 End Class
