@@ -476,7 +476,7 @@ Friend Class frmAddLanguageSelect2
       AppCodeClass = DirectCast(RecursiveFindCodeElementEx(WpfClassName, vsCMElement.vsCMElementClass,
                                                            mMLProject.Project.CodeModel.CodeElements),
                                 CodeClass)
-      StartupHandler = RecursiveFindCodeElement(WpfStartupName, vsCMElement.vsCMElementFunction,
+      If AppCodeClass IsNot Nothing Then StartupHandler = RecursiveFindCodeElement(WpfStartupName, vsCMElement.vsCMElementFunction,
                                                 AppCodeClass.Members, enumShared.IsNotShared, enumScanClasses.Yes, False, 0)
     End If
     If (StartupHandler Is Nothing) Then
@@ -579,7 +579,7 @@ Friend Class frmAddLanguageSelect2
       AppCodeClass = DirectCast(RecursiveFindCodeElementEx(WpfClassName, vsCMElement.vsCMElementClass,
                                                            mMLProject.Project.CodeModel.CodeElements),
                                 CodeClass)
-      StartupHandler = RecursiveFindCodeElement(WpfStartupName, vsCMElement.vsCMElementFunction,
+      If AppCodeClass IsNot Nothing Then StartupHandler = RecursiveFindCodeElement(WpfStartupName, vsCMElement.vsCMElementFunction,
                                                 AppCodeClass.Members, enumShared.IsNotShared, enumScanClasses.Yes, False, 0)
     End If
     If (StartupHandler Is Nothing) Then
@@ -684,7 +684,7 @@ Friend Class frmAddLanguageSelect2
       AppCodeClass = DirectCast(RecursiveFindCodeElementEx(WpfClassName, vsCMElement.vsCMElementClass,
                                                            mMLProject.Project.CodeModel.CodeElements),
                                 CodeClass)
-      StartupHandler = RecursiveFindCodeElement("OnLaunched", vsCMElement.vsCMElementFunction,
+      If AppCodeClass IsNot Nothing Then StartupHandler = RecursiveFindCodeElement("OnLaunched", vsCMElement.vsCMElementFunction,
                                                 AppCodeClass.Members, enumShared.IsNotShared, enumScanClasses.Yes, False, 0)
     End If
     If (StartupHandler Is Nothing) Then
@@ -961,7 +961,7 @@ Friend Class frmAddLanguageSelect2
                     VcProject = mMLProject.Project.Object
                     Files = VcProject.Files
                     HeaderFile = Files.Item(LSCompName_h)
-                    HeaderFile.FileType = 3 'file type 3 is embedded resource, same as in items collection
+                    HeaderFile.FileType = 3 'file type 3 is a C++ form (eFileTypeCppForm), the type of a form's header
                     ns = VcProject.RootNamespace
 
                     ' The .cpp and .h templates use MultiLang as their namespace. It is replaced
@@ -1049,21 +1049,23 @@ Friend Class frmAddLanguageSelect2
                     WinMain.WriteLine("    frmLang = Nothing")
                     WinMain.WriteLine("  ")
                     WinMain.WriteLine("  " & ML_string(308, "  'Now start the application"))         'NOTE: VALID new 0 + 4 added
-                    WinMain.WriteLine("    Application.Run(New " & Startup(1) & "())")
+                    If Startup IsNot Nothing AndAlso Startup.Length >= 2 Then WinMain.WriteLine("    Application.Run(New " & Startup(1) & "())")
                     WinMain.WriteLine("  ")
                     WinMain.WriteLine("  End Sub")
                     WinMain.WriteLine("End Module")
                     WinMain.Close()
                     mMLProject.Project.ProjectItems.AddFromFile(WinMainFullPath)
                     Hit.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))  'NOTE: VALID new 4
-                    ' The generated modMain already shows the form and calls Application.Run, so
-                    ' both later steps are marked done here. They come after this step in Hits, so
-                    ' the loop then skips them.
+                    ' The generated modMain already shows the form and, when the startup object
+                    ' names a class, calls Application.Run, so those later steps are marked done
+                    ' here. They come after this step in Hits, so the loop then skips them; without
+                    ' a class the Application.Run step reports that it can't tell which form to show.
                     For Each Item As clsActionListItem In Hits
                       Select Case Item.ActionCode
-                        Case clsActionListItem.enumActionCode.ac_LangSelect_ShowFromSubMain,
-                             clsActionListItem.enumActionCode.ac_LangSelect_StartApplication
+                        Case clsActionListItem.enumActionCode.ac_LangSelect_ShowFromSubMain
                           Item.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))
+                        Case clsActionListItem.enumActionCode.ac_LangSelect_StartApplication
+                          If Startup IsNot Nothing AndAlso Startup.Length >= 2 Then Item.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))
                       End Select
                     Next
 

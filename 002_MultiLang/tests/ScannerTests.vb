@@ -240,6 +240,30 @@ Public Class ScannerTests
     End Sub
 
     <Fact>
+    Public Sub XamlParser_StartupHandlerOfAnApplicationClassNotInTheCodeLeavesTheHandlerStepRequired()
+        Dim p As clsProject = OpenWpfProject({"App.xaml", "ApplicationDefinition",
+            "<Application x:Class=""Application"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
+            "             xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" Startup=""Application_Startup"">" & vbCrLf &
+            "</Application>" & vbCrLf})
+        ' The Add Language-Selection Form dialog opens on the project; its steps are read and it is closed.
+        Dim Steps As New List(Of String)
+        Using Closer As New Timer With {.Interval = 300}
+            AddHandler Closer.Tick, Sub()
+                                        For Each F As frmAddLanguageSelect2 In Application.OpenForms.OfType(Of frmAddLanguageSelect2)().ToList()
+                                            Steps.AddRange(DirectCast(F.bsActions.DataSource, IEnumerable(Of clsActionListItem)).Select(Function(a) a.ActionCode.ToString() & ": " & a.InitialState.ToString()))
+                                            F.Close()
+                                        Next
+                                    End Sub
+            Closer.Start()
+            Using Dialog As New frmAddLanguageSelect2
+                Dialog.ShowAddLanguageSelect(p, New clsXamlParser())
+            End Using
+        End Using
+        Assert.Contains("ac_LangSelect_AddAppDefnStartupHandlerVB: asNotDone", Steps)
+        p.CloseDatabase()
+    End Sub
+
+    <Fact>
     Public Sub ProjectScan_TakesReswFilesOnlyFromTheFolderOfTheOriginalCulture()
         File.WriteAllText(Path.Combine(mDir, "Store1.vbproj"),
             "<Project xmlns=""http://schemas.microsoft.com/developer/msbuild/2003""><PropertyGroup><RootNamespace>Store1</RootNamespace></PropertyGroup>" &
