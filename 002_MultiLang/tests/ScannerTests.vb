@@ -208,6 +208,14 @@ Public Class ScannerTests
         Return p
     End Function
 
+    ''' <summary>A WPF project whose application definition, App.xaml, has class Application and the given root attribute.</summary>
+    Private Function OpenWpfApplication(ByVal RootAttribute As String) As clsProject
+        Return OpenWpfProject({"App.xaml", "ApplicationDefinition",
+            "<Application x:Class=""Application"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
+            "             xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" " & RootAttribute & ">" & vbCrLf &
+            "</Application>" & vbCrLf})
+    End Function
+
     <Fact>
     Public Sub XamlParser_ReadsNonAsciiTextOfAUtf8FileWithoutByteOrderMark()
         Dim p As clsProject = OpenWpfProject({"MainWindow.xaml", "Page",
@@ -224,10 +232,7 @@ Public Class ScannerTests
 
     <Fact>
     Public Sub XamlParser_AddsApplicationResourcesInThePresentationNamespace()
-        Dim p As clsProject = OpenWpfProject({"App.xaml", "ApplicationDefinition",
-            "<Application x:Class=""Application"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
-            "             xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" StartupUri=""MainWindow.xaml"">" & vbCrLf &
-            "</Application>" & vbCrLf})
+        Dim p As clsProject = OpenWpfApplication("StartupUri=""MainWindow.xaml""")
         Dim Parser As New clsXamlParser
         Parser.AddApplicationResources(p)
         Dim Xaml As String = File.ReadAllText(Path.Combine(mDir, "App.xaml"))
@@ -241,10 +246,7 @@ Public Class ScannerTests
 
     <Fact>
     Public Sub XamlParser_StartupHandlerOfAnApplicationClassNotInTheCodeLeavesTheHandlerStepRequired()
-        Dim p As clsProject = OpenWpfProject({"App.xaml", "ApplicationDefinition",
-            "<Application x:Class=""Application"" xmlns=""http://schemas.microsoft.com/winfx/2006/xaml/presentation""" & vbCrLf &
-            "             xmlns:x=""http://schemas.microsoft.com/winfx/2006/xaml"" Startup=""Application_Startup"">" & vbCrLf &
-            "</Application>" & vbCrLf})
+        Dim p As clsProject = OpenWpfApplication("Startup=""Application_Startup""")
         ' The Add Language-Selection Form dialog opens on the project; its steps are read and it is closed.
         Dim Steps As New List(Of String)
         Using Closer As New Timer With {.Interval = 300}

@@ -270,34 +270,43 @@ Public Class ToolWindowMenuTests
     End Function
 
     ''' <summary>
-    ''' The runtime support menu's Add Language-Selection Form dialog, run with Add Now; message boxes
-    ''' it may show are closed. Gives the dialogs shown.
+    ''' Runs Work; the first dialog of type T that opens is noted, gets Drive and is closed, other
+    ''' dialogs (message boxes, the error form) are noted and closed. Gives the dialogs noted.
     ''' </summary>
-    Private Function AddLanguageSelectionForm() As List(Of String)
+    Private Function Driving(Of T As Form)(ByVal Drive As Action(Of T), ByVal Work As Action) As List(Of String)
+        Dim Driven As Boolean = False
         Dim Shown As New List(Of String)
-        Dim Closer As New Timer With {.Interval = 300}
-        AddHandler Closer.Tick, Sub()
-                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
-                                        If Shown.Contains(F.GetType().Name) AndAlso TypeOf F Is frmAddLanguageSelect2 Then Continue For
-                                        Shown.Add(F.GetType().Name)
-                                        If TypeOf F Is frmAddLanguageSelect2 Then
-                                            ' Clicked later, so that this handler can close the message boxes the click shows.
-                                            Closer.Stop()
-                                            F.BeginInvoke(Sub()
-                                                              Closer.Start()
-                                                              DirectCast(F, frmAddLanguageSelect2).btDoIt.PerformClick()
-                                                              F.Close()
-                                                          End Sub)
-                                        Else
-                                            F.Close()
-                                        End If
-                                    Next
-                                End Sub
-        Closer.Start()
-        GetType(ctlToolWindow).GetMethod("tsbRuntimeSupportMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
-        DirectCast(GetType(ctlToolWindow).GetField("_tsmiAddLanguageSelectionFormOrControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
-        Closer.Dispose()
+        Using Closer As New Timer With {.Interval = 300}
+            AddHandler Closer.Tick, Sub()
+                                        For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
+                                            If Not TypeOf F Is T Then
+                                                Shown.Add(F.GetType().Name)
+                                                F.Close()
+                                            ElseIf Not Driven Then
+                                                Driven = True
+                                                Shown.Add(F.GetType().Name)
+                                                ' Driven later, so that this handler can close the message boxes the work shows.
+                                                Dim Dialog As T = DirectCast(F, T)
+                                                Dialog.BeginInvoke(Sub()
+                                                                       Drive(Dialog)
+                                                                       Dialog.Close()
+                                                                   End Sub)
+                                            End If
+                                        Next
+                                    End Sub
+            Closer.Start()
+            Work()
+        End Using
         Return Shown
+    End Function
+
+    ''' <summary>The runtime support menu's Add Language-Selection Form dialog, run with Add Now.</summary>
+    Private Function AddLanguageSelectionForm() As List(Of String)
+        Return Driving(Of frmAddLanguageSelect2)(Sub(F) F.btDoIt.PerformClick(),
+                                                 Sub()
+                                                     GetType(ctlToolWindow).GetMethod("tsbRuntimeSupportMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
+                                                     DirectCast(GetType(ctlToolWindow).GetField("_tsmiAddLanguageSelectionFormOrControl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
+                                                 End Sub)
     End Function
 
     <Fact>
@@ -340,34 +349,18 @@ Public Class ToolWindowMenuTests
             Writer.AddResource("Goodbye", "Bye!")
         End Using
         mProject.Project.ProjectItems.AddFromFile(Path.Combine(Dir, "Strings.old.resx"))
-        ' The dialog searches for Strings.GetString("key") in Strings.resx and imports what it finds;
-        ' other dialogs are noted and closed.
-        Dim Driven As Boolean = False
-        Dim Shown As New List(Of String)
-        Dim Closer As New Timer With {.Interval = 300}
-        AddHandler Closer.Tick, Sub()
-                                    For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(X) X.Modal).ToList()
-                                        Dim Dialog As frmImportLocalization = TryCast(F, frmImportLocalization)
-                                        If Dialog Is Nothing Then
-                                            Shown.Add(F.GetType().Name)
-                                            F.Close()
-                                        ElseIf Not Driven Then
-                                            Driven = True
-                                            Dialog.BeginInvoke(Sub()
-                                                                   Dialog.cboRegEx.Text = "Strings\.GetString\(""(?<param>\w+)""\)"
-                                                                   Dialog.cboResourceFile.SelectedItem = Dialog.cboResourceFile.Items.Cast(Of EnvDTE.ProjectItem)().Single(Function(p) p.Name = "Strings.resx")
-                                                                   Dialog.btSearch.PerformClick()
-                                                                   Dialog.btImport.PerformClick()
-                                                                   ' A failed import leaves the dialog open.
-                                                                   Dialog.Close()
-                                                               End Sub)
-                                        End If
-                                    Next
-                                End Sub
-        Closer.Start()
-        GetType(ctlToolWindow).GetMethod("tsbToolsMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
-        DirectCast(GetType(ctlToolWindow).GetField("_tsmiImportExistingLocalization", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
-        Closer.Dispose()
+        ' The dialog searches for Strings.GetString("key") in Strings.resx and imports what it finds.
+        Dim Shown As List(Of String) = Driving(Of frmImportLocalization)(
+            Sub(F)
+                F.cboRegEx.Text = "Strings\.GetString\(""(?<param>\w+)""\)"
+                F.cboResourceFile.SelectedItem = F.cboResourceFile.Items.Cast(Of EnvDTE.ProjectItem)().Single(Function(p) p.Name = "Strings.resx")
+                F.btSearch.PerformClick()
+                F.btImport.PerformClick()
+            End Sub,
+            Sub()
+                GetType(ctlToolWindow).GetMethod("tsbToolsMenu_DropDownOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(mWindow, {Nothing, EventArgs.Empty})
+                DirectCast(GetType(ctlToolWindow).GetField("_tsmiImportExistingLocalization", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mWindow), ToolStripMenuItem).PerformClick()
+            End Sub)
 
         Dim Call1 As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(File.ReadAllText(Path.Combine(Dir, "Form1.vb")), "ml_string\((\d+),""Goodbye!""\)")
         Assert.True(Call1.Success)
@@ -375,7 +368,7 @@ Public Class ToolWindowMenuTests
         ' The calls compile: the project has its MlString module.
         Assert.NotNull(mProject.GetPit("MlString.vb"))
         ' The import ended well: no error, and the source scan shows the new strings.
-        Assert.Empty(Shown)
+        Assert.Equal({"frmImportLocalization"}, Shown)
         Assert.Equal(CInt(enumTabNumbers.tnSource), mWindow.Tabber.SelectedIndex)
     End Sub
 
