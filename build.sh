@@ -16,8 +16,13 @@ for proj in stubs/VisualStudioHost/VisualStudioHost.vbproj stubs/TranslatorServe
 done
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
-xvfb-run -a mono "$runner" "${tests[@]}" -parallel none | tee /tmp/xunit.out
-rc=${PIPESTATUS[0]}
+# Mono can hang unloading a test domain after its tests finished (a timer thread aborted mid-sort):
+# a run that outlasts ten minutes is ended and run once more.
+for attempt in 1 2; do
+    timeout -k 10 600 xvfb-run -a mono "$runner" "${tests[@]}" -parallel none | tee /tmp/xunit.out
+    rc=${PIPESTATUS[0]}
+    [ $rc -eq 124 ] || break
+done
 python3 - <<'PY'
 import re
 t=f=s=0
