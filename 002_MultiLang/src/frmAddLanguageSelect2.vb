@@ -1049,7 +1049,8 @@ Friend Class frmAddLanguageSelect2
                     WinMain.WriteLine("    frmLang = Nothing")
                     WinMain.WriteLine("  ")
                     WinMain.WriteLine("  " & ML_string(308, "  'Now start the application"))         'NOTE: VALID new 0 + 4 added
-                    If Startup IsNot Nothing AndAlso Startup.Length >= 2 Then WinMain.WriteLine("    Application.Run(New " & Startup(1) & "())")
+                    Dim RunsStartupClass As Boolean = Startup IsNot Nothing AndAlso Startup.Length >= 2
+                    If RunsStartupClass Then WinMain.WriteLine("    Application.Run(New " & Startup(1) & "())")
                     WinMain.WriteLine("  ")
                     WinMain.WriteLine("  End Sub")
                     WinMain.WriteLine("End Module")
@@ -1065,7 +1066,7 @@ Friend Class frmAddLanguageSelect2
                         Case clsActionListItem.enumActionCode.ac_LangSelect_ShowFromSubMain
                           Item.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))
                         Case clsActionListItem.enumActionCode.ac_LangSelect_StartApplication
-                          If Startup IsNot Nothing AndAlso Startup.Length >= 2 Then Item.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))
+                          If RunsStartupClass Then Item.SetFinalState(clsActionListItem.enumActionState.asDone, ML_string(846, "Added"))
                       End Select
                     Next
 
